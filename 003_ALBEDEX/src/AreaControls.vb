@@ -1,0 +1,57 @@
+''' <summary>
+''' Collection of AreaControl items named "AreaControls"; the typed Item and Current shadow the
+''' untyped base members.
+''' </summary>
+<Serializable()>  _
+Public Class AreaControls
+    Inherits AreaControlCollection
+
+    Public CollectionName As String
+
+    Public Sub New()
+		MyBase.New()
+        CollectionName = "AreaControls"
+	End Sub
+
+    Default Public Shadows Property Item(ByVal index As Integer) As AreaControl
+        Get
+            Try
+                ' Any failure, such as a bad index or an item of another type, yields Nothing
+                ' instead of an exception.
+                Return CType(MyBase.Item(index), AreaControl)
+            Catch ex As Exception
+                Return Nothing
+            End Try
+        End Get
+        Set(ByVal Value As AreaControl)
+            MyBase.Item(index) = CType(Value, AreaControl)
+        End Set
+    End Property
+
+    Public Shadows Function Current() As AreaControl
+        ' When the cursor sits one past the last item, rewind first; Nothing if MoveFirst reports
+        ' False.
+        If mindex = Me.Count Then
+            If Me.MoveFirst = False Then
+                Return Nothing
+            End If
+        End If
+        Return Item(mindex)
+    End Function
+
+    ''' <summary>
+    ''' Area controls hold no child collections, so nothing is ever added.
+    ''' </summary>
+    Public Overrides Function AddChild(ByVal childCollectionName As String, ByRef objChild As Object) As Object
+        Return Nothing
+    End Function
+
+    Public Overrides Function AddNew() As Integer
+
+    End Function
+
+    Public Overrides Sub NewBaseType(ByRef obj As Object)
+        obj = New AreaControl
+    End Sub
+
+End Class

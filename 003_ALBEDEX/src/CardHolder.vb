@@ -1,0 +1,26 @@
+Imports System
+
+<Serializable()> Public Class CardHolder
+	Inherits cCardHolder
+	Public PinLenth As Integer
+
+	''' <summary>
+	''' PinLenth goes into the procedure call text and is 0 when never set.
+	''' </summary>
+	Public Sub GetUniquePin()
+		Dim dac As New ALBEDEX.DAC
+		dac.execReader("usp_GetPin " & Me.PinLenth.ToString)
+		dac.mdataReader.Read()
+		Me.PIN = dac.mdataReader(0).ToString
+	End Sub
+
+	Public Sub GetMaxEntraGuardCodes()
+		Dim dac As New ALBEDEX.DAC
+		dac.execReader("usp_GetMaxEntraGuardCodes")
+		dac.mdataReader.Read()
+		Me.EntraGuardID = dac.mdataReader(0).ToString
+		Me.EntraGuardDirectoryCode = dac.mdataReader(1).ToString
+		Me.CardHolderID = "GetMaxEntraGuardCodes"
+	End Sub
+
+End Class

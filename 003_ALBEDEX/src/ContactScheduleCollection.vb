@@ -1,0 +1,35 @@
+<Serializable()> Public Class ContactScheduleCollection
+    Inherits CollectionBase
+    Public CollectionName As String = "ContactScheduleCollection"
+
+    Default Public Property Item(ByVal index As Integer) As cContactSchedule
+
+        Get
+            ' Any exception from the lookup or cast returns Nothing instead of throwing.
+            Try
+                Return CType(MyBase.Item(index), cContactSchedule)
+            Catch ex As Exception
+                Return Nothing
+            End Try
+        End Get
+        Set(ByVal value As cContactSchedule)
+            MyBase.Item(index) = value
+        End Set
+    End Property
+
+	''' <summary>
+	''' No child collections. Every name is ignored and objChild stays unchanged.
+	''' </summary>
+	Public Overrides Function AddChild(ByVal childCollectionName As String, ByRef objChild As Object) As Object
+		Return Nothing
+	End Function
+	Public Overrides Function AddNew() As Integer
+        Dim o As New cContactSchedule
+        ' Returns Add's result less one as the new index, so Add reporting 1 gives 0.
+        Return Add(o) - 1
+    End Function
+    Public Overrides Sub NewBaseType(ByRef obj As Object)
+        obj = New cContactSchedule
+    End Sub
+
+End Class

@@ -1,0 +1,33 @@
+<Serializable()> Public Class GlobalInputCollection
+    Inherits CollectionBase
+    Public CollectionName As String = "GlobalInputCollection"
+
+    Default Public Property Item(ByVal index As Integer) As cGlobalInput
+        Get
+            ' Any exception from the lookup or cast returns Nothing instead of throwing.
+            Try
+                Return CType(MyBase.Item(index), cGlobalInput)
+            Catch ex As Exception
+                Return Nothing
+            End Try
+        End Get
+        Set(ByVal value As cGlobalInput)
+            MyBase.Item(index) = value
+        End Set
+    End Property
+
+	''' <summary>
+	''' No child collections. Every name is ignored and objChild stays unchanged.
+	''' </summary>
+	Public Overrides Function AddChild(ByVal childCollectionName As String, ByRef objChild As Object) As Object
+		Return Nothing
+	End Function
+	Public Overrides Function AddNew() As Integer
+        Dim o As New cGlobalInput
+        Return Add(o) - 1
+    End Function
+    Public Overrides Sub NewBaseType(ByRef obj As Object)
+        obj = New cGlobalInput
+    End Sub
+
+End Class

@@ -1,0 +1,32 @@
+<Serializable()> Public Class MasterCardFormatCollection
+    Inherits CollectionBase
+    Public CollectionName As String = "MasterCardFormatCollection"
+
+    Default Public Property Item(ByVal index As Integer) As cMasterCardFormat
+        Get
+            ' Any exception from the lookup or cast returns Nothing instead of throwing.
+            Try
+                Return CType(MyBase.Item(index), cMasterCardFormat)
+            Catch ex As Exception
+                Return Nothing
+            End Try
+        End Get
+        Set(ByVal value As cMasterCardFormat)
+            MyBase.Item(index) = value
+        End Set
+    End Property
+	''' <summary>
+	''' No child collections. Every name is ignored and objChild stays unchanged.
+	''' </summary>
+	Public Overrides Function AddChild(ByVal childCollectionName As String, ByRef objChild As Object) As Object
+		Return Nothing
+	End Function
+
+	Public Overrides Function AddNew() As Integer
+        Dim o As New cMasterCardFormat
+        Return Add(o) - 1
+    End Function
+    Public Overrides Sub NewBaseType(ByRef obj As Object)
+        obj = New cMasterCardFormat
+    End Sub
+End Class

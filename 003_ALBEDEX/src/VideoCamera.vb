@@ -1,0 +1,5 @@
+<Serializable()>
+Public Class VideoCamera
+    Inherits cVideoCamera
+
+End Class

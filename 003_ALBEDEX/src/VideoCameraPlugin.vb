@@ -1,0 +1,5 @@
+<Serializable()>
+Public Class VideoCameraPlugin
+    Inherits cVideoCameraPlugin
+
+End Class

@@ -1,0 +1,5 @@
+<Serializable()> _
+Public Class VideoComposite
+    Inherits cVideoComposite
+
+End Class

@@ -1,0 +1,5 @@
+<Serializable()>
+Public Class VideoControlPoint
+    Inherits cVideoControlPoint
+
+End Class

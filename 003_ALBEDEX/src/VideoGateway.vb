@@ -1,0 +1,5 @@
+<Serializable()>
+Public Class VideoGateway
+    Inherits cVideoGateway
+
+End Class

@@ -1,0 +1,5 @@
+<Serializable()>
+Public Class VideoGatewayVideoCamera
+    Inherits cVideoGatewayVideoCamera
+
+End Class

@@ -1,0 +1,4 @@
+<Serializable()>
+Public Class VideoMonitorPoint
+    Inherits cVideoMonitorPoint
+End Class

@@ -1,0 +1,5 @@
+<Serializable()>
+Public Class VideoSource
+    Inherits cVideoSource
+
+End Class

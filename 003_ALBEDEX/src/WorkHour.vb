@@ -1,0 +1,6 @@
+<Serializable()>
+Public Class WorkHour
+    Inherits cWorkHour
+
+    
+End Class
