@@ -152,6 +152,27 @@ namespace PXLCommV3Tester
         /// </summary>
         private DateTime m_ControllerTime = System.DateTime.Now;
 
+        public DateTime ControllerTime
+        {
+            get { return m_ControllerTime; }
+        }
+
+        /// <summary>Reads a controller status record as it came from the controller.</summary>
+        public unsafe CtlrStatusResponse(byte[] packet)
+        {
+            fixed (byte* p = m_eVt.fixedBuffer)
+            {
+                ClearBuffer(p, BUFF_SIZE);
+                byte[] record = new byte[Math.Min(packet.Length, (int)BUFF_SIZE)];
+                Array.Copy(packet, record, record.Length);
+                CopyBuffer(record, p);
+            }
+            Swap();
+            FirmwareVersionMajorString = m_eVt.FirmwareMajor.ToString();
+            FirmwareVersionMinorString = m_eVt.FirmwareMinor.ToString();
+            FirmwareVersionRevString = m_eVt.FirmwareRev.ToString("D2");
+        }
+
         public PXL_CONTROLLERS ControllerType
         {
             get

@@ -34,6 +34,35 @@ namespace PXLCommV3Tester
         /// </summary>
         bool is_swapped = false;    // flag that says bit swapping has already occurred
 
+        /// <summary>Reads a network status reply as it came from the controller.</summary>
+        public unsafe NetStatusResponse(byte[] packet)
+        {
+            if (packet.Length < BUFF_SIZE)
+                throw new ArgumentException("A network status reply is " + BUFF_SIZE + " bytes");
+            fixed (byte* p = m_eVt.fixedBuffer)
+            {
+                byte[] record = new byte[BUFF_SIZE];
+                Array.Copy(packet, record, BUFF_SIZE);
+                CopyBuffer(record, p);
+            }
+            if (!IsValid())
+                throw new ArgumentException("Not a network status reply");
+            Swap();
+        }
+
+        private unsafe void Swap()
+        {
+            if (is_swapped) return;
+            m_eVt.net_faults = UInt16ByteSwapper.SwapBytes(m_eVt.net_faults);
+            m_eVt.num_naks = UInt16ByteSwapper.SwapBytes(m_eVt.num_naks);
+            fixed (PXLNetStatus* pTempStruct = &m_eVt)
+            {
+                for (int i = 0; i < (BUFF_SIZE - 6) / 4; i++)
+                    pTempStruct->ctlrs_in_net[i] = UInt32ByteSwapper.SwapBytes(pTempStruct->ctlrs_in_net[i]);
+            }
+            is_swapped = true;
+        }
+
         //
         // Private helper methods.
         //

@@ -16,5 +16,15 @@ namespace PXLCommV3Tester
             [FieldOffset(0)]
             public UInt16 nValue;
         }
+
+        public static unsafe UInt16 SwapBytes(UInt16 value)
+        {
+            stVals v = new stVals();
+            v.nValue = value;
+            byte b = v.fixedBuffer[0];
+            v.fixedBuffer[0] = v.fixedBuffer[1];
+            v.fixedBuffer[1] = b;
+            return v.nValue;
+        }
     }
 }

@@ -17,5 +17,18 @@ namespace PXLCommV3Tester
             [FieldOffset(0)]
             public UInt32 nValue;
         }
+
+        public static unsafe UInt32 SwapBytes(UInt32 value)
+        {
+            stVals v = new stVals();
+            v.nValue = value;
+            for (int i = 0; i < 2; i++)
+            {
+                byte b = v.fixedBuffer[i];
+                v.fixedBuffer[i] = v.fixedBuffer[3 - i];
+                v.fixedBuffer[3 - i] = b;
+            }
+            return v.nValue;
+        }
     }
 }
