@@ -1,8 +1,6 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 
 namespace PXLComm.Tests
@@ -15,18 +13,16 @@ namespace PXLComm.Tests
 
         public PxlControllerProcess()
         {
-            var probe = new TcpListener(IPAddress.Loopback, 0);
-            probe.Start();
-            Port = ((IPEndPoint)probe.LocalEndpoint).Port;
-            probe.Stop();
             string exe = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory,
                 "..", "..", "..", "..", "stubs", "PxlController", "bin", "Debug", "PxlController.exe"));
-            m_Process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" 127.0.0.1 " + Port)
+            m_Process = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" 127.0.0.1 0")
             {
                 UseShellExecute = false,
                 RedirectStandardOutput = true,
             });
-            m_Process.StandardOutput.ReadLine(); // "listening on ..."
+            // "... listening on 127.0.0.1:<port>": port 0 lets the system pick a free one.
+            string line = m_Process.StandardOutput.ReadLine();
+            Port = int.Parse(line.Substring(line.LastIndexOf(':') + 1));
         }
 
         public ConnectionInfo ConnectionInfo()
