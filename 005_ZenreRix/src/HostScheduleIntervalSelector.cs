@@ -193,7 +193,7 @@ namespace ZenreRix
             this.axAlbedexScheduleIntervals1.Enabled = true;
             this.axAlbedexScheduleIntervals1.Location = new Point(9, 57);
             this.axAlbedexScheduleIntervals1.Name = "axAlbedexScheduleIntervals1";
-            this.axAlbedexScheduleIntervals1.OcxState = ((BribeVio.State)(resources.GetObject("axAlbedexScheduleIntervals1.OcxState")));
+            this.axAlbedexScheduleIntervals1.OcxState = ((System.Windows.Forms.AxHost.State)(resources.GetObject("axAlbedexScheduleIntervals1.OcxState")));
             this.axAlbedexScheduleIntervals1.Size = new Size(118, 370);
             this.axAlbedexScheduleIntervals1.TabIndex = 27;
             // 

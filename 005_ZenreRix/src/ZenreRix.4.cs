@@ -261,20 +261,28 @@ namespace ZenreRix
         PXL510SBG,
         [Description("Entraguard Silver 750")]
         EGGV = 101,
+        [Description("Entraguard Silver 750")] ENTRAGUARD_1 = EGGV,
         [Description("Entraguard Silver 750, Modem")]
         EGGDV,
+        [Description("Entraguard Silver 750, Modem")] ENTRAGUARD_2 = EGGDV,
         [Description("Entraguard Platinum 5000")]
         EGPV,
+        [Description("Entraguard Platinum 5000")] ENTRAGUARD_3 = EGPV,
+        [Description("Entraguard Platinum 5000")] ENTRAGUARD_PLATINUM = EGPV,
         [Description("Entraguard Platinum 5000, Modem")]
         EGPDV,
+        [Description("Entraguard Platinum 5000, Modem")] ENTRAGUARD_4 = EGPDV,
         [Description("Entraguard Titanium 250")]
         EGG2V,
+        [Description("Entraguard Titanium 250")] ENTRAGUARD_TITANIUM = EGG2V,
         [Description("Entraguard Titanium 250, Modem")]
         EGG2DV,
         [Description("EntraGuard Steel with Internal Voice Modem (2000 Users)")]
         EGG4V = 108,
+        [Description("EntraGuard Steel with Internal Voice Modem (2000 Users)")] ENTRAGUARD_5 = EGG4V,
         [Description("EntraGuard Steel with Internal Data/Voice Modem (2000 Users)")]
         EGG4DV,
+        [Description("EntraGuard Steel with Internal Data/Voice Modem (2000 Users)")] ENTRAGUARD_6 = EGG4DV,
         [Description("Standalone LC500G")]
         LC500 = 112,
         [Description("LC500G with satellite board as I/O")]
@@ -307,6 +315,34 @@ namespace ZenreRix
         KIWI162DX,
         [Description("PXL 162 Input Output")]
         KIWI162IO,
+        // Elevator and gate controllers (PXLController.IsElev / IsGate).
+        [Description("Elevator")] ELEV = 160,
+        [Description("Elevator 2")] ELEV2,
+        [Description("Elevator Input Output")] ELEVIO,
+        [Description("Elevator 8")] ELEV8,
+        [Description("Gate")] GATE,
+        [Description("Gate, Modem")] GATEDV,
+        [Description("Gate Input Output")] GATEIO,
+        [Description("Gate Input Output, Modem")] GATEIODV,
+        // Models that 003's controller objects name.
+        [Description("PXL 520")] PXL_520 = 170,
+        [Description("PXL 1000")] PXL_1000,
+        [Description("PXL 1500")] PXL_1500,
+        [Description("PXL 2000")] PXL_2000,
+        [Description("PXL 2010")] PXL_2010,
+        [Description("PXL 2500")] PXL_2500,
+        [Description("PXL 3000")] PXL_3000,
+        [Description("PXL 5000")] PXL_5000,
+        [Description("PXL 7000")] PXL_7000,
+        [Description("PXL 500G ACP")] PXL_500G_ACP = 180,
+        [Description("PXL 500I ACP")] PXL_500I_ACP,
+        [Description("PXL 520G ACP")] PXL_520G_ACP,
+        [Description("PXL 2000G ACP")] PXL_2000G_ACP,
+        [Description("PXL 2000I ACP")] PXL_2000I_ACP,
+        [Description("PXL 4000G ACP")] PXL_4000G_ACP,
+        [Description("PXL 4000I ACP")] PXL_4000I_ACP,
+        [Description("PXL 8000G ACP")] PXL_8000G_ACP,
+        [Description("PXL 8000I ACP")] PXL_8000I_ACP,
 
         [Description("Unknown Controller Type")]
         OB_NONE = 255
@@ -634,6 +670,7 @@ namespace ZenreRix
     {
         [Description("Use Individual Door Settings")]
         GLDisable = 0, // Defined by Galribex in AcrDefinitions.h
+        [Description("Use Individual Door Settings")] LockNoOption = GLDisable,
         [Description("Global Lock Only")]
         GLLock = 1, // Defined by Galribex in AcrDefinitions.h
         [Description("Global Lockout")]
@@ -652,6 +689,7 @@ namespace ZenreRix
     {
         [Description("Use Individual Door Settings")]
         GUDisable = 0, // Defined by Galribex in AcrDefinitions.h
+        [Description("Use Individual Door Settings")] UnlockNoOption = GUDisable,
         [Description("Unlock All Doors")]
         GUUnlock = 1, // Defined by Galribex in AcrDefinitions.h
     }
@@ -751,20 +789,28 @@ namespace ZenreRix
         None = 0x00,
         [Description("Type 1")]
         Type1 = 0x01,
+        [Description("Type 1")] HolidayType0 = Type1,
         [Description("Type 2")]
         Type2 = 0x02,
+        [Description("Type 2")] HolidayType1 = Type2,
         [Description("Type 3")]
         Type3 = 0x04,
+        [Description("Type 3")] HolidayType2 = Type3,
         [Description("Type 4")]
         Type4 = 0x08,
+        [Description("Type 4")] HolidayType3 = Type4,
         [Description("Type 5")]
         Type5 = 0x10,
+        [Description("Type 5")] HolidayType4 = Type5,
         [Description("Type 6")]
         Type6 = 0x20,
+        [Description("Type 6")] HolidayType5 = Type6,
         [Description("Type 7")]
         Type7 = 0x40,
+        [Description("Type 7")] HolidayType6 = Type7,
         [Description("Type 8")]
         Type8 = 0x80,
+        [Description("Type 8")] HolidayType7 = Type8,
         [Description("All")]
         ALL = 0xFF,
     }

@@ -6,7 +6,7 @@ namespace BribeVio
     ///This class contains the _DAlbedexScheduleIntervalsEvents source interface implementation
     ///which is used for receiving COM events.
     ///</summary>
-    internal sealed class _DAlbedexScheduleIntervalsEvents_EventProvider : _DAlbedexScheduleIntervalsEvents_Event, System.IDisposable
+    internal sealed partial class _DAlbedexScheduleIntervalsEvents_EventProvider : _DAlbedexScheduleIntervalsEvents_Event, System.IDisposable
     {
         private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
         

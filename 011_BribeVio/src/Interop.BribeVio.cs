@@ -79,7 +79,7 @@ namespace BribeVio
     /// the terminator is dropped or the name changes, the event interface will no longer bind.
     /// </summary>
     [ComImport, TypeLibType(TypeLibTypeFlags.FControl | TypeLibTypeFlags.FLicensed | TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("BribeVio._DAlbedexScheduleIntervalsEvents\0\0"), Guid("3C3FC767-2012-4ECE-9D47-4F15D735E9B2")]
-    public class AlbedexScheduleIntervalsClass : _DAlbedexScheduleIntervals, AlbedexScheduleIntervals, _DAlbedexScheduleIntervalsEvents_Event
+    public partial class AlbedexScheduleIntervalsClass : _DAlbedexScheduleIntervals, AlbedexScheduleIntervals, _DAlbedexScheduleIntervalsEvents_Event
     {
         /// <summary>
         /// Each method is called by the DispId on its line. These must match the DispIds on

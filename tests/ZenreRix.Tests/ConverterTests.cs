@@ -1,0 +1,139 @@
+using System;
+using System.ComponentModel;
+using System.Linq;
+using Xunit;
+
+namespace ZenreRix.Tests
+{
+    [TypeConverter(typeof(PropertiesDeluxeTypeConverter))]
+    public class Door
+    {
+        [Category("Main"), PropertyOrder(2)] public string Name { get; set; }
+        [Category("Main"), PropertyOrder(1), DisplayName("Door Number")] public int Number { get; set; }
+        [Category("Main"), PropertyOrder(3), PropertyAttributesProvider("Provide")] public int Secret { get; set; }
+        [Category("Main"), PropertyOrder(4), PropertyAttributesProvider("Provide")] public int Strike { get; set; }
+        [Browsable(false)] public bool HideSecret { get; set; }
+
+        public void Provide(PropertyAttributes attbr)
+        {
+            if (attbr.Name == "Secret") attbr.IsBrowsable = !HideSecret;
+            if (attbr.Name == "Strike") attbr.IsReadOnly = true;
+        }
+    }
+
+    public class PropertiesDeluxeTypeConverterTests
+    {
+        private static PropertyDescriptorCollection Shown(object o)
+        {
+            return new PropertiesDeluxeTypeConverter().GetProperties(null, o, new Attribute[] { BrowsableAttribute.Yes });
+        }
+
+        [Fact]
+        public void PropertiesAreOrderedRenamedLockedAndHiddenByTheProvider()
+        {
+            var door = new Door();
+            var shown = Shown(door);
+            Assert.Equal(new[] { "Number", "Name", "Secret", "Strike" }, shown.Cast<PropertyDescriptor>().Select(p => p.Name));
+            Assert.Equal("Door Number", shown["Number"].DisplayName);
+            Assert.True(shown["Strike"].IsReadOnly);
+            Assert.False(shown["Name"].IsReadOnly);
+
+            door.HideSecret = true;
+            Assert.Null(Shown(door)["Secret"]);
+            Assert.Null(Shown(new ObjectWrapper(door))["Secret"]);
+        }
+    }
+
+    public class ConverterTests
+    {
+        [Fact]
+        public void YesNoAndAndOrConvertBothWays()
+        {
+            var yesNo = new ALBEDEXBoolAttribute();
+            Assert.Equal("Yes", yesNo.ConvertTo(null, null, true, typeof(string)));
+            Assert.Equal("No", yesNo.ConvertTo(null, null, false, typeof(string)));
+            Assert.Equal(true, yesNo.ConvertFrom(null, null, "Yes"));
+            Assert.Equal(false, yesNo.ConvertFrom(null, null, "No"));
+            Assert.Equal("Or", new ALBEDEXAndOrAttribute().ConvertTo(null, null, false, typeof(string)));
+        }
+
+        [Fact]
+        public void EnumDescriptionsConvertBothWays()
+        {
+            var converter = new EnumDescriptionAttribute(typeof(PXL_CONTROLLERS));
+            Assert.Equal("PXL 500 2 Door", converter.ConvertTo(null, null, PXL_CONTROLLERS.PXL5002D, typeof(string)));
+            Assert.Equal(PXL_CONTROLLERS.PXL5002D, converter.ConvertFrom(null, null, "PXL 500 2 Door"));
+            Assert.Equal(PXL_CONTROLLERS.OB9, converter.ConvertFrom(null, null, "OB9"));
+
+            var flags = new FlagsEnumDescriptionAttribute(typeof(HolidaysMask));
+            Assert.Equal("Holiday Type 2", flags.ConvertTo(null, null, HolidaysMask.Type2, typeof(string)));
+            Assert.Equal("Multiple...", flags.ConvertTo(null, null, HolidaysMask.Type1 | HolidaysMask.Type2, typeof(string)));
+            Assert.Equal(HolidaysMask.Type3, flags.ConvertFrom(null, null, "Holiday Type 3"));
+        }
+
+        [Fact]
+        public void FloorConvertersShowAndReadFloors()
+        {
+            var floors = new clFloors();
+            Assert.Equal("Floor Names ( 0 )", new FloorNamesCollectionConverter().ConvertTo(null, null, floors, typeof(string)));
+            var name = (clFloorsName)new FloorNameConverter().ConvertFrom(null, null, "Roof");
+            Assert.Equal("Roof", new FloorNameConverter().ConvertTo(null, null, name, typeof(string)));
+            Assert.Throws<Exception>(() => new FloorNameConverter().ConvertTo(null, null, 5, typeof(string)));
+            Assert.Equal("Floors...", new FloorsArrayConverter().ConvertTo(null, null, new[] { "1", "2" }, typeof(string)));
+            Assert.Equal("Floors...", new FloorsStringConverter().ConvertTo(null, null, "1,2", typeof(string)));
+        }
+    }
+
+    public class HardwareTests
+    {
+        [Fact]
+        public void WiegandEncodesAndDecodesWithParity()
+        {
+            var encoder = new WiegandGenericFormatter(1234, 56, GalribexCardFormats.Wiegand26BitH10301);
+            ulong raw = encoder.RawValue;
+            Assert.Equal(WiegandErrorStatuses.NoError, encoder.ErrorStatus);
+
+            var decoder = new WiegandGenericFormatter(raw, GalribexCardFormats.Wiegand26BitH10301);
+            Assert.Equal(1234UL, decoder.CardNumber);
+            Assert.Equal(56UL, decoder.FacilityCode);
+            Assert.Equal((ulong)encoder.EvenParityResult << 25, raw & (1UL << 25));
+
+            var tooLong = new WiegandGenericFormatter(1234, 56, GalribexCardFormats.Wiegand26BitH10301) { OddParityBitsStart = 30 };
+            ulong ignored = tooLong.RawValue;
+            Assert.Equal(WiegandErrorStatuses.OddParityTooLong, tooLong.ErrorStatus);
+        }
+
+        [Fact]
+        public void ControllerCountsFollowTheModel()
+        {
+            var oneDoor = new PXLController(PXL_CONTROLLERS.OB250);
+            var twoDoor = new PXLController(PXL_CONTROLLERS.OB2D);
+            Assert.Equal(1, oneDoor.Readers);
+            Assert.Equal(2, twoDoor.Readers);
+            Assert.True(twoDoor.IsTwoDoorCtlr);
+            Assert.False(oneDoor.IsTwoDoorCtlr);
+            Assert.NotEqual(oneDoor.Inputs, twoDoor.Inputs);
+        }
+
+        [Fact]
+        public void DaylightChangesOfAZoneForThisYear()
+        {
+            int year = DateTime.Today.Year;
+            // Mono keeps each standard and summer period of a year as a rule of its own, so the
+            // rule in force today may run from October to March, with its own year's days.
+            var changes = TimezoneRules.GetDaylightChanges("Europe/London", year);
+            Assert.Equal(new[] { 3, 10 }, new[] { changes.Start.Month, changes.End.Month }.OrderBy(m => m));
+            Assert.Equal(year, changes.Start.Year);
+            Assert.InRange(changes.Start.Day, 25, 31);
+        }
+
+        [Fact]
+        public void EnumHelpersListNamesDescriptionsAndParse()
+        {
+            var details = EnumHelpers.GetDetailsFromEnum(typeof(PXLGlobalUnlockOptions));
+            Assert.Contains(details, d => d.EnumName == "GUUnlock" && d.EnumDescription == "Unlock All Doors" && (int)d.EnumKey == 1);
+            Assert.Equal("Unlock All Doors", EnumHelpers.GetEnumDescription(PXLGlobalUnlockOptions.GUUnlock));
+            Assert.Equal(PXLGlobalUnlockOptions.GUUnlock, EnumHelpers.GetEnumFromString(typeof(PXLGlobalUnlockOptions), "GUUnlock"));
+        }
+    }
+}
