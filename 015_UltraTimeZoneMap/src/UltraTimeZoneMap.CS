@@ -337,6 +337,9 @@ namespace UltraTimeZoneMap
 				}
 			}
 
+			// The steps above can stop short of the selected zone; end the move on it.
+			this.pixelOffset = curPixelOffset;
+			this.Invalidate();
 			return;
 		}
 

@@ -11,7 +11,7 @@ namespace Infragistics.Win
 {
     public enum TextTrimming { None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
 
-    public enum UIElementBorderStyle { Default, None, Solid, Inset, Raised, Etched, Rounded1, Rounded4 }
+    public enum UIElementBorderStyle { Default, None, Solid, Inset, InsetSoft, Raised, Etched, Rounded1, Rounded4 }
 
     public enum DefaultableBoolean { Default, True, False }
 
@@ -279,6 +279,188 @@ namespace Infragistics.Win.AppStyling.Runtime
         public void SetStyleSettings(Control control, InboxControlStyleSettings settings)
         {
             m_Settings[control] = settings;
+        }
+    }
+}
+
+namespace Infragistics.Win
+{
+    /// <summary>A control drawn through UI elements.</summary>
+    public interface IUltraControl
+    {
+    }
+
+    [Flags]
+    public enum AppearancePropFlags { None = 0, BackColor = 1, ForeColor = 2, BorderColor = 4 }
+
+    /// <summary>The resolved look of an element.</summary>
+    public struct AppearanceData
+    {
+        public Color BackColor;
+        public Color ForeColor;
+        public Color BorderColor;
+    }
+
+    public struct UIElementDrawParams
+    {
+        public Graphics Graphics;
+    }
+
+    /// <summary>A time zone as the time-zone controls show it.</summary>
+    public class TimeZoneInfo
+    {
+        public TimeZoneInfo(System.TimeZoneInfo zone)
+        {
+            StandardName = zone.StandardName;
+            UtcOffset = zone.BaseUtcOffset;
+            DisplayName = zone.DisplayName;
+        }
+
+        public string StandardName { get; private set; }
+        public string DisplayName { get; private set; }
+        public TimeSpan UtcOffset { get; private set; }
+
+        public override string ToString() { return DisplayName; }
+    }
+
+    public class UIElementsCollection : List<UIElement>
+    {
+    }
+
+    /// <summary>
+    /// A rectangle of a control that draws itself (back colour, image, borders, foreground)
+    /// and positions and draws its child elements.
+    /// </summary>
+    public abstract class UIElement
+    {
+        protected UIElementsCollection childElementsCollection;
+        private readonly UIElement m_Parent;
+        private bool m_ChildrenDirty = true;
+
+        protected UIElement(UIElement parent)
+        {
+            m_Parent = parent;
+        }
+
+        public virtual Control Control { get { return m_Parent == null ? null : m_Parent.Control; } }
+
+        public Rectangle Rect { get; set; }
+
+        public virtual UIElementBorderStyle BorderStyle { get { return UIElementBorderStyle.None; } }
+
+        public Rectangle RectInsideBorders
+        {
+            get
+            {
+                int width = BorderStyle == UIElementBorderStyle.None || BorderStyle == UIElementBorderStyle.Default ? 0
+                    : BorderStyle == UIElementBorderStyle.Solid ? 1 : 2;
+                Rectangle inside = Rect;
+                inside.Inflate(-width, -width);
+                return inside;
+            }
+        }
+
+        public UIElementsCollection ChildElements
+        {
+            get { return childElementsCollection ?? (childElementsCollection = new UIElementsCollection()); }
+        }
+
+        public void DirtyChildElements(bool invalidate)
+        {
+            m_ChildrenDirty = true;
+            if (invalidate && Control != null) Control.Invalidate();
+        }
+
+        /// <summary>Takes the first element of the type out of the old children, for reuse.</summary>
+        public static UIElement ExtractExistingElement(UIElementsCollection elements, Type type, bool remove)
+        {
+            if (elements == null) return null;
+            UIElement found = elements.Find(e => e.GetType() == type);
+            if (found != null && remove) elements.Remove(found);
+            return found;
+        }
+
+        protected virtual void PositionChildElements() { }
+
+        protected virtual void InitAppearance(ref AppearanceData appearance, ref AppearancePropFlags requestedProps)
+        {
+            if ((requestedProps & AppearancePropFlags.BorderColor) != 0) appearance.BorderColor = SystemColors.WindowFrame;
+            if ((requestedProps & AppearancePropFlags.BackColor) != 0) appearance.BackColor = Control != null ? Control.BackColor : SystemColors.Control;
+            requestedProps = AppearancePropFlags.None;
+        }
+
+        protected virtual void DrawBackColor(ref UIElementDrawParams drawParams)
+        {
+            AppearanceData appearance = Appearance(AppearancePropFlags.BackColor);
+            using (var brush = new SolidBrush(appearance.BackColor)) drawParams.Graphics.FillRectangle(brush, Rect);
+        }
+
+        protected virtual void DrawImageBackground(ref UIElementDrawParams drawParams) { }
+
+        protected virtual void DrawForeground(ref UIElementDrawParams drawParams) { }
+
+        protected virtual void DrawBorders(ref UIElementDrawParams drawParams)
+        {
+            if (RectInsideBorders == Rect) return;
+            AppearanceData appearance = Appearance(AppearancePropFlags.BorderColor);
+            using (var pen = new Pen(appearance.BorderColor))
+                drawParams.Graphics.DrawRectangle(pen, Rect.X, Rect.Y, Rect.Width - 1, Rect.Height - 1);
+        }
+
+        private AppearanceData Appearance(AppearancePropFlags flags)
+        {
+            var appearance = new AppearanceData();
+            InitAppearance(ref appearance, ref flags);
+            return appearance;
+        }
+
+        public void Draw(Graphics graphics)
+        {
+            if (m_ChildrenDirty)
+            {
+                PositionChildElements();
+                m_ChildrenDirty = false;
+            }
+            var drawParams = new UIElementDrawParams { Graphics = graphics };
+            DrawBackColor(ref drawParams);
+            DrawImageBackground(ref drawParams);
+            DrawBorders(ref drawParams);
+            DrawForeground(ref drawParams);
+            if (childElementsCollection != null)
+                foreach (UIElement child in childElementsCollection) child.Draw(graphics);
+        }
+    }
+
+    /// <summary>The element that covers a whole control.</summary>
+    public abstract class ControlUIElementBase : UIElement
+    {
+        private readonly Control m_Control;
+
+        protected ControlUIElementBase(Control control, IUltraControl ultraControl) : base(null)
+        {
+            m_Control = control;
+        }
+
+        public override Control Control { get { return m_Control; } }
+    }
+
+    /// <summary>A control that paints through its main UI element.</summary>
+    public abstract class UltraControlBase : Control, IUltraControl
+    {
+        protected abstract ControlUIElementBase ControlUIElement { get; }
+
+        protected override void OnResize(EventArgs e)
+        {
+            base.OnResize(e);
+            ControlUIElement.Rect = ClientRectangle;
+            ControlUIElement.DirtyChildElements(true);
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            ControlUIElement.Rect = ClientRectangle;
+            ControlUIElement.Draw(e.Graphics);
+            base.OnPaint(e);
         }
     }
 }
