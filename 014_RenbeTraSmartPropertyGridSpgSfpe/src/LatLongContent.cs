@@ -12,5 +12,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
         Latitude = 1,
         Longitude = 2,
         LatitudeAndLongitude = 3,
+        LatitudeOnly = Latitude,
+        LongitudeOnly = Longitude,
     }
 }

@@ -63,7 +63,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		DropDownContainer _DropDownContainer = null;
 
-		PropertyValue.ValueValidationResult _LastValidationResult = PropertyValue.ValueValidationResult.NotValidatedYet;
+		PropertyValue.ValueValidationResult _LastValidationResult = PropertyValue.ValueValidationResult.InvalidAndRestored;
 
 		PropertyEnumerator _OwnerPropertyEnumerator = null;
 		public PropertyEnumerator OwnerPropertyEnumerator
@@ -81,7 +81,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				// A stale error state is dropped only when the control is hidden; while visible,
 				// the last validation result survives so a later valid commit can clear the error.
 				if (!Visible)
-					_LastValidationResult = PropertyValue.ValueValidationResult.NotValidatedYet;
+					_LastValidationResult = PropertyValue.ValueValidationResult.InvalidAndRestored;
 
 				Value = _OwnerPropertyEnumerator.Property.Value.GetValue ();
 				// The clear button appears only for types other than plain DateTime, which cannot
@@ -151,7 +151,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		public PropertyValue.ValueValidationResult CommitChanges (bool final)
 		{
-			PropertyValue.ValueValidationResult result = PropertyValue.ValueValidationResult.NotValidatedYet;
+			PropertyValue.ValueValidationResult result = PropertyValue.ValueValidationResult.InvalidAndRestored;
 			PropertyValue pv = _OwnerPropertyEnumerator.Property.Value;
 			PropertyEnumerator ownerPropertyEnumerator = _OwnerPropertyEnumerator;
 			// The field's pending edit is closed first so Value reflects what was typed.
@@ -165,7 +165,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				_OwnerPropertyEnumerator.Property.ParentGrid.BeginUpdate ();
 				_OwnerPropertyEnumerator.Property.ParentGrid.NotifyBeginCommitChanges (new CommitChangesEventArgs (_OwnerPropertyEnumerator, Value, false));
 				// A commit raised from a handler of NotifyBeginCommitChanges returns
-				// NotValidatedYet at once; the finally block still ends the update and raises
+				// InvalidAndRestored at once; the finally block still ends the update and raises
 				// NotifyEndCommitChanges.
 				if (_OwnerPropertyEnumerator.Property.ParentGrid.IsInsideCommitChangesRecursion)
 					return result;              // NB: _OwnerPropertyEnumerator._Property is set to BeforChange in NotifyBeginCommitChanges
@@ -185,13 +185,13 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					if (PropertyValue.IsErrorCode (result))
 					{
 						_ErrorContext = tmpErrorContext;
-						if (result == PropertyValue.ValueValidationResult.ValueValidatedByClient)
-							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, PropertyValue.ValueValidationResult.ValueValidatedByClient));
+						if (result == PropertyValue.ValueValidationResult.CategoryOrEventName)
+							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, PropertyValue.ValueValidationResult.CategoryOrEventName));
 						else
 							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, result, pv.LastExceptionByClient));
 					}
-					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.RevertToLastValidatedValue ||
-						result == PropertyValue.ValueValidationResult.ValueValidatedByGrid)
+					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore ||
+						result == PropertyValue.ValueValidationResult.Valid)
 					{
 						// Reload from the property so the control shows the value actually stored,
 						// either accepted or reverted.
@@ -200,16 +200,16 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 							_Value = Value;
 					}
 
-					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.RevertToLastValidatedValue &&
-						result != PropertyValue.ValueValidationResult.ValueValidatedByGrid)
+					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore &&
+						result != PropertyValue.ValueValidationResult.Valid)
 					{
-						// In revert mode a rejected value is reported as NotValidatedYet, since
+						// In revert mode a rejected value is reported as InvalidAndRestored, since
 						// the editor already shows the last valid value again.
-						result = PropertyValue.ValueValidationResult.NotValidatedYet;
+						result = PropertyValue.ValueValidationResult.InvalidAndRestored;
 						ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, result));
 					}
 
-					if (result == PropertyValue.ValueValidationResult.ValueValidatedByGrid)
+					if (result == PropertyValue.ValueValidationResult.Valid)
 					{
 						// An earlier error is cleared with a success notification only when the
 						// previous result was an error.
@@ -227,7 +227,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					Text = pv.DisplayString;
 					if (PropertyValue.IsErrorCode (_LastValidationResult))
 					{
-						_LastValidationResult = PropertyValue.ValueValidationResult.NotValidatedYet;
+						_LastValidationResult = PropertyValue.ValueValidationResult.InvalidAndRestored;
 						ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, _LastValidationResult));
 					}
 				}
@@ -371,16 +371,16 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 			{
 				PropertyValue.ValueValidationResult result = CommitChanges (true);
 				Focus ();
-				// With KeepFocus, a rejected value consumes the key so the grid does not move to
+				// With Animated, a rejected value consumes the key so the grid does not move to
 				// another property.
-				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.KeepFocus)
+				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.Animated)
 					return true;
 			}
 			else if (key == Keys.Tab)
 			{
 				PropertyValue.ValueValidationResult result = CommitChanges (true);
 				bool b = Focus ();
-				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.KeepFocus)
+				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.Animated)
 					return true;
 			}
 			else if (key == Keys.Escape)
@@ -403,12 +403,12 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 		{
 			// Buttons and checkboxes are drawn by the grid's DrawManager so they match the grid's
 			// own look.
-			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawCheckBox (graphics, this, buttonRect, field.Checked, field.OwnerFieldPack.Enabled, PropertyValue.DrawValueIn.Name);
+			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawCheckBox (graphics, this, buttonRect, field.Checked, field.OwnerFieldPack.Enabled, PropertyValue.DrawValueIn.Column);
 		}
 
 		public override void DrawDropDownButton (Graphics graphics, Rectangle buttonRect, bool drawPressed, bool drawHoverEffect, bool enabled, bool clickable)
 		{
-			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawDropDownButton (graphics, this, true, buttonRect, drawPressed, drawHoverEffect, PropertyValue.DrawValueIn.Name);
+			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawDropDownButton (graphics, this, true, buttonRect, drawPressed, drawHoverEffect, PropertyValue.DrawValueIn.Column);
 		}
 
 		public override void DrawUpDownButton (Graphics graphics, Rectangle buttonRect, UpDownButtonField.ButtonID pushedButton, UpDownButtonField.ButtonID overButton, bool enabled, bool clickable)

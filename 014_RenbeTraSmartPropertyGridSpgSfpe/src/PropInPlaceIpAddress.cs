@@ -35,7 +35,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 		object _Value = null;		// Value when InPlaceCtrl becomes visible
 		PropertyEnumerator _ErrorContext = null;
 
-		PropertyValue.ValueValidationResult _LastValidationResult = PropertyValue.ValueValidationResult.NotValidatedYet;
+		PropertyValue.ValueValidationResult _LastValidationResult = PropertyValue.ValueValidationResult.InvalidAndRestored;
 
 		public void OnF4 ()
 		{
@@ -81,7 +81,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					return;
 
 				if (!Visible)
-					_LastValidationResult = PropertyValue.ValueValidationResult.NotValidatedYet;
+					_LastValidationResult = PropertyValue.ValueValidationResult.InvalidAndRestored;
 
 				object value2 = _OwnerPropertyEnumerator.Property.Value.GetValue ();
 				// String-typed properties are loaded as text; other types go through Value.
@@ -133,7 +133,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		public PropertyValue.ValueValidationResult CommitChanges (bool final)
 		{
-			PropertyValue.ValueValidationResult result = PropertyValue.ValueValidationResult.NotValidatedYet;
+			PropertyValue.ValueValidationResult result = PropertyValue.ValueValidationResult.InvalidAndRestored;
 			PropertyValue pv = _OwnerPropertyEnumerator.Property.Value;
 			PropertyEnumerator ownerPropertyEnumerator = _OwnerPropertyEnumerator;
 			SelectedField.EditionInProgress = false;
@@ -168,13 +168,13 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					if (PropertyValue.IsErrorCode (result))
 					{
 						_ErrorContext = tmpErrorContext;
-						if (result == PropertyValue.ValueValidationResult.ValueValidatedByClient)
-							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, PropertyValue.ValueValidationResult.ValueValidatedByClient));
+						if (result == PropertyValue.ValueValidationResult.CategoryOrEventName)
+							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, PropertyValue.ValueValidationResult.CategoryOrEventName));
 						else
 							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, result, pv.LastExceptionByClient));
 					}
-					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.RevertToLastValidatedValue ||
-						result == PropertyValue.ValueValidationResult.ValueValidatedByGrid)
+					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore ||
+						result == PropertyValue.ValueValidationResult.Valid)
 					{
 						// The snapshot for Escape moves forward only on final commits the grid
 						// keeps.
@@ -182,16 +182,16 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 							_Value = Value;
 					}
 
-					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.RevertToLastValidatedValue &&
-						result != PropertyValue.ValueValidationResult.ValueValidatedByGrid)
+					if (ownerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore &&
+						result != PropertyValue.ValueValidationResult.Valid)
 					{
-						// In revert mode a rejected value is reported as NotValidatedYet, which
+						// In revert mode a rejected value is reported as InvalidAndRestored, which
 						// clears the error display.
-						result = PropertyValue.ValueValidationResult.NotValidatedYet;
+						result = PropertyValue.ValueValidationResult.InvalidAndRestored;
 						ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, result));
 					}
 
-					if (result == PropertyValue.ValueValidationResult.ValueValidatedByGrid)
+					if (result == PropertyValue.ValueValidationResult.Valid)
 					{
 						if (PropertyValue.IsErrorCode (_LastValidationResult))
 							ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, result));
@@ -207,7 +207,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					Text = pv.DisplayString;
 					if (PropertyValue.IsErrorCode (_LastValidationResult))
 					{
-						_LastValidationResult = PropertyValue.ValueValidationResult.NotValidatedYet;
+						_LastValidationResult = PropertyValue.ValueValidationResult.InvalidAndRestored;
 						ownerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation (new ValueValidationEventArgs (ownerPropertyEnumerator, _ErrorContext, Value, _LastValidationResult));
 					}
 				}
@@ -256,14 +256,14 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 			{
 				PropertyValue.ValueValidationResult result = CommitChanges (true);
 				Focus ();
-				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.KeepFocus)
+				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.Animated)
 					return true;
 			}
 			else if (key == Keys.Tab)
 			{
 				PropertyValue.ValueValidationResult result = CommitChanges (true);
 				bool b = Focus ();
-				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.KeepFocus)
+				if (PropertyValue.IsErrorCode (result) && _OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.Animated)
 					return true;
 			}
 			else if (key == Keys.Escape)
@@ -278,12 +278,12 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		public override void DrawCheckBox (CheckboxField field, Graphics graphics, Rectangle buttonRect, bool drawPressed, bool drawHoverEffect, bool selected)
 		{
-			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawCheckBox (graphics, this, buttonRect, field.Checked, field.OwnerFieldPack.Enabled, PropertyValue.DrawValueIn.Name);
+			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawCheckBox (graphics, this, buttonRect, field.Checked, field.OwnerFieldPack.Enabled, PropertyValue.DrawValueIn.Column);
 		}
 
 		public override void DrawDropDownButton (Graphics graphics, Rectangle buttonRect, bool drawPressed, bool drawHoverEffect, bool enabled, bool clickable)
 		{
-			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawDropDownButton (graphics, this, true, buttonRect, drawPressed, drawHoverEffect, PropertyValue.DrawValueIn.Name);
+			OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawDropDownButton (graphics, this, true, buttonRect, drawPressed, drawHoverEffect, PropertyValue.DrawValueIn.Column);
 		}
 
 		public override void DrawUpDownButton (Graphics graphics, Rectangle buttonRect, UpDownButtonField.ButtonID pushedButton, UpDownButtonField.ButtonID overButton, bool enabled, bool clickable)

@@ -30,7 +30,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 		/// Last validation result sent to the grid. An error here means the grid is showing an
 		/// invalid state, so a later successful or unchanged commit must send a reset notification.
 		/// </summary>
-		private PropertyValue.ValueValidationResult htVE = PropertyValue.ValueValidationResult.Unset;
+		private PropertyValue.ValueValidationResult htVE = PropertyValue.ValueValidationResult.InvalidAndRestored;
 
 		#region constructor
 		/// <summary>
@@ -127,7 +127,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				// A hidden control begins a new edit session, so an error state left over from an
 				// earlier property must not carry into it.
 				if (this.Visible == false)
-					this.htVE = PropertyValue.ValueValidationResult.Unset;
+					this.htVE = PropertyValue.ValueValidationResult.InvalidAndRestored;
 
 				// we set the disabled fore color :
 				this.DisabledForeColor = this.Property_OwnerPropertyEnumerator.Property.ParentGrid.DisabledForeColor;
@@ -290,7 +290,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		PropertyValue.ValueValidationResult Property_CommitChanges_Longitude(bool forceGridValueUpdate)
 		{
-			PropertyValue.ValueValidationResult res = PropertyValue.ValueValidationResult.Unset;
+			PropertyValue.ValueValidationResult res = PropertyValue.ValueValidationResult.InvalidAndRestored;
 			PropertyValue pvLongitude = this.Property_OwnerPropertyEnumerator.Property.GetValue(PropertyGridSubPropertyNames.LongitudeSubPropertyName);
 			PropertyEnumerator pe = this.Property_OwnerPropertyEnumerator;
 			// Ending the field edit first makes the Longitude read below return the typed value
@@ -304,7 +304,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 			{
 				this.Property_OwnerPropertyEnumerator.Property.ParentGrid.BeginUpdate();
 				this.Property_OwnerPropertyEnumerator.Property.ParentGrid.NotifyBeginCommitChanges(new CommitChangesEventArgs(this.Property_OwnerPropertyEnumerator, this.CurrentValue_LatitudeAndLongitude, false));
-				// When the grid reports a nested commit, the method returns Unset without writing.
+				// When the grid reports a nested commit, the method returns InvalidAndRestored without writing.
 				// The finally block still balances BeginUpdate and sends the end notification.
 				if (this.Property_OwnerPropertyEnumerator.Property.ParentGrid.IsInsideCommitChangesRecursion)
 					return res;
@@ -324,9 +324,9 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					{
 						this.Property_InvalidValue_SetReason = valueSetReason;
 
-						if (res == PropertyValue.ValueValidationResult.AllReadOnly)
+						if (res == PropertyValue.ValueValidationResult.CategoryOrEventName)
 						{
-							pe.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(pe, this.Property_InvalidValue_SetReason, oValueToTest, PropertyValue.ValueValidationResult.AllReadOnly));
+							pe.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(pe, this.Property_InvalidValue_SetReason, oValueToTest, PropertyValue.ValueValidationResult.CategoryOrEventName));
 						}
 						else
 						{
@@ -334,10 +334,10 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 						}
 					}
 
-					// Under AllowContinueOnError the editor takes whatever the property now holds,
+					// Under AutoRestore the editor takes whatever the property now holds,
 					// even after an error. A final commit also moves the Escape snapshot forward.
-					if ((pe.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AllowContinueOnError
-						|| res == PropertyValue.ValueValidationResult.OK))
+					if ((pe.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore
+						|| res == PropertyValue.ValueValidationResult.Valid))
 					{
 						this.Longitude = pvLongitude.GetValue();
 
@@ -347,16 +347,16 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 							this.PreviousValue_Longitude = this.Longitude;
 						}
 					}
-					if ((pe.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AllowContinueOnError
-						&& res != PropertyValue.ValueValidationResult.OK))
+					if ((pe.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore
+						&& res != PropertyValue.ValueValidationResult.Valid))
 					{
-						// Under AllowContinueOnError the error is reported as Unset, so callers
+						// Under AutoRestore the error is reported as InvalidAndRestored, so callers
 						// such as ProcessDialogKey do not block leaving the field.
-						res = PropertyValue.ValueValidationResult.Unset;
+						res = PropertyValue.ValueValidationResult.InvalidAndRestored;
 						pe.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(pe, this.Property_InvalidValue_SetReason, oValueToTest, res));
 					}
 
-					if (res == PropertyValue.ValueValidationResult.OK)
+					if (res == PropertyValue.ValueValidationResult.Valid)
 					{
 						// A clear notification goes out only when an error had been shown before,
 						// so the grid can drop its error display.
@@ -370,7 +370,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				else if (PropertyValue.IsErrorCode(this.htVE))
 				{
 					// in this case we must reset the grid validation service :
-					this.htVE = PropertyValue.ValueValidationResult.Unset;
+					this.htVE = PropertyValue.ValueValidationResult.InvalidAndRestored;
 					pe.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(pe, this.Property_InvalidValue_SetReason, oValueToTest, this.htVE));
 				}
 			}
@@ -417,7 +417,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 			// pair around the set nests inside it.
 			this.Property_OwnerPropertyEnumerator.Property.ParentGrid.BeginUpdate();
 			this.SelectedField.EditionInProgress = false;			
-			PropertyValue.ValueValidationResult res = PropertyValue.ValueValidationResult.Unset;
+			PropertyValue.ValueValidationResult res = PropertyValue.ValueValidationResult.InvalidAndRestored;
 			PropertyValue pValue = this.Property_OwnerPropertyEnumerator.Property.Value;
 			object oOldValue = pValue.GetValue();
 			// In combined mode this is the latitude. In single-value modes it is the one value
@@ -436,17 +436,17 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				}
 				this.Property_OwnerPropertyEnumerator.Property.ParentGrid.EndUpdate();
 
-				if (res == PropertyValue.ValueValidationResult.AllReadOnly)
+				if (res == PropertyValue.ValueValidationResult.CategoryOrEventName)
 				{
-					this.OwnerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(this.OwnerPropertyEnumerator, this.Property_InvalidValue_SetReason, this.CurrentValue_LatitudeAndLongitude, PropertyValue.ValueValidationResult.AllReadOnly));
+					this.OwnerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(this.OwnerPropertyEnumerator, this.Property_InvalidValue_SetReason, this.CurrentValue_LatitudeAndLongitude, PropertyValue.ValueValidationResult.CategoryOrEventName));
 				}
 				else if (res == PropertyValue.ValueValidationResult.ExceptionRaised)
 				{
 					this.OwnerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(this.OwnerPropertyEnumerator, this.Property_InvalidValue_SetReason, this.CurrentValue_LatitudeAndLongitude, PropertyValue.ValueValidationResult.ExceptionRaised, pValue.LastExceptionByClient));
 				}
 
-				if ((this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AllowContinueOnError
-					|| res == PropertyValue.ValueValidationResult.OK))
+				if ((this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore
+					|| res == PropertyValue.ValueValidationResult.Valid))
 				{
 					// in this case as latitude value is commit, we commit too but, if he true value is not OK, we will for a value with previous commit :
 					if (forceGridValueUpdate)
@@ -455,14 +455,14 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 					}
 				}
 				// in this case, we must pass this value to the grid even if not valid as a validation is set to allow this :
-				if ((this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AllowContinueOnError
-					&& res != PropertyValue.ValueValidationResult.OK))
+				if ((this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.AutoRestore
+					&& res != PropertyValue.ValueValidationResult.Valid))
 				{
-					res = PropertyValue.ValueValidationResult.Unset;
+					res = PropertyValue.ValueValidationResult.InvalidAndRestored;
 					this.Property_OwnerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(this.OwnerPropertyEnumerator, this.Property_InvalidValue_SetReason, this.CurrentValue_LatitudeAndLongitude, res));
 				}
 
-				if (res == PropertyValue.ValueValidationResult.OK)
+				if (res == PropertyValue.ValueValidationResult.Valid)
 				{
 					if (PropertyValue.IsErrorCode(this.htVE)) this.Property_OwnerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(this.OwnerPropertyEnumerator, this.Property_InvalidValue_SetReason, this.CurrentValue_LatitudeAndLongitude, res));
 					this.Property_OwnerPropertyEnumerator.Property.ParentGrid.NotifyPropertyChanged(new PropertyChangedEventArgs(this.Property_OwnerPropertyEnumerator));
@@ -480,7 +480,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				if (PropertyValue.IsErrorCode(this.htVE))
 				{
 					// in this case we must reset the grid validation service :
-					this.htVE = PropertyValue.ValueValidationResult.Unset;
+					this.htVE = PropertyValue.ValueValidationResult.InvalidAndRestored;
 					this.Property_OwnerPropertyEnumerator.Property.ParentGrid.NotifyValueValidation(new ValueValidationEventArgs(this.OwnerPropertyEnumerator, this.Property_InvalidValue_SetReason, this.CurrentValue_LatitudeAndLongitude, this.htVE));
 				}
 			}
@@ -548,9 +548,9 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				PropertyValue.ValueValidationResult res = CommitChanges(true);
 				if (PropertyValue.IsErrorCode(res))
 				{
-					// With CancelAllChanges the key is consumed on an error, so focus stays in the
+					// With Animated the key is consumed on an error, so focus stays in the
 					// editor. Otherwise the base handling moves on.
-					if (this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.CancelAllChanges)
+					if (this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.Animated)
 						return true;
 				}
 			}
@@ -559,7 +559,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 				PropertyValue.ValueValidationResult res = CommitChanges(true);
 				if (PropertyValue.IsErrorCode(res))
 				{
-					if (this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.CancelAllChanges)
+					if (this.Property_OwnerPropertyEnumerator.Property.ParentGrid.ValueNotValidBehaviorMode == PropertyGrid.ValueNotValidBehaviorModes.Animated)
 						return true;
 				}
 			}
@@ -620,11 +620,11 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		public override void DrawCheckBox(CheckboxField field, Graphics graphics, Rectangle buttonRect, bool drawPressed, bool drawHoverEffect, bool selected)
 		{
-			this.Property_OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawCheckBox(graphics, this, buttonRect, field.Checked, field.OwnerFieldPack.Enabled, PropertyValue.DrawValueIn.Grid);
+			this.Property_OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawCheckBox(graphics, this, buttonRect, field.Checked, field.OwnerFieldPack.Enabled, PropertyValue.DrawValueIn.Column);
 		}
 		public override void DrawDropDownButton(Graphics graphics, Rectangle buttonRect, bool drawPressed, bool drawHoverEffect, bool enabled, bool clickable)
 		{
-			this.Property_OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawDropDownButton(graphics, this, true, buttonRect, drawPressed, drawHoverEffect, PropertyValue.DrawValueIn.Grid);
+			this.Property_OwnerPropertyEnumerator.Property.ParentGrid.DrawManager.DrawDropDownButton(graphics, this, true, buttonRect, drawPressed, drawHoverEffect, PropertyValue.DrawValueIn.Column);
 		}
 
 		public override void DrawUpDownButton(Graphics graphics, Rectangle buttonRect, RenbeTra.SmartFieldPackEditor.UpDownButtonField.ButtonID pushedButton, RenbeTra.SmartFieldPackEditor.UpDownButtonField.ButtonID overButton, bool enabled, bool clickable)

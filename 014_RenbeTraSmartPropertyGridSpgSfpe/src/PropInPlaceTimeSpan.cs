@@ -159,7 +159,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
                         // MinDuration = 0
                         MinDuration = TimeSpan.Zero;
                         MaxDuration = TimeSpan.MaxValue;
-                        Format = TimeSpanEditorFormat.Custom;
+                        Format = TimeSpanEditorFormat.CustomFormat;
                         CustomFormat = @"hh\:mm\:ss";
                     }
                 }
