@@ -91,21 +91,6 @@ Public Structure sPanel
     Public HardwareRevision As Integer
 End Structure
 
-''' <summary>
-''' This structure has no &lt;Serializable&gt;. A formatter that requires the attribute throws
-''' SerializationException for it, and for any serialisable type that holds it as a field.
-''' </summary>
-Public Structure sFilter
-    Public FilterID As String
-    Public Description As String
-    Public SourceTypeID As String
-    Public Visible As Boolean
-    Public ColorFG As String
-    Public ColorBG As String
-    Public FilterAliasID As String
-    Public FilterSoundID As String
-End Structure
-
 <Serializable>
 Public Structure sMonitorPoint
     Public MonitorPointID As String
@@ -172,68 +157,6 @@ Public Structure sMonitorPoint
     Public ElementParamsXml As String
     Public IsGlobalLockInput As Boolean
     Public IsGlobalUnlockInput As Boolean
-End Structure
-
-''' <summary>
-''' This structure has no &lt;Serializable&gt;, so a runtime formatter rejects it and any
-''' serialisable type holding it.
-''' </summary>
-Public Structure sControlPoint
-    Public ControlPointID As String
-    Public RouteID As String
-    Public PanelID As String
-    Public ReaderNumber As Integer
-    Public Enabled As Boolean
-    Public Description As String
-    Public ControlPointNumber As Integer
-    Public Output_Point As Integer
-    Public Reverse_Relay As Boolean
-    Public Normally_Closed As Boolean
-    Public Pick_On_Power_Up As Boolean
-    Public Output_Type As Integer
-    Public NormallyOpen As Boolean
-    Public HACSlot As Integer
-    Public Enable_SiteView As Boolean
-    Public RequiresAck As Boolean
-    Public EnableSounds As Boolean
-    Public ReportingPath As Integer
-    Public Priority_Primary As Integer
-    Public Priority_Secondary As Integer
-    Public Priority_Timeout As Integer
-    Public DeviceTypeID As String
-    Public FilterID As String
-    Public Procedure_Active As Integer
-    Public Procedure_Inactive As Integer
-    Public Procedure_Disable As Integer
-    Public Procedure_Enable As Integer
-    Public Procedure_Status_0 As Integer
-    Public Procedure_Status_1 As Integer
-    Public BioStation_Sensor As Integer
-    Public BioStation_Relay As Integer
-    Public GlobalLinkID As String
-    Public CameraPreset As Integer
-    Public Model As Integer
-    Public VideoCameraID As String
-    Public UseCompositeView As Boolean
-    Public VideoCompositeID As String
-    Public USN As Long
-    Public AccessGroup_ID As String
-    Public ControlPointSecurityLevel As Integer
-    Public ControlPointClass As Integer
-    Public ThreatLevelLow As Integer
-    Public ThreatLevelGuarded As Integer
-    Public ThreatLevelElevated As Integer
-    Public ThreatLevelHigh As Integer
-    Public ThreatLevelSevere As Integer
-    Public Longitude As Decimal
-    Public Latitude As Decimal
-    Public AccountID As String
-    Public ElementParamsXml As String
-    Public IsElevatorLight As Boolean
-    Public ElevatorLightStart1 As Integer
-    Public ElevatorLightCount1 As Integer
-    Public ElevatorLightStart2 As Integer
-    Public ElevatorLightCount2 As Integer
 End Structure
 
 <Serializable>
@@ -669,109 +592,6 @@ Public Structure sHoliday
 End Structure
 
 'support for ACM Express
-Public Structure sCardholder
-    ''' <summary>
-    ''' Unlike sReportCardholder, this structure has no &lt;Serializable&gt;, so a runtime formatter
-    ''' rejects it.
-    ''' </summary>
-    Public CardholderID As String
-    Public First_Name As String
-    Public Middle_Name As String
-    Public Last_Name As String
-    ''' <summary>
-    ''' Cardnumber and FacilityCode are Long, a 64-bit type, and IssueCode is Short, which holds
-    ''' -32768 to 32767. sReportCardholder uses the same types, so copying between the two records
-    ''' cannot overflow.
-    ''' </summary>
-    Public Cardnumber As Long
-    Public IssueCode As Short
-    Public FacilityCode As Long
-    ''' <summary>
-    ''' Date is a value type, so an unset date here reads as 1/1/0001 12:00:00 AM rather than
-    ''' Nothing. Any test for "not set" has to compare against that value.
-    ''' </summary>
-    Public ActivationDate As Date
-    Public ExpirationDate As Date
-    Public ExpirationReasonID As String
-    Public VacationDate As Date
-    Public VacationDays As Integer
-    Public NamePrefix As String
-    Public NameSuffix As String
-    Public NickName As String
-    Public EnablePIN As Boolean
-    Public EnableAPB As Boolean
-    Public EnableUseAccessGroupSchedule As Boolean
-    Public EnableUDL As Boolean
-    Public PIN As String
-    Public ModeAccess As Integer
-    Public NotesAccess As String
-    Public ShowBadgeIDCode As Integer
-    Public CardholderTypeID As String
-    Public PhotoFile As String
-    Public StartDate As Date
-    Public EndDate As Date
-    Public CardExpirationReasonID As String
-    Public NumberCopies As Integer
-    Public FingerNumber As Integer
-    Public Features1 As Integer
-    Public Features2 As Integer
-    Public ActivatedDate As Date
-    Public AccessGroup As String  'no longer used
-    Public DateLastChanged As Date
-    Public SSN As String
-    Public HomeAddress As String
-    Public HomeCity As String
-    Public HomeZipCode As String
-    Public HomePhone As String
-    Public HomeMobile As String
-    Public HomeEmail As String
-    Public EmergencyContact1Name As String
-    Public EmergencyContact1HomePhone As String
-    Public EmergencyContact1MobilePhone As String
-    Public EmergencyContact2Name As String
-    Public EmergencyContact2HomePhone As String
-    Public EmergencyContact2MobilePhone As String
-    Public CompanyAddress As String
-    Public CompanyCity As String
-    Public CompanyZip As String
-    Public CompanyWorkPhone As String
-    Public CompanyExtension As String
-    Public CompanyEmail As String
-    Public HireDate As Date
-    Public SiteName As String
-    Public SiteCardSerialNumber As String
-    Public SiteCardAlias As String
-    Public SiteCardExpirationDate As Date
-    Public SiteCardColor As String
-    Public EnableSiteCard As Boolean
-    Public Features3 As Integer
-    Public Features4 As Integer
-    Public Features5 As Integer
-    Public Custom1 As String
-    Public Custom2 As String
-    Public Custom3 As String
-    Public Custom4 As String
-    Public Custom5 As String
-    Public Custom6 As String
-    Public Custom7 As String
-    Public Custom8 As String
-    Public Custom9 As String
-    Public Custom10 As String
-    Public CardStatusID As String
-    Public Custom11 As String
-    Public Custom12 As String
-    Public Custom13 As String
-    Public Custom14 As String
-    Public Custom15 As String
-    Public Custom16 As String
-    Public AccessDisabledByHost As Boolean
-    Public MunicipalityID As Integer
-    Public GUIDSPM As String
-    Public LastTimeStampSPM As Date
-    Public Deactivated As Boolean
-    Public LastCardStateChange As Date
-End Structure
-
 ''' <summary>
 ''' This structure has no &lt;Serializable&gt;.
 ''' </summary>
@@ -779,14 +599,6 @@ Public Structure sStateProvince
     Public StateProvinceID As String
     Public Description As String
     Public Abbreviation As String
-End Structure
-
-''' <summary>
-''' This structure has no &lt;Serializable&gt;.
-''' </summary>
-Public Structure sExpirationReason
-    Public ExpirationReasonID As String
-    Public Description As String
 End Structure
 
 <Serializable>

@@ -42,7 +42,7 @@ Public Class UserSessions
         Dim dao As DAC = New DAC
         Dim sort_order As String
         Dim sort_field As String
-        If pObj.ReportSortOrder = SortByEnum.Ascending Then
+        If pObj.ReportSortOrder = ReportSortOrderEnum.Ascending Then
             sort_order = "ASC"
         Else
             sort_order = "DESC"

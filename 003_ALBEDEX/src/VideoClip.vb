@@ -106,6 +106,9 @@ Public Class VideoClip
 
     End Sub
 
+    ''' <summary>Set when DeleteVideo has deleted the file.</summary>
+    Public DeleteFlag As Boolean
+
     Public Sub DeleteVideo()
         Dim s As New Utility.AppSettings(Utility.AppSettings.Config.Database, "Eclipse Database")
         Dim directoryPath As String = s.GetSetting("VideoPath")

@@ -358,7 +358,7 @@ Public Class cAreaControl
         AreaControlID = Guid.NewGuid.ToString
     End Sub
 
-    Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
         ' Advanced properties take their visibility from mbAdvanced. Other properties keep their
         ' declared Browsable value.
         If attbr.IsAdvanced Then attbr.IsBrowsable = mbAdvanced
@@ -376,7 +376,7 @@ Public Class cAreaControl
 
         End Select
     End Sub
-    Public Sub OccupancyDisabler(ByVal attbr As PropertyAttributes)
+    Public Sub OccupancyDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
         ' Read-only is set before the visibility check, so it applies whether or not the property
         ' is shown.
         attbr.IsReadOnly = Not Me.Enable_Occupancy

@@ -229,7 +229,7 @@ Public Class cCardFormat
         CardFormatID = Guid.NewGuid.ToString
     End Sub
 
-    Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
         ' Non-advanced properties keep their declared visibility. Nothing here changes read-only
         ' state or display text.
         If attbr.IsAdvanced Then attbr.IsBrowsable = mbAdvanced

@@ -676,7 +676,7 @@ Imports RenbeTra.SmartPropertyGrid
     ''' Called by the property grid for each property that carries the DynamicDisabler attribute
     ''' provider.
     ''' </summary>
-    Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
 
         ' Advanced properties, such as the IDs and USN, are shown only while mbAdvanced is True.
         ' It starts as False.

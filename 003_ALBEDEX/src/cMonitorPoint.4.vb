@@ -32,6 +32,8 @@ Partial Public Class cMonitorPoint
         <System.ComponentModel.Description("REX 1")> KEY_REX1 = 1
         <System.ComponentModel.Description("REX 2")> KEY_REX2 = 2
         <System.ComponentModel.Description("Monitor Point")> KEY_MONITORPOINT = 3
+        <System.ComponentModel.Description("Access Input, FACP Control")> KEY_ACCESSINPUTFACPCONTROL = 4
+        <System.ComponentModel.Description("Access Input, Reader Buzzer")> KEY_ACCESSINPUTREADERBUZZER = 5
     End Enum
 
     ' Allowed actions
@@ -128,6 +130,7 @@ Partial Public Class cMonitorPoint
         ''' </summary>
         <System.ComponentModel.Description("No Delays")> NoDelays = 0
         <System.ComponentModel.Description("Non Latching Mode")> NonLatchingMode = 1
+        <System.ComponentModel.Description("Non Latching Mode")> Momentary = NonLatchingMode
         <System.ComponentModel.Description("Latching Mode")> LatchingMode = 2
     End Enum
 

@@ -4,31 +4,6 @@ Imports System.ComponentModel
 Imports Microsoft.VisualBasic
 
 
-<Serializable()> Public Structure sUserAccountType
-    Public UserAccountTypeID As String
-    Public Name As String
-    Public Description As String
-End Structure
-<Serializable()> Public Structure sUserAccount
-    Public UserAccountID As String
-    Public UserName As String
-    Public UserPassword As String
-    Public FirstName As String
-    Public LastName As String
-    Public Phone As String
-    Public Cell As String
-    Public Fax As String
-    Public Email As String
-    ''' <summary>
-    ''' A record built without these values holds DateTime.MinValue, the structure default.
-    ''' </summary>
-    Public LastLogonDateTime As DateTime
-    Public LastLogoffDateTime As DateTime
-    Public SessionStatus As String
-    Public SessionID As String
-    Public UserAccountTypeID As String
-End Structure
-
 #Region "Data Classes"
 #End Region
 

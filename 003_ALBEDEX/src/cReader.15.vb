@@ -212,6 +212,9 @@ Partial Public Class cReader
 		<Description("Sagem Morpho MA-521 TWIC Outdoor")> SagemMorphoMA521TWICOutdoor = 805
 		<Description("Sagem Morpho MorphoAccess100")> SagemMorphoMorphoAccess100 = 806
 		<Description("Sagem Morpho MorphoSmart")> SagemMorphoMorphoSmart = 807
+		' The first and the last of the Sagem models above.
+		<Description("Sagem Morpho MA-120 PIV")> SAGEM_MA100 = SagemMorphoMA120PIV
+		<Description("Sagem Morpho MorphoSmart")> SAGEM_MA500 = SagemMorphoMorphoSmart
 		''' <summary>
 		''' Aperio and Sargent lock models continue in the 800 block after the Sagem readers, from
 		''' 837 to 860.

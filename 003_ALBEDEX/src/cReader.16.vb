@@ -103,6 +103,14 @@ Partial Public Class cReader
         <Description("Aperio P100")> APERIO_P100 = 445
         <Description("Aperio G100")> APERIO_G100 = 446
         <Description("Aperio AU100")> APERIO_AU100 = 447
+        <Description("Aperio European C100")> APERIO_GENERIC = APERIO_C100
+        <Description("Aperio AU100")> APERIO_CH140 = APERIO_AU100
+        <Description("Sargent RC300 VSS")> SARGENT_RC300_VSS = 960
+        <Description("Sargent RC320 VSS")> SARGENT_RC320_VSS = 961
+        <Description("Schlage NXT PIM700")> SchlageNXT_PIM700 = 962
+        <Description("Schlage NXT PIM710")> SchlageNXT_PIM710 = 963
+        <Description("Schlage NXT PIM720")> SchlageNXT_PIM720 = 964
+        <Description("Schlage NXT PIM722")> SchlageNXT_PIM722 = 965
         <Description("dormakaba WAC")> DORMAKABA_WAC = 463
         <Description("dormakaba WDC")> DORMAKABA_WDC = 464
         <Description("dormakaba WDCK")> DORMAKABA_WDCK = 465
@@ -140,6 +148,8 @@ Partial Public Class cReader
         <Description("PIN Only")> PINOnly = 6
         <Description("Card And PIN")> CardAndPIN = 7
         <Description("Card Or PIN")> CardOrPIN = 8
+        <Description("Card And PIN")> CardandPinKeypad = CardAndPIN
+        <Description("Card Or PIN")> CardorKeypad = CardOrPIN
     End Enum
 
     ''' <summary>
@@ -162,6 +172,7 @@ Partial Public Class cReader
 
     Public Enum enumReaderFunctionNXT
         <Description("Single")> IsSingle = 0
+        <Description("Single")> Standard = IsSingle
         <Description("Primary")> IsMaster = 1
         <Description("Secondary")> IsSlave = 2
     End Enum
@@ -171,6 +182,7 @@ Partial Public Class cReader
     ''' 6. A value from a narrower list is therefore valid in a wider one, but not the reverse.
     ''' </summary>
     Public Enum enumReaderFunction
+        <Description("Unknown")> Unknown = -1
         <Description("Single")> IsSingle = 0
         <Description("Primary")> IsMaster = 1
         <Description("Secondary")> IsSlave = 2
@@ -184,6 +196,16 @@ Partial Public Class cReader
         <Description("Elevator, No Floor Select")> IsElevatorNoFloorSelect = 4
         <Description("Elevator, With Floor Select")> IsElevatorWithFloorSelect = 5
         <Description("OTIS Elevator Destination Dispatch")> IsDestinationDispatchElevatorOTIS = 6
+        <Description("Single")> Standard = IsSingle
+        <Description("Not Set")> NotSet = -1
+        <Description("RS-485 Elevator Destination Dispatch")> IsDestinationDispatchElevatorRS485 = 7
+        <Description("SCA Elevator Destination Dispatch")> IsDestinationDispatchElevatorSCA = 8
+        <Description("Elevator Output (Controller)")> IsControllerElevatorOutput = 9
+        <Description("Elevator Input, Read Only")> IsReadOnlyElevatorInput = 10
+        <Description("Serial Reader")> READER_SERIAL = 11
+        <Description("Wiegand Reader")> READER_WEIGAND = 12
+        <Description("Release: Card Plus Latching Relay, Button Powers")> ReleaseCardPlusLatchingRelay_ButtonPowers = 13
+        <Description("Release: Latching Relay, Button Powers")> ReleaseLatchingRelay_ButtonPowers = 14
     End Enum
 
     Public Enum enumOSDPAddress
@@ -337,6 +359,9 @@ Partial Public Class cReader
         <Description("PIN Only")> RDRPIN = 6
         <Description("Card and PIN")> RDRCardAndPIN = 7
         <Description("Card or PIN")> RDRCardOrPIN = 8
+        <Description("CHUID")> CHUID = 9
+        <Description("CHUID+Biometric")> CHUIDAndBiometric = 10
+        <Description("CHUID+Biometric+PIN")> CHUIDAndBiometricAndPIN = 11
     End Enum
     Public Enum enumThreatLevelActionPXL
         <Description("None")> None = 0
@@ -359,6 +384,8 @@ Partial Public Class cReader
         <Description("Active Card Authentication")> ACA = 6
         <Description("CHUID+Biometric")> CHUIDBio = 7
         <Description("CHUID+ACA+Biometric")> CHUIDACABio = 8
+        <Description("CHUID+Biometric")> CHUIDAndBiometric = CHUIDBio
+        <Description("CHUID+Biometric+PIN")> CHUIDAndBiometricAndPIN = 9
     End Enum
 
     <Flags> _
@@ -435,6 +462,8 @@ Partial Public Class cReader
         ''' </summary>
         <Description("Alarm Out Door Forced To Relay 1, Held To Relay 2")> Alarm_ForcedOrHeldDifferentRelays = 4
         <Description("Alarm Out Only For Door Held to Relay 2")> Alarm_HeldOnlyRelay2 = 5
+        <Description("Disabled")> Ignored = Alarm_Disabled
+        <Description("Alarm Out For Door Forced Or Door Held")> DoorContactandShunt = Alarm_ForcedOrHeldRelay1
     End Enum
 
 End Class

@@ -366,7 +366,7 @@ Public Class cReaderLED
     ''' culture from the executing assembly.
     ''' </summary>
     Private Shared resources As New ResourceManager("ALBEDEX.Res_Strings", System.Reflection.Assembly.GetExecutingAssembly())
-    Public Sub DynamicDisabler(ByVal attbr As RenbeTra.SmartPropertyGrid.PropertyAttributes)
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
         ' This runs for every property before the read-only rules below, so a hidden advanced
         ' property still passes through them.
         If attbr.IsAdvanced Then attbr.IsBrowsable = mbAdvanced

@@ -711,7 +711,7 @@ Partial Public Class cSPM
                             Case Else
                                 ' Amnesty has no meaning while anti-passback is off, so it stays
                                 ' visible but cannot be edited.
-                                If PXLAPBType = PXLAPBTypes.Off Then attbr.IsReadOnly = True
+                                If PXLAPBType = enumPXLAPBType.APB_Off Then attbr.IsReadOnly = True
                         End Select
 
                     Case "PXLAPB_Timespan"

@@ -196,6 +196,10 @@ Partial Public Class cSPM
         ''' LP-4502
         ''' </summary>
         <Description("LP4502")> MSC_LP_4502 = 43
+        <Description("LP4000")> MSC_LP_4000 = 44
+        <Description("LP6000")> MSC_LP_6000 = 45
+        <Description("LP10000")> MSC_LP_10000 = 46
+        <Description("GALRIBEX PXL 4D")> GALRIBEX_PXL_FAMILY_4D = 15
 
         ''' <summary>
         ''' ASSAABLOY AGH420

@@ -993,7 +993,7 @@ Public Class cScanTable
     ''' PropertyAttributesProviderAttribute("DynamicDisabler"), so renaming it means changing each
     ''' of those strings too.
     ''' </summary>
-    Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
         If (attbr.IsAdvanced) Then
             ' For every property marked advanced, mbAdvanced overrides browsability. This includes
             ' the Priority, StatusCode and ResCode fields that carry Browsable(False), so they

@@ -810,7 +810,7 @@ Public Class cSchedule
    ''' The PropertyAttributesProvider attributes name this method by string, so renaming it breaks
    ''' that link.
    ''' </summary>
-   Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
+   Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
       ' Advanced properties are shown only when mbAdvanced is True. Properties that are not
       ' advanced keep their own browsable state.
       If attbr.IsAdvanced Then
