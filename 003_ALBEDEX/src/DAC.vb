@@ -150,6 +150,10 @@ Public Class DAC
             Return [Enum].ToObject(target, value)
         End If
         If target Is GetType(Guid) Then Return New Guid(value.ToString())
+        If target Is GetType(Boolean) AndAlso TypeOf value Is String Then
+            Dim number As Double
+            If Double.TryParse(CStr(value), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, number) Then Return number <> 0
+        End If
         Return Convert.ChangeType(value, target, Globalization.CultureInfo.InvariantCulture)
     End Function
 

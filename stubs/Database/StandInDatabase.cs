@@ -1,0 +1,414 @@
+// Stand-in for the SQL Server database behind ALBEDEX's DAC (a server of its own, not to be had
+// here): an ADO.NET provider whose tables live in a data file, a DataSet saved as XML with its
+// schema. It runs the stored procedures the data jobs call:
+//  - by the naming rule usp_<Table>_<Action>: GetByKey (the row), GetByKey_WithChildren and any
+//    list action such as SelectAll or BySession (the rows, then one result set per child
+//    collection that the Child table names, each row led by CollectionName and ParentKey),
+//    Insert, Update, Save and Delete with the values in the table's column order;
+//  - by the Procedure table: a select over one table with a filter (DataTable expression with
+//    {n} for the n-th argument), the columns to return and a sort; joins come from the Relation
+//    and Computed tables (DataColumn expressions such as Parent(rel).FirstName);
+//  - usp_Authenticate, which opens a session for a user name and password that match.
+// The connection string is "Data Source=<path of the data file>", a relative path being taken
+// from the program's folder.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.Common;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Text;
+
+namespace StandInDatabase
+{
+    public sealed class StandInFactory : DbProviderFactory
+    {
+        public static readonly StandInFactory Instance = new StandInFactory();
+
+        public override DbConnection CreateConnection() { return new StandInConnection(); }
+        public override DbCommand CreateCommand() { return new StandInCommand(); }
+        public override DbParameter CreateParameter() { return new StandInParameter(); }
+    }
+
+    public sealed class StandInConnection : DbConnection
+    {
+        private static readonly Dictionary<string, DataSet> Files = new Dictionary<string, DataSet>();
+        private ConnectionState m_State = ConnectionState.Closed;
+
+        public override string ConnectionString { get; set; }
+
+        internal string FilePath
+        {
+            get
+            {
+                var builder = new DbConnectionStringBuilder { ConnectionString = ConnectionString };
+                return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, (string)builder["Data Source"]));
+            }
+        }
+
+        public override string Database { get { return Path.GetFileNameWithoutExtension(FilePath); } }
+        public override string DataSource { get { return FilePath; } }
+        public override string ServerVersion { get { return "1.0"; } }
+        public override ConnectionState State { get { return m_State; } }
+
+        /// <summary>The tables of the data file, read once per process.</summary>
+        internal DataSet Data
+        {
+            get
+            {
+                lock (Files)
+                {
+                    DataSet data;
+                    if (!Files.TryGetValue(FilePath, out data))
+                    {
+                        data = new DataSet();
+                        data.ReadXml(FilePath, XmlReadMode.ReadSchema);
+                        Engine.AddJoins(data);
+                        Files[FilePath] = data;
+                    }
+                    return data;
+                }
+            }
+        }
+
+        internal void Save()
+        {
+            lock (Files) Engine.WithoutJoins(Data, d => d.WriteXml(FilePath, XmlWriteMode.WriteSchema));
+        }
+
+        /// <summary>Forgets the tables read, so the next connection reads the file again.</summary>
+        public static void ClearCache()
+        {
+            lock (Files) Files.Clear();
+        }
+
+        public override void Open()
+        {
+            if (!File.Exists(FilePath)) throw new FileNotFoundException("No data file", FilePath);
+            m_State = ConnectionState.Open;
+        }
+
+        public override void Close() { m_State = ConnectionState.Closed; }
+        public override void ChangeDatabase(string databaseName) { throw new NotSupportedException(); }
+        protected override DbTransaction BeginDbTransaction(IsolationLevel isolationLevel) { throw new NotSupportedException(); }
+        protected override DbCommand CreateDbCommand() { return new StandInCommand { Connection = this }; }
+    }
+
+    public sealed class StandInParameter : DbParameter
+    {
+        public override DbType DbType { get; set; }
+        public override ParameterDirection Direction { get; set; }
+        public override bool IsNullable { get; set; }
+        public override string ParameterName { get; set; }
+        public override string SourceColumn { get; set; }
+        public override bool SourceColumnNullMapping { get; set; }
+        public override object Value { get; set; }
+        public override int Size { get; set; }
+        public override void ResetDbType() { DbType = DbType.String; }
+    }
+
+    public sealed class StandInParameterCollection : DbParameterCollection
+    {
+        private readonly List<DbParameter> m_List = new List<DbParameter>();
+
+        public override int Count { get { return m_List.Count; } }
+        public override object SyncRoot { get { return m_List; } }
+        public override int Add(object value) { m_List.Add((DbParameter)value); return m_List.Count - 1; }
+        public override void AddRange(Array values) { foreach (object v in values) Add(v); }
+        public override void Clear() { m_List.Clear(); }
+        public override bool Contains(object value) { return m_List.Contains((DbParameter)value); }
+        public override bool Contains(string value) { return IndexOf(value) >= 0; }
+        public override void CopyTo(Array array, int index) { ((ICollection)m_List).CopyTo(array, index); }
+        public override IEnumerator GetEnumerator() { return m_List.GetEnumerator(); }
+        public override int IndexOf(object value) { return m_List.IndexOf((DbParameter)value); }
+        public override int IndexOf(string parameterName) { return m_List.FindIndex(p => p.ParameterName == parameterName); }
+        public override void Insert(int index, object value) { m_List.Insert(index, (DbParameter)value); }
+        public override void Remove(object value) { m_List.Remove((DbParameter)value); }
+        public override void RemoveAt(int index) { m_List.RemoveAt(index); }
+        public override void RemoveAt(string parameterName) { m_List.RemoveAt(IndexOf(parameterName)); }
+        protected override DbParameter GetParameter(int index) { return m_List[index]; }
+        protected override DbParameter GetParameter(string parameterName) { return m_List[IndexOf(parameterName)]; }
+        protected override void SetParameter(int index, DbParameter value) { m_List[index] = value; }
+        protected override void SetParameter(string parameterName, DbParameter value) { m_List[IndexOf(parameterName)] = value; }
+    }
+
+    public sealed class StandInCommand : DbCommand
+    {
+        private readonly StandInParameterCollection m_Parameters = new StandInParameterCollection();
+
+        public override string CommandText { get; set; }
+        public override int CommandTimeout { get; set; }
+        public override CommandType CommandType { get; set; }
+        public override bool DesignTimeVisible { get; set; }
+        public override UpdateRowSource UpdatedRowSource { get; set; }
+        protected override DbConnection DbConnection { get; set; }
+        protected override DbParameterCollection DbParameterCollection { get { return m_Parameters; } }
+        protected override DbTransaction DbTransaction { get; set; }
+
+        public override void Cancel() { }
+        public override void Prepare() { }
+        protected override DbParameter CreateDbParameter() { return new StandInParameter(); }
+
+        private List<DataTable> Run()
+        {
+            var connection = (StandInConnection)Connection;
+            lock (connection.Data)
+            {
+                bool changed;
+                List<DataTable> results = new Engine(connection.Data, m_Parameters).Execute(CommandText, out changed);
+                if (changed) connection.Save();
+                return results;
+            }
+        }
+
+        protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior)
+        {
+            List<DataTable> results = Run();
+            if (results.Count == 0) results.Add(new DataTable());
+            return new DataTableReader(results.ToArray());
+        }
+
+        public override int ExecuteNonQuery()
+        {
+            Run();
+            return 1;
+        }
+
+        public override object ExecuteScalar()
+        {
+            List<DataTable> results = Run();
+            return results.Count > 0 && results[0].Rows.Count > 0 ? results[0].Rows[0][0] : null;
+        }
+    }
+
+    /// <summary>Runs one "exec procedure arguments" command against the tables.</summary>
+    internal sealed class Engine
+    {
+        private readonly DataSet m_Data;
+        private readonly DbParameterCollection m_Parameters;
+
+        public Engine(DataSet data, DbParameterCollection parameters)
+        {
+            m_Data = data;
+            m_Parameters = parameters;
+        }
+
+        /// <summary>Adds the relations and computed columns that the Relation and Computed tables describe.</summary>
+        public static void AddJoins(DataSet data)
+        {
+            if (data.Tables.Contains("Relation"))
+                foreach (DataRow r in data.Tables["Relation"].Rows)
+                    data.Relations.Add((string)r["Name"], data.Tables[(string)r["ParentTable"]].Columns[(string)r["ParentColumn"]],
+                        data.Tables[(string)r["ChildTable"]].Columns[(string)r["ChildColumn"]], false);
+            if (data.Tables.Contains("Computed"))
+                foreach (DataRow r in data.Tables["Computed"].Rows)
+                    data.Tables[(string)r["Table"]].Columns.Add((string)r["Column"], typeof(string), (string)r["Expression"]);
+        }
+
+        /// <summary>Runs the action with the computed columns and relations taken off, then puts them back.</summary>
+        public static void WithoutJoins(DataSet data, Action<DataSet> action)
+        {
+            var copy = data.Copy();
+            if (data.Tables.Contains("Computed"))
+                foreach (DataRow r in copy.Tables["Computed"].Rows.Cast<DataRow>().Reverse())
+                    copy.Tables[(string)r["Table"]].Columns.Remove((string)r["Column"]);
+            copy.Relations.Clear();
+            action(copy);
+        }
+
+        public List<DataTable> Execute(string commandText, out bool changed)
+        {
+            changed = false;
+            string text = commandText.Trim();
+            if (text.StartsWith("exec ", StringComparison.OrdinalIgnoreCase)) text = text.Substring(5).Trim();
+            int space = text.IndexOfAny(new[] { ' ', '\t' });
+            string name = space < 0 ? text : text.Substring(0, space);
+            List<object> args = ParseArguments(space < 0 ? "" : text.Substring(space + 1));
+
+            if (name.Equals("usp_Authenticate", StringComparison.OrdinalIgnoreCase))
+            {
+                changed = true;
+                return Authenticate(args);
+            }
+            DataRow procedure = Find("Procedure", "Name", name);
+            if (procedure != null) return new List<DataTable> { Select(procedure, args) };
+
+            string[] parts = name.Split(new[] { '_' }, 3);
+            if (parts.Length < 3 || parts[0] != "usp" || !m_Data.Tables.Contains(parts[1]))
+                throw new InvalidOperationException("No procedure " + name + " in the stand-in database.");
+            return Rule(m_Data.Tables[parts[1]], parts[2], args, out changed);
+        }
+
+        private DataRow Find(string table, string column, object value)
+        {
+            if (!m_Data.Tables.Contains(table)) return null;
+            return m_Data.Tables[table].Rows.Cast<DataRow>()
+                .FirstOrDefault(r => string.Equals(Convert.ToString(r[column]), Convert.ToString(value), StringComparison.OrdinalIgnoreCase));
+        }
+
+        private List<DataTable> Rule(DataTable table, string action, List<object> args, out bool changed)
+        {
+            changed = false;
+            DataColumn key = table.Columns[0];
+            DataRow existing = args.Count > 0 ? Find(table.TableName, key.ColumnName, args[0]) : null;
+            switch (action)
+            {
+                case "GetByKey":
+                    return new List<DataTable> { Rows(table, existing == null ? new DataRow[0] : new[] { existing }) };
+                case "GetByKey_WithChildren":
+                    return WithChildren(table, existing == null ? new DataRow[0] : new[] { existing });
+                case "Insert":
+                case "Update":
+                case "Save":
+                    if (action == "Insert" && existing != null) throw new InvalidOperationException("Duplicate key " + args[0]);
+                    if (action == "Update" && existing == null) throw new InvalidOperationException("No row " + args[0]);
+                    Store(table, existing, args);
+                    changed = true;
+                    return new List<DataTable>();
+                case "Delete":
+                    if (existing != null) table.Rows.Remove(existing);
+                    changed = existing != null;
+                    return new List<DataTable>();
+                default:
+                    return WithChildren(table, table.Rows.Cast<DataRow>().ToArray());
+            }
+        }
+
+        private static void Store(DataTable table, DataRow row, List<object> values)
+        {
+            var stored = table.Columns.Cast<DataColumn>().Where(c => string.IsNullOrEmpty(c.Expression)).ToList();
+            if (values.Count != stored.Count)
+                throw new InvalidOperationException(table.TableName + " takes " + stored.Count + " values, not " + values.Count);
+            DataRow target = row ?? table.NewRow();
+            for (int i = 0; i < stored.Count; i++) target[stored[i]] = values[i] ?? (object)DBNull.Value;
+            if (row == null) table.Rows.Add(target);
+        }
+
+        private static DataTable Rows(DataTable table, IEnumerable<DataRow> rows)
+        {
+            var result = new DataTable(table.TableName);
+            foreach (DataColumn c in table.Columns) result.Columns.Add(c.ColumnName, c.DataType);
+            foreach (DataRow r in rows) result.Rows.Add(r.ItemArray);
+            return result;
+        }
+
+        /// <summary>The rows, then for each child collection of the table the child rows of those rows.</summary>
+        private List<DataTable> WithChildren(DataTable table, DataRow[] parents)
+        {
+            var results = new List<DataTable> { Rows(table, parents) };
+            if (!m_Data.Tables.Contains("Child")) return results;
+            foreach (DataRow child in m_Data.Tables["Child"].Select("ParentTable = '" + table.TableName + "'", "Position"))
+            {
+                DataTable childTable = m_Data.Tables[(string)child["ChildTable"]];
+                string foreignKey = (string)child["ForeignKey"];
+                DataTable set = Rows(childTable, new DataRow[0]);
+                set.Columns.Add("CollectionName", typeof(string)).SetOrdinal(0);
+                set.Columns.Add("ParentKey", typeof(string)).SetOrdinal(1);
+                foreach (DataRow parent in parents)
+                {
+                    string parentKey = Convert.ToString(parent[0]);
+                    foreach (DataRow row in childTable.Rows)
+                    {
+                        if (!string.Equals(Convert.ToString(row[foreignKey]), parentKey, StringComparison.OrdinalIgnoreCase)) continue;
+                        var values = new List<object> { child["CollectionName"], parentKey };
+                        values.AddRange(row.ItemArray);
+                        set.Rows.Add(values.ToArray());
+                    }
+                }
+                results.Add(set);
+            }
+            return results;
+        }
+
+        /// <summary>A select that the Procedure table describes.</summary>
+        private DataTable Select(DataRow procedure, List<object> args)
+        {
+            DataTable table = m_Data.Tables[(string)procedure["Table"]];
+            string filter = Convert.ToString(procedure["Filter"]);
+            for (int i = 0; i < args.Count; i++)
+                filter = filter.Replace("{" + i + "}", Convert.ToString(args[i] is DateTime ? ((DateTime)args[i]).ToString("s") : args[i], CultureInfo.InvariantCulture).Replace("'", "''"));
+            DataRow[] rows = table.Select(filter, Convert.ToString(procedure["Sort"]));
+            string[] columns = Convert.ToString(procedure["Columns"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
+            if (columns.Length == 0) return Rows(table, rows);
+            var result = new DataTable(table.TableName);
+            foreach (string c in columns) result.Columns.Add(c, typeof(string));
+            foreach (DataRow r in rows) result.Rows.Add(columns.Select(c => r[c]).ToArray());
+            return result;
+        }
+
+        /// <summary>
+        /// The user's row when the name and password match (none otherwise), then the new
+        /// session's ID, the user group's routes and the group's permission.
+        /// </summary>
+        private List<DataTable> Authenticate(List<object> args)
+        {
+            DataTable users = m_Data.Tables["UserAccount"];
+            DataRow user = users.Rows.Cast<DataRow>().FirstOrDefault(r =>
+                string.Equals(Convert.ToString(r["UserName"]), Convert.ToString(args.ElementAtOrDefault(0)), StringComparison.OrdinalIgnoreCase)
+                && Convert.ToString(r["Password"]) == Convert.ToString(args.ElementAtOrDefault(1)));
+            var results = new List<DataTable> { Rows(users, user == null ? new DataRow[0] : new[] { user }) };
+            if (user == null) return results;
+
+            string sessionId = Guid.NewGuid().ToString();
+            m_Data.Tables["UserSession"].Rows.Add(sessionId, user["UserAccountID"], Convert.ToString(args.ElementAtOrDefault(2)),
+                DateTime.Now.ToString("s", CultureInfo.InvariantCulture));
+            var session = new DataTable("Session");
+            session.Columns.Add("SessionID", typeof(string));
+            session.Rows.Add(sessionId);
+            results.Add(session);
+
+            string group = Convert.ToString(user["UserAccountGroupID"]).Replace("'", "''");
+            var routes = new DataTable("Routes");
+            routes.Columns.Add("RouteID", typeof(string));
+            foreach (DataRow r in m_Data.Tables["RouteUserAccountGroup"].Select("UserAccountGroupID = '" + group + "'")) routes.Rows.Add(r["RouteID"]);
+            results.Add(routes);
+            var permission = new DataTable("Permission");
+            permission.Columns.Add("GroupPermission", typeof(string));
+            foreach (DataRow r in m_Data.Tables["UserAccountGroup"].Select("UserAccountGroupID = '" + group + "'")) permission.Rows.Add(r["GroupPermission"]);
+            results.Add(permission);
+            return results;
+        }
+
+        /// <summary>Reads a comma-separated argument list: 'text', numbers, NULL, 0x hex, @parameter.</summary>
+        private List<object> ParseArguments(string text)
+        {
+            var args = new List<object>();
+            int i = 0;
+            while (i < text.Length)
+            {
+                while (i < text.Length && (char.IsWhiteSpace(text[i]) || text[i] == ',')) i++;
+                if (i >= text.Length) break;
+                if (text[i] == '\'' || ((text[i] == 'N' || text[i] == 'n') && i + 1 < text.Length && text[i + 1] == '\''))
+                {
+                    if (text[i] != '\'') i++;
+                    var value = new StringBuilder();
+                    for (i++; i < text.Length; i++)
+                    {
+                        if (text[i] == '\'')
+                        {
+                            if (i + 1 < text.Length && text[i + 1] == '\'') { value.Append('\''); i++; }
+                            else { i++; break; }
+                        }
+                        else value.Append(text[i]);
+                    }
+                    args.Add(value.ToString());
+                    continue;
+                }
+                int end = text.IndexOf(',', i);
+                if (end < 0) end = text.Length;
+                string token = text.Substring(i, end - i).Trim();
+                i = end;
+                if (token.StartsWith("@"))
+                {
+                    object value = m_Parameters.Contains(token) ? m_Parameters[token].Value : null;
+                    args.Add(value is DBNull ? null : value);
+                }
+                else if (token.Equals("NULL", StringComparison.OrdinalIgnoreCase)) args.Add(null);
+                else args.Add(token);
+            }
+            return args;
+        }
+    }
+}
