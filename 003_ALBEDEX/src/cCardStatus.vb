@@ -168,4 +168,12 @@ Public Class cCardStatus
         ' through the setter, so mbDirty is set.
         CardStatusID = System.Guid.NewGuid.ToString
     End Sub
+    ''' <summary>Set by the host to show the advanced properties.</summary>
+    Public mbAdvanced As Boolean = False
+
+    ''' <summary>Grid callback: advanced properties show only in advanced mode.</summary>
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
+        If attbr.IsAdvanced Then attbr.IsBrowsable = mbAdvanced
+    End Sub
+
 End Class

@@ -54,10 +54,10 @@
         ' A name with no Case here is ignored: nothing is stored and objChild still refers to the
         ' same filled record. A misspelt label means those records are never stored.
         Select Case childCollectionName
-            Case "SPMHolidayCollection"
+            Case "HolidayCollection"
                 ' The Add must come before the reassignment. If the two are swapped, the new blank
                 ' is stored and the filled record is dropped.
-                Current.SPMHolidayCollection.Add(objChild)
+                Current.HolidayCollection.Add(objChild)
                 objChild = New cHoliday
             Case "AreaControlCollection"
                 Current.AreaControlCollection.Add(objChild)

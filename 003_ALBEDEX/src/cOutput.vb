@@ -192,21 +192,18 @@ End Class
         End Set
     End Property
     Public Overrides Function AddChild(ByVal childCollectionName As String, ByRef objChild As Object) As Object
-        ' Labels must match the child collection names exactly. The monitor and control point
-        ' keys carry no "Video" prefix, unlike VideoMonitorPointCollection and
-        ' VideoControlPointCollection in this file. The items they create are cMonitorPoint
-        ' and cControlPoint. Any other name leaves objChild unchanged, so the caller keeps
-        ' filling the same object.
+        ' Labels must match the child collection names exactly. Any other name leaves objChild
+        ' unchanged, so the caller keeps filling the same object.
         Select Case childCollectionName
             Case "VideoCameraCollection"
                 Current.VideoCameraCollection.Add(objChild)
                 objChild = New cVideoCamera
-            Case "MonitorPointCollection"
-                Current.MonitorPointCollection.Add(objChild)
-                objChild = New cMonitorPoint
-            Case "ControlPointCollection"
-                Current.ControlPointCollection.Add(objChild)
-                objChild = New cControlPoint
+            Case "VideoMonitorPointCollection"
+                Current.VideoMonitorPointCollection.Add(objChild)
+                objChild = New cVideoMonitorPoint
+            Case "VideoControlPointCollection"
+                Current.VideoControlPointCollection.Add(objChild)
+                objChild = New cVideoControlPoint
             Case Else
         End Select
         Return Nothing

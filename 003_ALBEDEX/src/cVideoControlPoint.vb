@@ -449,4 +449,12 @@ Public Class cVideoControlPoint
         <Description("Pulse (default)")> CPPulse = 3
     End Enum
 
+    ''' <summary>Set by the host to show the advanced properties.</summary>
+    Public mbAdvanced As Boolean = False
+
+    ''' <summary>Grid callback: advanced properties show only in advanced mode.</summary>
+    Public Sub DynamicDisabler(ByVal attbr As ZenreRix.PropertyAttributes)
+        If attbr.IsAdvanced Then attbr.IsBrowsable = mbAdvanced
+    End Sub
+
 End Class

@@ -15,9 +15,15 @@ namespace ZenreRix.Tests
     public class TestEditorService : IWindowsFormsEditorService, IServiceProvider
     {
         private readonly Action<Control> m_User;
+        private readonly bool m_ControlCloses;
         private bool m_Closed;
 
-        public TestEditorService(Action<Control> user) { m_User = user; }
+        /// <summary>controlCloses: the control closes the drop-down itself (a list is closed by the grid when focus leaves).</summary>
+        public TestEditorService(Action<Control> user, bool controlCloses = true)
+        {
+            m_User = user;
+            m_ControlCloses = controlCloses;
+        }
 
         public object GetService(Type serviceType) { return serviceType == typeof(IWindowsFormsEditorService) ? this : null; }
 
@@ -35,7 +41,7 @@ namespace ZenreRix.Tests
                 Application.DoEvents();
                 host.Controls.Remove(control);
             }
-            Assert.True(m_Closed, "the editor closed its drop-down");
+            if (m_ControlCloses) Assert.True(m_Closed, "the editor closed its drop-down");
         }
 
         public DialogResult ShowDialog(Form dialog) { return DialogResult.None; }
