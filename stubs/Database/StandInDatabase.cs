@@ -8,6 +8,7 @@
 //  - by the Procedure table: a select over one table with a filter (DataTable expression with
 //    {n} for the n-th argument), the columns to return and a sort; joins come from the Relation
 //    and Computed tables (DataColumn expressions such as Parent(rel).FirstName);
+//  - plain queries: SELECT [TOP n] columns or count(*) FROM a table [ORDER BY sort];
 //  - usp_Authenticate, which opens a session for a user name and password that match.
 // The connection string is "Data Source=<path of the data file>", a relative path being taken
 // from the program's folder.
@@ -20,6 +21,7 @@ using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 
 namespace StandInDatabase
 {
@@ -227,6 +229,7 @@ namespace StandInDatabase
             string name = space < 0 ? text : text.Substring(0, space);
             List<object> args = ParseArguments(space < 0 ? "" : text.Substring(space + 1));
 
+            if (name.Equals("SELECT", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { Query(text) };
             if (name.Equals("usp_Authenticate", StringComparison.OrdinalIgnoreCase))
             {
                 changed = true;
@@ -335,6 +338,33 @@ namespace StandInDatabase
             var result = new DataTable(table.TableName);
             foreach (string c in columns) result.Columns.Add(c, typeof(string));
             foreach (DataRow r in rows) result.Rows.Add(columns.Select(c => r[c]).ToArray());
+            return result;
+        }
+
+        /// <summary>
+        /// A plain query: SELECT [TOP n] columns, or count(*), FROM a table [ORDER BY sort]. A
+        /// database-qualified name such as [Archive].dbo.Message is the table of that whole name.
+        /// </summary>
+        private DataTable Query(string text)
+        {
+            Match query = Regex.Match(text, @"^SELECT\s+(?:TOP\s+(\d+)\s+)?(.+?)\s+FROM\s+(\S+)(?:\s+ORDER\s+BY\s+(.+))?$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
+            if (!query.Success) throw new InvalidOperationException("The stand-in database cannot run " + text);
+            string name = Regex.Replace(query.Groups[3].Value, @"\[((?:[^\]]|\]\])*)\]", n => n.Groups[1].Value.Replace("]]", "]"));
+            if (!m_Data.Tables.Contains(name)) throw new InvalidOperationException("No table " + name + " in the stand-in database.");
+            DataTable table = m_Data.Tables[name];
+            IEnumerable<DataRow> rows = table.Select("", query.Groups[4].Value);
+            if (query.Groups[1].Success) rows = rows.Take(int.Parse(query.Groups[1].Value));
+            string columns = query.Groups[2].Value.Trim();
+            var result = new DataTable(name);
+            if (columns.Equals("count(*)", StringComparison.OrdinalIgnoreCase))
+            {
+                result.Columns.Add("Count", typeof(int));
+                result.Rows.Add(rows.Count());
+                return result;
+            }
+            string[] names = columns.Split(',').Select(c => c.Trim()).ToArray();
+            foreach (string c in names) result.Columns.Add(c, table.Columns[c].DataType);
+            foreach (DataRow r in rows) result.Rows.Add(names.Select(c => r[c]).ToArray());
             return result;
         }
 
