@@ -161,7 +161,7 @@ Public Class DAC
     ''' Reads a result set into the collection: each row becomes a new object of the template's
     ''' type. With bNextResult the reader first moves to the next result set.
     ''' </summary>
-    Public Function LoadCollection(ByVal coll As CollectionBase, ByVal template As Object, ByVal bNextResult As Boolean) As Boolean
+    Public Function LoadCollection(ByVal coll As CollectionBase, ByVal template As Object, Optional ByVal bNextResult As Boolean = True) As Boolean
         If bNextResult AndAlso Not mdataReader.NextResult() Then Return False
         LoadSchema()
         While mdataReader.Read()

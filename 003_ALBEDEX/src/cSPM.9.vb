@@ -205,6 +205,35 @@ Partial Public Class cSPM
         ''' ASSAABLOY AGH420
         ''' </summary>
         <Description("ASSA ABLOY AGH420")> ASSAABLOY_AGH420 = 420
+        ' The controller models of 004's web configuration.
+        <Description("800 Combo")> Model800Combo = 500
+        <Description("800 Network")> Model800Network = 501
+        <Description("805")> Model805 = 502
+        <Description("806")> Model806 = 503
+        <Description("814")> Model814 = 504
+        <Description("869 Network")> Model869Network = 505
+        <Description("869 Serial")> Model869Serial = 506
+        <Description("887")> Model887 = 507
+        <Description("887 Network")> Model887Network = 508
+        <Description("888")> Model888 = 509
+        <Description("889")> Model889 = 510
+        <Description("cBox II")> cBoxII = 511
+        <Description("cBox III")> cBoxIII = 512
+        <Description("cBox HSS")> cBoxHSS = 513
+        <Description("cSPM")> cSPM = 514
+        <Description("cSPM II")> cSPM_II = 515
+        <Description("TSPM")> TSPM = 516
+        <Description("TSPM II")> TSPMII = 517
+        <Description("TSPM Embedded")> TSPM_Embedded = 518
+        <Description("TSPM II Embedded")> TSPMII_Embedded = 519
+        <Description("D350 Embedded")> D350_Embedded = 520
+        <Description("MD II")> MD_II = 521
+        <Description("WEBS")> SPM_TYPE_WEBS = 522
+        <Description("WEBS LX")> SPM_TYPE_WEBS_LX = 523
+        <Description("ARCC RS-232")> SPM_TYPE_ARCC_232 = 524
+        <Description("ARCC RS-422")> SPM_TYPE_ARCC_422 = 525
+        <Description("ARCC COM Module")> SPM_TYPE_ARCC_COM_MODULE = 526
+        <Description("ARCC USB")> SPM_TYPE_ARCC_USB = 527
 
     End Enum
 

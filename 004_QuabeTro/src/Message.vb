@@ -16,7 +16,7 @@ End Class
         Dim objDAC As New DAC
         objDAC.RunSproc(Me, "SelectAll", sessionid, "", True)
         For Each msg As Message In Me
-            Dim objVideoClip As VideoClipCollection = msg.GetVideoClipCollection()
+            msg.GetVideoClipCollection()
         Next
     End Sub
     ''' <summary>
@@ -53,7 +53,7 @@ End Class
     End Function
 
     Public Overrides Function AddNew() As Integer
-
+        Return Me.Add(New Message) - 1
     End Function
 
     Public Overrides Sub NewBaseType(ByRef obj As Object)

@@ -45,7 +45,7 @@ End Class
     End Function
 
     Public Overrides Function AddNew() As Integer
-
+        Return Me.Add(New MessageStatusDetail) - 1
     End Function
 
     Public Overrides Sub NewBaseType(ByRef obj As Object)

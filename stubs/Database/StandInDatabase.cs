@@ -3,7 +3,8 @@
 // schema. It runs the stored procedures the data jobs call:
 //  - by the naming rule usp_<Table>_<Action>: GetByKey (the row), GetByKey_WithChildren and any
 //    list action such as SelectAll or BySession (the rows, then one result set per child
-//    collection that the Child table names, each row led by CollectionName and ParentKey),
+//    collection that the Child table names, each row led by CollectionName and ParentKey; a
+//    child's foreign key matches the parent's key, or the parent's ParentColumn where named),
 //    Insert, Update, Save and Delete with the values in the table's column order;
 //  - by the Procedure table: a select over one table with a filter (DataTable expression with
 //    {n} for the n-th argument), the columns to return and a sort; joins come from the Relation
@@ -306,15 +307,17 @@ namespace StandInDatabase
             {
                 DataTable childTable = m_Data.Tables[(string)child["ChildTable"]];
                 string foreignKey = (string)child["ForeignKey"];
+                string parentColumn = Convert.ToString(child["ParentColumn"]);
                 DataTable set = Rows(childTable, new DataRow[0]);
                 set.Columns.Add("CollectionName", typeof(string)).SetOrdinal(0);
                 set.Columns.Add("ParentKey", typeof(string)).SetOrdinal(1);
                 foreach (DataRow parent in parents)
                 {
                     string parentKey = Convert.ToString(parent[0]);
+                    string match = parentColumn == "" ? parentKey : Convert.ToString(parent[parentColumn]);
                     foreach (DataRow row in childTable.Rows)
                     {
-                        if (!string.Equals(Convert.ToString(row[foreignKey]), parentKey, StringComparison.OrdinalIgnoreCase)) continue;
+                        if (!string.Equals(Convert.ToString(row[foreignKey]), match, StringComparison.OrdinalIgnoreCase)) continue;
                         var values = new List<object> { child["CollectionName"], parentKey };
                         values.AddRange(row.ItemArray);
                         set.Rows.Add(values.ToArray());
