@@ -345,7 +345,7 @@ Public Class SocketPlus
                     Array.Copy(headerLengthEncryptedBytes, headerEncrypted, headerLengthEncryptedBytesLength)
 
                     If mySocket.Connected Then
-                        mySocket.BeginSend(headerEncrypted, 0, HeaderPackageLength, 0, Nothing, Nothing)
+                        mySocket.Send(headerEncrypted, 0, HeaderPackageLength, SocketFlags.None)
 
 
                         encStream.Position = 0
@@ -353,7 +353,7 @@ Public Class SocketPlus
                         Dim b((BLOCK_SIZE) - 1) As Byte
                         Do While encStream.Position < encStream.Length
                             recBytes = encStream.Read(b, 0, BLOCK_SIZE)
-                            mySocket.BeginSend(b, 0, recBytes, 0, Nothing, Nothing)
+                            mySocket.Send(b, 0, recBytes, SocketFlags.None)
 
                         Loop
 
@@ -365,7 +365,7 @@ Public Class SocketPlus
 
 
                     If mySocket.Connected Then
-                        mySocket.BeginSend(header, 0, HeaderLength, 0, Nothing, Nothing)
+                        mySocket.Send(header, 0, HeaderLength, SocketFlags.None)
 
 
                         MemStream.Position = 0
@@ -373,7 +373,7 @@ Public Class SocketPlus
                         Dim b((BLOCK_SIZE) - 1) As Byte
                         Do While MemStream.Position < MemStream.Length
                             recBytes = MemStream.Read(b, 0, BLOCK_SIZE)
-                            mySocket.BeginSend(b, 0, recBytes, 0, Nothing, Nothing)
+                            mySocket.Send(b, 0, recBytes, SocketFlags.None)
 
                         Loop
 
@@ -621,7 +621,7 @@ Public Class SocketStateObject
 
     Private Function HeaderIsComplete() As Boolean
 
-        Return If(Offset >= IndexStop + HeaderLength, True, False)
+        Return If(Offset >= IndexStop + If(UseEncryption, HeaderPackageLength, HeaderLength), True, False)
 
     End Function
 
@@ -696,8 +696,10 @@ Public Class SocketStateObject
     Public Function EndReceive(ByRef ar As IAsyncResult) As Integer
         Try
             If Socket IsNot Nothing Then
-                IndexStart = 0
-                Offset += Socket.EndReceive(ar)
+                Dim bytesRead As Integer = Socket.EndReceive(ar)
+                ' No bytes means the peer has closed: the caller's catch ends the loop and raises Disconnected.
+                If bytesRead = 0 Then Throw New SocketException(CInt(SocketError.ConnectionReset))
+                Offset += bytesRead
 
 
                 If IsLargeObject Then
@@ -721,7 +723,7 @@ Public Class SocketStateObject
                     End If
 
 
-                    If Offset >= IndexStop And Offset > 0 Then
+                    If LengthIsSet() And Offset >= IndexStop And Offset > 0 Then
 
                         Dim objBuffer(LengthSerializedObject - 1) As Byte
                         Array.Copy(buffer, IndexStart, objBuffer, 0, LengthSerializedObject)

@@ -1,0 +1,147 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Runtime.Serialization.Formatters.Binary
+Imports System.Security.Cryptography
+Imports System.Threading
+Imports Xunit
+
+Public Class SocketTests
+
+    <Theory>
+    <InlineData(SymmetricCrypter.eCryptAlgorithm.Rijndael, 128)>
+    <InlineData(SymmetricCrypter.eCryptAlgorithm.TripleDES, 192)>
+    <InlineData(SymmetricCrypter.eCryptAlgorithm.DES, 64)>
+    <InlineData(SymmetricCrypter.eCryptAlgorithm.RC2, 128)>
+    Public Sub CrypterRoundTrips(ByVal algorithm As SymmetricCrypter.eCryptAlgorithm, ByVal keySize As Integer)
+        Dim plain As Byte() = Text.Encoding.UTF8.GetBytes("card 13366 at reader 2")
+        Dim sender As New SymmetricCrypter(algorithm, "site key", keySize, "vector")
+        Dim cipher As Byte() = sender.Encryptor.TransformFinalBlock(plain, 0, plain.Length)
+        Assert.NotEqual(plain, cipher)
+        Dim receiver As New SymmetricCrypter(algorithm, "site key", keySize, "vector")
+        Assert.Equal(plain, receiver.Decryptor.TransformFinalBlock(cipher, 0, cipher.Length))
+    End Sub
+
+    ''' <summary>A server end made by SocketPlus from an accepted socket, collecting what it receives.</summary>
+    Private Class ServerEnd
+        Public ReadOnly Received As New List(Of RemoteRequest)
+        Public ReadOnly Arrived As New AutoResetEvent(False)
+        Public ReadOnly Listener As New TcpListener(IPAddress.Loopback, 0)
+        Public Plus As SocketPlus
+
+        Public Sub New()
+            Listener.Start()
+        End Sub
+
+        Public ReadOnly Property Port As Integer
+            Get
+                Return CType(Listener.LocalEndpoint, IPEndPoint).Port
+            End Get
+        End Property
+
+        Public Sub Accept()
+            Dim handler As SocketPlus.delPassRequest = AddressOf Take
+            Plus = New SocketPlus(Listener.AcceptSocket(), handler)
+        End Sub
+
+        Private Sub Take(ByVal rr As RemoteRequest)
+            SyncLock Received
+                Received.Add(rr)
+            End SyncLock
+            Arrived.Set()
+        End Sub
+
+        Public Function WaitFor(ByVal count As Integer) As Boolean
+            Dim deadline As Date = Now.AddSeconds(10)
+            Do While Received.Count < count AndAlso Now < deadline
+                Arrived.WaitOne(200)
+            Loop
+            Return Received.Count >= count
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub SmallAndLargeObjectsCrossIntact()
+        Dim server As New ServerEnd
+        Dim client As New SocketPlus
+        Assert.True(client.ConnectToHost("127.0.0.1", server.Port))
+        server.Accept()
+
+        Dim medium(30000) As Byte, large(200000) As Byte
+        Dim random As New Random(7)
+        random.NextBytes(medium)
+        random.NextBytes(large)
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "small"})
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "medium", .TransferObject = medium})
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "large", .TransferObject = large})
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "after"})
+
+        ' Each request is handed on through its own asynchronous call, so they need not come in order.
+        Assert.True(server.WaitFor(4))
+        Dim byKey = server.Received.ToDictionary(Function(r) r.PrimaryKey)
+        Assert.Equal(New String() {"after", "large", "medium", "small"}, byKey.Keys.OrderBy(Function(k) k).ToArray())
+        Assert.Equal(medium, byKey("medium").TransferObject)
+        Assert.Equal(large, byKey("large").TransferObject)
+        Assert.Equal("127.0.0.1", byKey("small").ClientIP.Split(":"c)(0))
+        client.Disconnect(True)
+        server.Listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub AHeaderSplitFromItsBodyIsStillRead()
+        Dim server As New ServerEnd
+        Dim raw As New TcpClient("127.0.0.1", server.Port)
+        server.Accept()
+
+        ' The frame as SocketPlus sends it, with the default crypto: encrypted length block, then the encrypted body.
+        Dim crypter As New SymmetricCrypter(New SymmetricCrypterConfig)
+        Dim serialized As New MemoryStream
+        Call New BinaryFormatter().Serialize(serialized, New RemoteRequest With {.PrimaryKey = "split"})
+        Dim body As Byte() = crypter.Encryptor.TransformFinalBlock(serialized.ToArray(), 0, CInt(serialized.Length))
+        Dim header As Byte() = crypter.Encryptor.TransformFinalBlock(BitConverter.GetBytes(CLng(body.Length)), 0, 8)
+
+        Dim stream As NetworkStream = raw.GetStream()
+        stream.Write(header, 0, 10)
+        Thread.Sleep(200)
+        stream.Write(header, 10, header.Length - 10)
+        Thread.Sleep(200)
+        stream.Write(body, 0, 20)
+        Thread.Sleep(200)
+        stream.Write(body, 20, body.Length - 20)
+
+        Assert.True(server.WaitFor(1))
+        Assert.Equal("split", server.Received(0).PrimaryKey)
+        raw.Close()
+        server.Listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub APeerClosingRaisesDisconnected()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim client As New SocketPlus
+        Dim disconnected As New ManualResetEvent(False)
+        AddHandler client.Disconnected, Sub() disconnected.Set()
+        Assert.True(client.ConnectToHost("127.0.0.1", CType(listener.LocalEndpoint, IPEndPoint).Port))
+
+        listener.AcceptSocket().Close()
+        Assert.True(disconnected.WaitOne(5000))
+        Assert.False(client.Connected)
+        listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub LoginIsAnsweredByTheServerForTheRightPasswordOnly()
+        Using server As New AppServerProcess
+            Dim good As LoginToken = server.Token("s3cret")
+            Assert.True(New LoginHandler().RequestLogin(good, 10))
+            Assert.True(good.Authenticated)
+            Assert.NotEqual("", good.SessionID)
+
+            Dim bad As LoginToken = server.Token("guess")
+            Assert.False(New LoginHandler().RequestLogin(bad, 10))
+            Assert.False(bad.Authenticated)
+        End Using
+    End Sub
+
+End Class
