@@ -65,11 +65,11 @@ Public Class ClientAppServer
         ' Must do this before calling methods in the TracerX.DLL.
         ' If this returns false, the logger's logging methods 
         ' will do nothing, so you can proceed as usual if you like.
-        Logger.StandardData.BinaryFileTraceLevel = TracerX.TraceLevel.Verbose
-        Logger.FileLogging.Directory = "%EXEDIR%\Logs"
-        Logger.TextFileLogging.Directory = "%EXEDIR%\Logs"
+        TracerX.Logger.StandardData.BinaryFileTraceLevel = TracerX.TraceLevel.Verbose
+        TracerX.Logger.FileLogging.Directory = "%EXEDIR%\Logs"
+        TracerX.Logger.TextFileLogging.Directory = "%EXEDIR%\Logs"
         Log.BinaryFile.Name = "ClientSocketServices"
-        Return Logger.DefaultBinaryFile.Open()
+        Return TracerX.Logger.DefaultBinaryFile.Open()
     End Function
 
 
@@ -138,7 +138,7 @@ Public Class ClientAppServer
             Dim rr As New RemoteRequest
             Dim c As New ALBEDEX.CardholderInfo
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByName
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.Search
             c.LastName = last
             c.MiddleName = middle
             c.FirstName = first
@@ -335,7 +335,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.AccessGroupID = accessGroupID
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByAccessGroupID
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetCardholderByAccessGroup
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -349,7 +349,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.Imprint = imprint
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByImprint
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetCardholderByImprint
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -362,7 +362,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.EntraGuardID = entraguardid
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByEntraGuardID
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetCardholderByEntraGuardID
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -375,7 +375,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.ReaderID = readerID
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByLastReader
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetByLastReaderUsed
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -388,7 +388,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.Cardnumber = cardnumber
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByCardNumber
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetCardholderByNumber
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -402,7 +402,7 @@ Public Class ClientAppServer
         Try
             c.CardholderID = cardholderid
             c.ReaderID = readerid
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.SetLastReaderIn
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.SetLastReaderUsedIn
             c.FirstName = fname
             c.LastName = lname
             c.AccessGroupID = accessgroupid
@@ -419,7 +419,7 @@ Public Class ClientAppServer
         Try
             c.CardholderID = cardholderid
             c.ReaderID = readerid
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.SetLastReaderOut
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.SetLastReaderUsedInOut
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -455,7 +455,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.LDAPID = LDAPID
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByLDAPID
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetCardholderByLDAPID
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
@@ -468,7 +468,7 @@ Public Class ClientAppServer
         Dim c As New ALBEDEX.CardholderInfo
         Try
             c.LastModified = StartTime
-            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.ByLastModified
+            c.Command = ALBEDEX.CardholderInfo.eCardholderInfoCommand.GetLDAPLastModified
             rr.TransferObject = c
             rr.Command = RemoteRequest.enumCommand.CardholderInfo
             SendRequest(rr)
