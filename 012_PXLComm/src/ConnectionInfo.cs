@@ -41,28 +41,4 @@ namespace PXLComm
         public CommResult result = CommResult.Success;
         public string errormsg = "";
     }
-
-    public class PXLPrimaryPacketEventArgs : EventArgs
-    {
-        public readonly Guid pxlprimaryguid;
-        public readonly byte[] packetbuffer;
-
-        public PXLPrimaryPacketEventArgs(Guid guid, byte[] bytearray)
-        {
-            this.pxlprimaryguid = guid;
-            this.packetbuffer = bytearray;
-        }
-    }
-
-    public class PXLPrimaryCommEventArgs : EventArgs
-    {
-        public readonly Guid pxlprimaryguid;
-        public readonly string commMessage;
-
-        public PXLPrimaryCommEventArgs(Guid guid, string msg)
-        {
-            this.pxlprimaryguid = guid;
-            this.commMessage = msg;
-        }
-    }
 }

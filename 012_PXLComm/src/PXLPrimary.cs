@@ -106,19 +106,19 @@ namespace PXLComm
 
 		#region EVENTS AND EVENT PARAMETERS
 
-		public event EventHandler< PXLPrimaryPacketEventArgs > PXLProtocolPacketReceived;
-		public event EventHandler< PXLPrimaryPacketEventArgs > PXLTransactionEventReceived;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLConnectedToPCEventReceived;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLDisconnectedFromPCEventReceived;
-		public event EventHandler< PXLPrimaryCommEventArgs > PCConnectedToPXLEventReceived;
-		public event EventHandler< PXLPrimaryCommEventArgs > PCDisconnectedFromPXLEventReceived;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommLostEvent;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommErrorEvent;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommOpenErrorEvent;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommTimeoutEvent;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommReceiveDataError;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommSendDataError;
-		public event EventHandler< PXLPrimaryCommEventArgs > PXLCommProgressMessage;
+		public event EventHandler< PXLMasterPacketEventArgs > PXLProtocolPacketReceived;
+		public event EventHandler< PXLMasterPacketEventArgs > PXLTransactionEventReceived;
+		public event EventHandler< PXLMasterCommEventArgs > PXLConnectedToPCEventReceived;
+		public event EventHandler< PXLMasterCommEventArgs > PXLDisconnectedFromPCEventReceived;
+		public event EventHandler< PXLMasterCommEventArgs > PCConnectedToPXLEventReceived;
+		public event EventHandler< PXLMasterCommEventArgs > PCDisconnectedFromPXLEventReceived;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommLostEvent;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommErrorEvent;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommOpenErrorEvent;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommTimeoutEvent;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommReceiveDataError;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommSendDataError;
+		public event EventHandler< PXLMasterCommEventArgs > PXLCommProgressMessage;
 
 		#endregion
 
@@ -828,7 +828,7 @@ namespace PXLComm
 
 				// The packet is re-raised with this primary's GUID, so that a handler shared by
 				// several primaries can tell them apart.
-				PXLProtocolPacketReceived( this, new PXLPrimaryPacketEventArgs( this.pxlprimary_guid, e.packetbuffer ) );
+				PXLProtocolPacketReceived( this, new PXLMasterPacketEventArgs( this.pxlprimary_guid, e.packetbuffer ) );
 			}
 		}	// kdpsession_PXLProtocolPacketReceived()
 
@@ -836,7 +836,7 @@ namespace PXLComm
 		{
 			if( PXLTransactionEventReceived != null )
 			{
-				PXLTransactionEventReceived( this, new PXLPrimaryPacketEventArgs( this.pxlprimary_guid, e.packetbuffer ) );
+				PXLTransactionEventReceived( this, new PXLMasterPacketEventArgs( this.pxlprimary_guid, e.packetbuffer ) );
 			}
 		}	// kdpsession_PXLTransactionEventReceived()
 
@@ -844,7 +844,7 @@ namespace PXLComm
 		{
 			if( PXLConnectedToPCEventReceived != null )
 			{
-				PXLConnectedToPCEventReceived( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLConnectedToPCEventReceived( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommPXLConnectedToPC()
 
@@ -852,7 +852,7 @@ namespace PXLComm
 		{
 			if( PXLDisconnectedFromPCEventReceived != null )
 			{
-				PXLDisconnectedFromPCEventReceived( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLDisconnectedFromPCEventReceived( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommPXLDisconnectedFromPC()
 
@@ -860,7 +860,7 @@ namespace PXLComm
 		{
 			if( PCConnectedToPXLEventReceived != null )
 			{
-				PCConnectedToPXLEventReceived( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PCConnectedToPXLEventReceived( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}
 
@@ -868,7 +868,7 @@ namespace PXLComm
 		{
 			if( PCDisconnectedFromPXLEventReceived != null )
 			{
-				PCDisconnectedFromPXLEventReceived( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PCDisconnectedFromPXLEventReceived( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommPCDisconnectedFromPXL()
 
@@ -876,7 +876,7 @@ namespace PXLComm
 		{
 			if( PXLCommLostEvent != null )
 			{
-				PXLCommLostEvent( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommLostEvent( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommLost()
 
@@ -884,7 +884,7 @@ namespace PXLComm
 		{
 			if( PXLCommErrorEvent != null )
 			{
-				PXLCommErrorEvent( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommErrorEvent( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommError()
 
@@ -892,7 +892,7 @@ namespace PXLComm
 		{
 			if( PXLCommOpenErrorEvent != null )
 			{
-				PXLCommOpenErrorEvent( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommOpenErrorEvent( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommOpenError()
 
@@ -900,7 +900,7 @@ namespace PXLComm
 		{
 			if( PXLCommTimeoutEvent != null )
 			{
-				PXLCommTimeoutEvent( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommTimeoutEvent( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommTimeout()
 
@@ -908,7 +908,7 @@ namespace PXLComm
 		{
 			if( PXLCommReceiveDataError != null )
 			{
-				PXLCommReceiveDataError( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommReceiveDataError( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommReceiveDataError()
 
@@ -916,7 +916,7 @@ namespace PXLComm
 		{
 			if( PXLCommSendDataError != null )
 			{
-				PXLCommSendDataError( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommSendDataError( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_CommSendDataError()
 
@@ -924,7 +924,7 @@ namespace PXLComm
 		{
 			if( PXLCommProgressMessage != null )
 			{
-				PXLCommProgressMessage( this, new PXLPrimaryCommEventArgs( this.pxlprimary_guid, e.message ) );
+				PXLCommProgressMessage( this, new PXLMasterCommEventArgs( this.pxlprimary_guid, e.message ) );
 			}
 		}	// kdpsession_PXLCommProgressMessage()
 
