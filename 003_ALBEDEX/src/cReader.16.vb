@@ -178,8 +178,8 @@ Partial Public Class cReader
     End Enum
 
     ''' <summary>
-    ''' Values 0 to 2 match enumReaderFunctionNXT, and the elevator list keeps 0 to 3 and adds 4 to
-    ''' 6. A value from a narrower list is therefore valid in a wider one, but not the reverse.
+    ''' Values 0 to 2 match enumReaderFunctionNXT, and the elevator list keeps -1 to 3 and adds 4 to
+    ''' 14. A value from a narrower list is therefore valid in a wider one, but not the reverse.
     ''' </summary>
     Public Enum enumReaderFunction
         <Description("Unknown")> Unknown = -1

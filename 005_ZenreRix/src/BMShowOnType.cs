@@ -85,16 +85,36 @@ namespace ZenreRix
         BMType60        = 0x0800000000000000,
         BMType61        = 0x1000000000000000,
         BMType62        = 0x2000000000000000,
+        // Bit n is ShowOn<n>; the schedule interval rows 1 to 12 are bits 19 to 30.
+        ShowOn0         = BMType1,
+        ShowOn19        = BMType20,
+        ShowOn20        = BMType21,
+        ShowOn21        = BMType22,
+        ShowOn22        = BMType23,
+        ShowOn23        = BMType24,
+        ShowOn24        = BMType25,
+        ShowOn25        = BMType26,
+        ShowOn26        = BMType27,
+        ShowOn27        = BMType28,
+        ShowOn28        = BMType29,
+        ShowOn29        = BMType30,
+        ShowOn30        = BMType31,
+        Interval1       = ShowOn19,
+        Interval2       = ShowOn20,
+        Interval3       = ShowOn21,
+        Interval4       = ShowOn22,
+        Interval5       = ShowOn23,
+        Interval6       = ShowOn24,
+        Interval7       = ShowOn25,
+        Interval8       = ShowOn26,
+        Interval9       = ShowOn27,
+        Interval10      = ShowOn28,
+        Interval11      = ShowOn29,
+        Interval12      = ShowOn30,
         /// <summary>
         /// Sets every alarm type bit, 1 to 62 (0x3fff...), and leaves the two top bits clear, so
         /// "show on all" does not also make the field read-only or advanced.
         /// </summary>
-        // Bit n is ShowOn<n>; the schedule interval rows 1 to 12 are bits 19 to 30.
-        ShowOn0 = BMType1,
-        ShowOn19 = BMType20, ShowOn20 = BMType21, ShowOn21 = BMType22, ShowOn22 = BMType23, ShowOn23 = BMType24, ShowOn24 = BMType25,
-        ShowOn25 = BMType26, ShowOn26 = BMType27, ShowOn27 = BMType28, ShowOn28 = BMType29, ShowOn29 = BMType30, ShowOn30 = BMType31,
-        Interval1 = ShowOn19, Interval2 = ShowOn20, Interval3 = ShowOn21, Interval4 = ShowOn22, Interval5 = ShowOn23, Interval6 = ShowOn24,
-        Interval7 = ShowOn25, Interval8 = ShowOn26, Interval9 = ShowOn27, Interval10 = ShowOn28, Interval11 = ShowOn29, Interval12 = ShowOn30,
         BMShowOnAll     = 0x3fffffffffffffff,
         /// <summary>
         /// Set the handling as read only, so user can not edit the field viewing as a controlable displayable value.

@@ -41,7 +41,8 @@ namespace LanlaRen
             BTN = enLogNone,
             [Description("Log Type 1 Messages")]
             enLogType1 = 0x01,
-            ALBEDEXThreshold_Critical = enLogType1, ALBEDEXThreshold_Error = enLogType1,
+            ALBEDEXThreshold_Critical = enLogType1,
+            ALBEDEXThreshold_Error = enLogType1,
             [Description("Log Type 2 Messages")]
             enLogType2 = 0x02,
             ALBEDEXThreshold_Info = enLogType2,
@@ -89,7 +90,8 @@ namespace LanlaRen
             enGlsLogTypeDebugWindow,
             [Description("Special Logging")]
             enGlsLogTypeSpecial,
-            TYPE_TRACERX = enGlsLogTypeSpecial, THRESH_FILE_TRACERX = enGlsLogTypeSpecial
+            TYPE_TRACERX = enGlsLogTypeSpecial,
+            THRESH_FILE_TRACERX = enGlsLogTypeSpecial
         }
 
         /// <summary>
@@ -100,22 +102,33 @@ namespace LanlaRen
         {
             [Description("Log Type 1")]
             LogLevel1 = 1,
-            DL_WARNING = 1, THRESH_WARNING = 1,
+            DL_WARNING = 1,
+            THRESH_WARNING = 1,
             [Description("Log Type 2")]
             LogLevel2 = 2,
-            DL_INFORMATIONAL = 2, ALBEDEXLog_Info = 2, eInfo = 2,
+            DL_INFORMATIONAL = 2,
+            ALBEDEXLog_Info = 2,
+            eInfo = 2,
             [Description("Log Type 3")]
             LogLevel3 = 3,
-            DL_DEBUG = 3, THRESH_DEBUG = 3, ALBEDEXLog_Debug = 3,
+            DL_DEBUG = 3,
+            THRESH_DEBUG = 3,
+            ALBEDEXLog_Debug = 3,
             [Description("Diagnostic Logging")]
             Diagnostic = 4,
-            DL_VERBOSE = 4, Detailed = 4, eTrace = 4, Verbose = 4,
+            DL_VERBOSE = 4,
+            Detailed = 4,
+            eTrace = 4,
+            Verbose = 4,
             [Description("Fatal Error")]
             FatalError = 5,
-            Critical = 5, eCritical = 5,
+            Critical = 5,
+            eCritical = 5,
             [Description("Error")]
             ErrorLevel = 6,
-            DL_LOGERR = 6, THRESH_ERROR = 6, ALBEDEXLog_Error = 6,
+            DL_LOGERR = 6,
+            THRESH_ERROR = 6,
+            ALBEDEXLog_Error = 6,
             [Description("Warning ( same as LogLevel1 )")]
             WarnCall = 1,
             [Description("Info ( same as LogLevel2 )")]
@@ -232,8 +245,15 @@ namespace LanlaRen
             LAST,
             // Names 012 uses for the loggers above.
             GALRIBEX_LOG_DEBUGGING = ExceptionsAndErrors,
-            Logger_GalribexLogger = ProgramFlow, KDP_Flow = ProgramFlow, Logger_All = ProgramFlow, LOGGER_DEFAULT = ProgramFlow,
-            GALRIBEX_LOG_SERIAL = Comm, GALRIBEX_LOG_ALL_SERIAL_OPERATIONS = Comm, LOGGER_PXLCOMM = Comm, eLog_KDPGenLib = Comm, KDP_Log = Comm,
+            Logger_GalribexLogger = ProgramFlow,
+            KDP_Flow = ProgramFlow,
+            Logger_All = ProgramFlow,
+            LOGGER_DEFAULT = ProgramFlow,
+            GALRIBEX_LOG_SERIAL = Comm,
+            GALRIBEX_LOG_ALL_SERIAL_OPERATIONS = Comm,
+            LOGGER_PXLCOMM = Comm,
+            eLog_KDPGenLib = Comm,
+            KDP_Log = Comm,
         }
 
         public enum TracerXLevels

@@ -81,12 +81,6 @@ namespace StandInDatabase
             lock (Files) Engine.WithoutJoins(Data, d => d.WriteXml(FilePath, XmlWriteMode.WriteSchema));
         }
 
-        /// <summary>Forgets the tables read, so the next connection reads the file again.</summary>
-        public static void ClearCache()
-        {
-            lock (Files) Files.Clear();
-        }
-
         public override void Open()
         {
             if (!File.Exists(FilePath)) throw new FileNotFoundException("No data file", FilePath);

@@ -258,12 +258,7 @@ namespace Infragistics.Win.AppStyling.Runtime
     {
         public InboxControlStyleSettings(string styleSetName, Infragistics.Win.DefaultableBoolean hotTracking)
         {
-            StyleSetName = styleSetName;
-            HotTracking = hotTracking;
         }
-
-        public string StyleSetName { get; private set; }
-        public Infragistics.Win.DefaultableBoolean HotTracking { get; private set; }
     }
 
     /// <summary>Holds the style settings given to each control; plain WinForms keeps its own look.</summary>

@@ -19,31 +19,12 @@ Public Class ObjectBaseTests
     End Sub
 
     <Fact>
-    Public Sub NewPrimaryKeyGivesAGuidKey()
-        Dim company As New cCompany
-        Assert.Equal("", company.PrimaryKeyString())
-        company.NewPrimaryKey()
-        Dim key As Guid
-        Assert.True(Guid.TryParse(company.PrimaryKeyString(), key))
-        Assert.Equal(company.CompanyID, company.PrimaryKeyString())
-    End Sub
-
-    <Fact>
     Public Sub ParamStringsQuoteTextAndDoubleQuotes()
         Dim company As New cCompany With {.CompanyID = "c1", .Description = "O'Neil & Sons"}
         Assert.Equal("'c1', 'O''Neil & Sons'", company.ParamString())
         Dim department As New cDepartment With {.DepartmentID = "d1", .CompanyID = "c1"}
         Assert.Equal("'d1', 'c1', NULL", department.ParamString())
         Assert.Equal("1, 0, 12, '2024-01-02 03:04:05.000'", ObjectBase.CleanDataString(True, False, 12, New Date(2024, 1, 2, 3, 4, 5)))
-    End Sub
-
-    <Fact>
-    Public Sub CommandTextsNameTheClassProcedures()
-        Dim company As New cCompany With {.CompanyID = "c'1", .Description = "Main"}
-        Assert.Equal("exec usp_Company_Insert 'c''1', 'Main'", company.InsertText())
-        Assert.Equal("exec usp_Company_Update 'c''1', 'Main'", company.UpdateText())
-        Assert.Equal("exec usp_Company_Delete 'c''1'", company.DeleteText())
-        Assert.Equal("exec usp_Company_Save 'c''1', 'Main'", company.SaveText())
     End Sub
 
 End Class

@@ -22,12 +22,11 @@ namespace RenbeTra.SmartPropertyGrid
 {
     #region Attributes 003 puts on its properties
 
-    /// <summary>Names the feel (in-place editor) registered with the grid that edits the property.</summary>
+    /// <summary>Names the feel (in-place editor) that edits the property; the stand-in grid registers none.</summary>
     [AttributeUsage(AttributeTargets.Property)]
     public class PropertyFeelAttribute : Attribute
     {
-        public PropertyFeelAttribute(string feel) { Feel = feel; }
-        public string Feel { get; private set; }
+        public PropertyFeelAttribute(string feel) { }
     }
 
     /// <summary>Gives the look class that shows the property, and its constructor arguments.</summary>
@@ -465,11 +464,9 @@ namespace RenbeTra.SmartPropertyGrid
     {
         public CommitChangesEventArgs(PropertyEnumerator propEnum, object value, bool multiple)
         {
-            PropertyEnum = propEnum;
             Value = value;
         }
 
-        public PropertyEnumerator PropertyEnum { get; private set; }
         public object Value { get; private set; }
     }
 
@@ -478,13 +475,11 @@ namespace RenbeTra.SmartPropertyGrid
         public ValueValidationEventArgs(PropertyEnumerator propEnum, PropertyEnumerator errorContext, object value,
             PropertyValue.ValueValidationResult result, Exception exception = null)
         {
-            PropertyEnum = propEnum;
             Value = value;
             ValueValidationResult = result;
             Exception = exception;
         }
 
-        public PropertyEnumerator PropertyEnum { get; private set; }
         public object Value { get; private set; }
         public PropertyValue.ValueValidationResult ValueValidationResult { get; private set; }
         public Exception Exception { get; private set; }
@@ -494,12 +489,7 @@ namespace RenbeTra.SmartPropertyGrid
     {
         public PropertyChangedEventArgs(PropertyEnumerator propEnum, string subValueKey = null)
         {
-            PropertyEnum = propEnum;
-            SubValueKey = subValueKey;
         }
-
-        public PropertyEnumerator PropertyEnum { get; private set; }
-        public string SubValueKey { get; private set; }
     }
 
     #endregion
@@ -536,7 +526,6 @@ namespace RenbeTra.SmartPropertyGrid
         public enum ValueNotValidBehaviorModes { AutoRestore, Animated }
 
         private readonly List<Property> m_Properties = new List<Property>();
-        private readonly Dictionary<string, PropertyFeel> m_Feels = new Dictionary<string, PropertyFeel>();
         private readonly GridDrawManager m_DrawManager = new GridDrawManager();
         private object m_SelectedObject;
         private int m_UpdateCount;
@@ -567,8 +556,6 @@ namespace RenbeTra.SmartPropertyGrid
         public event EventHandler<PropertyChangedEventArgs> PropertyChanged;
         public event EventHandler<ValueValidationEventArgs> ValueValidation;
 
-        public void RegisterFeel(string name, PropertyFeel feel) { m_Feels[name] = feel; }
-
         /// <summary>Adds a row that shows and edits one property of the target.</summary>
         public PropertyEnumerator AppendProperty(string label, object target, string propertyName, PropertyLook look = null, PropertyFeel feel = null)
         {
@@ -595,9 +582,6 @@ namespace RenbeTra.SmartPropertyGrid
                     foreach (PropertyDescriptor pd in TypeDescriptor.GetProperties(value, new Attribute[] { BrowsableAttribute.Yes }))
                     {
                         PropertyEnumerator row = AppendProperty(pd.DisplayName, value, pd.Name);
-                        var feelAttribute = (PropertyFeelAttribute)pd.Attributes[typeof(PropertyFeelAttribute)];
-                        PropertyFeel feel;
-                        if (feelAttribute != null && m_Feels.TryGetValue(feelAttribute.Feel, out feel)) row.Property.Feel = feel;
                         var lookAttribute = (PropertyLookAttribute)pd.Attributes[typeof(PropertyLookAttribute)];
                         if (lookAttribute != null && typeof(PropertyLook).IsAssignableFrom(lookAttribute.LookType))
                             row.Property.Value.Look = (PropertyLook)Activator.CreateInstance(lookAttribute.LookType, lookAttribute.Parameters);
