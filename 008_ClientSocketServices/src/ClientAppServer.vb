@@ -558,6 +558,7 @@ Public Class ClientAppServer
 
                 If MySocket.ConnectToHost(token.ServerAddress, token.Port) Then
                     result = True
+                    Connected = True
                     Me.Retry_Stop()
                     ' Restart the Ping timer.
                     Me.Ping_Start()

@@ -52,9 +52,11 @@ Public Class SocketPlus
 
     Private _SymmetricCrypter As SymmetricCrypter
     Private _CryptoConfig As New SymmetricCrypterConfig
+    Private _ReceiveState As SocketStateObject
     Public Sub ChangeCrypto(ByVal config As SymmetricCrypterConfig)
         _CryptoConfig = config
         _SymmetricCrypter = New SymmetricCrypter(_CryptoConfig)
+        If _ReceiveState IsNot Nothing Then _ReceiveState.ChangeCrypto(config)
     End Sub
 
 
@@ -247,6 +249,7 @@ Public Class SocketPlus
     Private Function BeginReceive(ByRef state As SocketStateObject, Optional ByVal offset As Integer = 0) As Boolean
 
         Try
+            If state IsNot _ReceiveState Then _ReceiveState = state : state.ChangeCrypto(_CryptoConfig)
             state.Socket.BeginReceive(state.buffer, offset, BUFFER_SIZE - offset, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
             Connected = True
             Return True

@@ -77,16 +77,28 @@ Public Class ClientAppServerTests
     End Sub
 
     <Fact>
-    Public Sub AServerThatGoesAwayRaisesConnectChange()
+    Public Sub AServerThatGoesAwayAndComesBackIsReconnectedAndSentToOnce()
         Dim client As Client
         Dim lost As New ManualResetEvent(False)
+        Dim port As Integer
         Using server As New AppServerProcess
+            port = server.Port
             client = New Client(server.Token("s3cret"))
             AddHandler client.App.ConnectChangeEvent, Sub(state) If Not state Then lost.Set()
         End Using
         Assert.True(lost.WaitOne(10000))
         Assert.False(client.App.Connected)
-        client.App.Disconnect()
+
+        Using server As New AppServerProcess(port)
+            client.App.SendCommand(New QuabeTro.Command_RDR_TempUnlock With {.SPMNumber = 3, .ReaderNumber = 2})
+            Assert.NotNull(client.Reply(Function(r) r.Command = RemoteRequest.enumCommand.CommanderAppCom))
+            Assert.True(client.App.Connected)
+            Thread.Sleep(1000)
+            SyncLock server.Lines
+                Assert.Equal(1, server.Lines.Where(Function(l) l.StartsWith("CommanderAppCom")).Count())
+            End SyncLock
+            client.App.Disconnect()
+        End Using
     End Sub
 
 End Class

@@ -116,6 +116,33 @@ Public Class SocketTests
     End Sub
 
     <Fact>
+    Public Sub EndsThatBothChangedTheirCipherExchangeObjects()
+        Dim config As New SymmetricCrypterConfig With {.CRYPTOGRAPHY_TYPE = CInt(SymmetricCrypter.eCryptAlgorithm.TripleDES), .CRYPTOGRAPHY_KEY_SIZE = 192}
+        Dim server As New ServerEnd
+        Dim client As New SocketPlus
+        Dim answer As RemoteRequest = Nothing
+        Dim answered As New ManualResetEvent(False)
+        client.SetDisplayObjectMethod(Sub(rr)
+                                          answer = rr
+                                          answered.Set()
+                                      End Sub)
+        ' The client changes before it connects, the server end after its connection is made.
+        client.ChangeCrypto(config)
+        Assert.True(client.ConnectToHost("127.0.0.1", server.Port))
+        server.Accept()
+        server.Plus.ChangeCrypto(config)
+
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "to server"})
+        Assert.True(server.WaitFor(1))
+        Assert.Equal("to server", server.Received(0).PrimaryKey)
+        server.Plus.Send_Sync(New RemoteRequest With {.PrimaryKey = "to client"})
+        Assert.True(answered.WaitOne(5000))
+        Assert.Equal("to client", answer.PrimaryKey)
+        client.Disconnect(True)
+        server.Listener.Stop()
+    End Sub
+
+    <Fact>
     Public Sub APeerClosingRaisesDisconnected()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
