@@ -25,16 +25,17 @@ namespace ZenreRix
          */
         public ulong RawValue
         {
-            // Returns m_Raw with the parity bits written in. m_Raw itself is never changed here. A
-            // parity start of s places its bit at TotalCardBits - s - 1, counted from the LSB.
+            // Returns m_Raw with the parity bits written in. m_Raw itself is never changed here.
+            // Windows count from the MSB: the even (leading) bit is its window's first bit, the
+            // odd (trailing) bit its window's last.
             get
             {
                 ulong tmp = m_Raw;
                 if (OddParityBitsQuantity > 0)
                 {
-                    // For example, 26 bits with a start of 13 writes bit 12. A negative position
-                    // means the start lies past the top of the format.
-                    int nBit = (TotalCardBits - OddParityBitsStart) - 1;
+                    // For example, 26 bits with a start of 13 and 13 bits writes bit 0 (from the
+                    // LSB). A negative position means the window lies past the end of the format.
+                    int nBit = (TotalCardBits - OddParityBitsStart) - OddParityBitsQuantity;
                     if (nBit < 0)
                     {
                         m_Error = WiegandErrorStatuses.OddParityTooLong;
@@ -68,11 +69,11 @@ namespace ZenreRix
                         ulong tmpParityBit = ((ulong)EvenParityResult << nBit);
                         if (EvenParityResult == 0)
                         {
-                            tmp = (~tmpParityBit) & m_Raw;
+                            tmp = (~tmpParityBit) & tmp;
                         }
                         else
                         {
-                            tmp = (tmpParityBit) | m_Raw;
+                            tmp = (tmpParityBit) | tmp;
                         }
                     }
 
@@ -153,22 +154,22 @@ namespace ZenreRix
     */
         public int OddParityBitsQuantity { get { return m_OddParity.ParityBitsQuantity; } set { m_OddParity.ParityBitsQuantity = value; } }
         //! The starting bit index for the ODD parity
-        /*! Bit index starts at 0 (LSB)
+        /*! Bit index starts at 0 (MSB)
     */
         public int OddParityBitsStart { get { return m_OddParity.ParityBitsStart; } set { m_OddParity.ParityBitsStart = value; } }
         //! The result (0|1) of the odd parity for this card format.
-        public int OddParityResult { get { return m_OddParity.GetNumberParity(m_Raw); } }
+        public int OddParityResult { get { return m_OddParity.GetNumberParity(m_Raw, TotalCardBits); } }
 
         //! The number of parity bits for EVEN parity in this format
         /*! This number is the number of bits following the first to perform EVEN parity with.
     */
         public int EvenParityBitsQuantity { get { return m_EvenParity.ParityBitsQuantity; } set { m_EvenParity.ParityBitsQuantity = value; } }
         //! The starting bit index for the EVEN parity
-        /*! Bit index starts at 0 (LSB)
+        /*! Bit index starts at 0 (MSB)
     */
         public int EvenParityBitsStart { get { return m_EvenParity.ParityBitsStart; } set { m_EvenParity.ParityBitsStart = value; } }
         //! The result (0|1) of the EVEN parity for this card format.
-        public int EvenParityResult { get { return m_EvenParity.GetNumberParity(m_Raw); } }
+        public int EvenParityResult { get { return m_EvenParity.GetNumberParity(m_Raw, TotalCardBits); } }
 
         //! The number of Card Digits
         public virtual int CardDigits { get; set; }
@@ -392,46 +393,46 @@ namespace ZenreRix
         }
 
         /// <summary>
-        /// Picks a format by testing RawValue against value ranges. The first matching range wins.
+        /// Picks a format by testing uRaw against value ranges. The first matching range wins.
         /// The ranges overlap, so the order of these tests decides the result, and later branches
         /// are only reached by values outside all the earlier ranges.
         /// </summary>
         public GalribexCardFormats CheckRawValue(ulong uRaw)
         {
             GalribexCardFormats fmt = GalribexCardFormats.Unknown;
-            if (RawValue > 65537 && RawValue < (16777215))
+            if (uRaw > 65537 && uRaw < (16777215))
             {
                 fmt = GalribexCardFormats.Standard26BitNoParity;
             }
-            else if (RawValue > 2097153 && RawValue < (2147483647))
+            else if (uRaw > 2097153 && uRaw < (2147483647))
             {
                 fmt = GalribexCardFormats.HID33Bit;
             }
-            else if (RawValue > 65537 && RawValue < (4294967295))
+            else if (uRaw > 65537 && uRaw < (4294967295))
             {
                 fmt = GalribexCardFormats.HID34Bit;
             }
-            else if (RawValue > 524289 && RawValue < (34359738367))
+            else if (uRaw > 524289 && uRaw < (34359738367))
             {
                 fmt = GalribexCardFormats.HID37BitWithFC;
             }
-            else if (RawValue > 2 && RawValue < (34359738367))
+            else if (uRaw > 2 && uRaw < (34359738367))
             {
                 fmt = GalribexCardFormats.HID37Bit;
             }
-            else if (RawValue > 2097153 && RawValue < (8589934591))
+            else if (uRaw > 2097153 && uRaw < (8589934591))
             {
                 fmt = GalribexCardFormats.HID35Bit;
             }
-            else if (RawValue > 16777217 && RawValue < (17179869183))
+            else if (uRaw > 16777217 && uRaw < (17179869183))
             {
                 fmt = GalribexCardFormats.HID36Bit;
             }
-            else if (RawValue > 16777217 && RawValue < 274877906943)
+            else if (uRaw > 16777217 && uRaw < 274877906943)
             {
                 fmt = GalribexCardFormats.HID33Bit;
             }
-            else if (RawValue > 17179869185 && RawValue < (18014398509481983))
+            else if (uRaw > 17179869185 && uRaw < (18014398509481983))
             {
                 fmt = GalribexCardFormats.HID33Bit;
             }

@@ -3,8 +3,8 @@ using System;
 namespace ZenreRix
 {
     /// <summary>
-    /// Counts the set bits in a window that starts at ParityBitsStart (LSB = 0) and spans
-    /// ParityBitsQuantity bits.
+    /// Counts the set bits in a window that starts at ParityBitsStart (MSB = 0, in a value of
+    /// nTotalBits bits) and spans ParityBitsQuantity bits.
     /// </summary>
     public class ParityHelper
     {
@@ -17,21 +17,21 @@ namespace ZenreRix
         {
             OddParity = bIsOdd;
         }
-        public int GetNumberParity(ulong tmp)
+        public int GetNumberParity(ulong tmp, int nTotalBits)
         {
             ulong nC = 0;
             int nBits = 0;
             string strOut = "";
             string strLine = "";
 
-            // The window stops at bit 63 even if the quantity reaches further. A quantity of 0
-            // still counts one bit, because the break comes after the first count.
-            for (int i = 0; i < 64; i++)
+            // The window stops at the value's last bit even if the quantity reaches further. A
+            // quantity of 0 still counts one bit, because the break comes after the first count.
+            for (int i = 0; i < nTotalBits; i++)
             {
                 if (i >= ParityBitsStart)
                 {
                     nBits++;
-                    if (((tmp >> i) & 1) > 0)
+                    if (((tmp >> (nTotalBits - 1 - i)) & 1) > 0)
                     {
                         strOut += "[" + i.ToString() + "]1";
                         strLine += "1";
@@ -41,7 +41,7 @@ namespace ZenreRix
                         strOut += "[" + i.ToString() + "]0";
                         strLine += "0";
                     }
-                    nC += ((tmp >> i) & 1);
+                    nC += ((tmp >> (nTotalBits - 1 - i)) & 1);
                     if (nBits >= ParityBitsQuantity) break;
                 }
             }

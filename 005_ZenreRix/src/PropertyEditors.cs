@@ -255,7 +255,7 @@ namespace ZenreRix
         {
             var panel = new Panel { Size = new Size(360, 340) };
             var map = new UltraTimeZoneMap.UltraTimeZoneMap { Dock = DockStyle.Bottom, Width = 360 };
-            var list = new ListBox { Dock = DockStyle.Fill, Name = "Zones" };
+            var list = new ListBox { Dock = DockStyle.Fill, Name = "Zones", DisplayMember = "Id" };
             foreach (TimeZoneInfo zone in TimeZoneInfo.GetSystemTimeZones()) list.Items.Add(zone);
             list.SelectedIndexChanged += delegate
             {

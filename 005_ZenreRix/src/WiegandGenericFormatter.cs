@@ -105,7 +105,7 @@ namespace ZenreRix
                         TotalCardBits = 33;
                         CardOffset = TotalCardBits - (CardDigits + 1);
                         FacilityCodeOffset = TotalCardBits - (FacilityCodeDigits + CardDigits + 1);
-                        // Parity windows are counted from the LSB. Even parity covers bits 0..16
+                        // Parity windows are counted from the MSB. Even parity covers bits 0..16
                         // and odd parity covers bits 16..32, so the two windows share bit 16.
                         EvenParityBitsQuantity = 17;
                         EvenParityBitsStart = 0;
@@ -183,8 +183,8 @@ namespace ZenreRix
                         break;
                     }
                 // Card shift is 1, giving card bits 1..16, and FC shift is 17, giving FC bits
-                // 17..24. Parity windows are bits 0..12 and 13..25. The writer in RawValue places
-                // the parity bits at positions 25 and 12.
+                // 17..24. Parity windows, counted from the MSB, are bits 0..12 and 13..25. The
+                // writer in RawValue places the parity bits at positions 25 and 0 from the LSB.
                 case GalribexCardFormats.Wiegand26BitH10301:
                     {
                         TotalCardBits = 26;

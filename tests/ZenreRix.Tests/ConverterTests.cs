@@ -89,14 +89,27 @@ namespace ZenreRix.Tests
         [Fact]
         public void WiegandEncodesAndDecodesWithParity()
         {
-            var encoder = new WiegandGenericFormatter(1234, 56, GalribexCardFormats.Wiegand26BitH10301);
-            ulong raw = encoder.RawValue;
-            Assert.Equal(WiegandErrorStatuses.NoError, encoder.ErrorStatus);
+            // H10301: bit 25 even parity over bits 24..13, bit 0 odd parity over bits 12..1.
+            foreach (ulong[] card in new[] { new ulong[] { 1, 3, 0x2020007 }, new ulong[] { 17, 2, 0x220004 } })
+            {
+                var encoder = new WiegandGenericFormatter(card[1], card[0], GalribexCardFormats.Wiegand26BitH10301);
+                ulong raw = encoder.RawValue;
+                Assert.Equal(card[2], raw);
+                Assert.Equal(WiegandErrorStatuses.NoError, encoder.ErrorStatus);
 
-            var decoder = new WiegandGenericFormatter(raw, GalribexCardFormats.Wiegand26BitH10301);
-            Assert.Equal(1234UL, decoder.CardNumber);
-            Assert.Equal(56UL, decoder.FacilityCode);
-            Assert.Equal((ulong)encoder.EvenParityResult << 25, raw & (1UL << 25));
+                var decoder = new WiegandGenericFormatter(raw, GalribexCardFormats.Wiegand26BitH10301);
+                Assert.Equal(card[1], decoder.CardNumber);
+                Assert.Equal(card[0], decoder.FacilityCode);
+            }
+
+            // 37 bits with FC, counted from the MSB: even over 0..18 (its bit first), odd over 18..36 (its bit last).
+            ulong raw37 = new WiegandGenericFormatter(123456, 4321, GalribexCardFormats.HID37BitWithFC).RawValue;
+            Func<int, int, int> ones = (first, last) => Enumerable.Range(first, last - first + 1).Count(p => ((raw37 >> (36 - p)) & 1) == 1);
+            Assert.Equal(0, ones(0, 18) % 2);
+            Assert.Equal(1, ones(18, 36) % 2);
+            Assert.Equal(123456UL, new WiegandGenericFormatter(raw37, GalribexCardFormats.HID37BitWithFC).CardNumber);
+
+            Assert.Equal(GalribexCardFormats.Standard26BitNoParity, new WiegandGenericFormatter(GalribexCardFormats.Wiegand26BitH10301).CheckRawValue(0x220004));
 
             var tooLong = new WiegandGenericFormatter(1234, 56, GalribexCardFormats.Wiegand26BitH10301) { OddParityBitsStart = 30 };
             ulong ignored = tooLong.RawValue;

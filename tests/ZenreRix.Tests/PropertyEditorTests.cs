@@ -85,13 +85,16 @@ namespace ZenreRix.Tests
             TimeZoneInfo start = TimeZoneInfo.Utc;
             TimeZoneInfo other = TimeZoneInfo.GetSystemTimeZones().First(z => z.BaseUtcOffset == TimeSpan.FromHours(3));
             UltraTimeZoneMap.UltraTimeZoneMap map = null;
+            string shown = null;
             object picked = Edit(new AlbedexTimezoneSelector(), start, c =>
             {
                 map = c.Controls.OfType<UltraTimeZoneMap.UltraTimeZoneMap>().Single();
                 var list = (ListBox)c.Controls["Zones"];
                 list.SelectedItem = list.Items.Cast<TimeZoneInfo>().First(z => z.Id == other.Id);
+                shown = list.GetItemText(list.SelectedItem);
             }, false);
             Assert.Equal(other.Id, ((TimeZoneInfo)picked).Id);
+            Assert.Equal(other.Id, shown);
             Assert.Equal(TimeSpan.FromHours(3), map.SelectedTimeZone.UtcOffset);
         }
 
