@@ -173,14 +173,17 @@ Public Class DAC
     End Function
 
     ''' <summary>
-    ''' Fills the collection from usp_[Class]_[suffix] with the two values; with bWithChildren
+    ''' Fills the collection from usp_[Class]_[suffix] (the item's ClassName, or its type's name
+    ''' where it sets none) with the two values; with bWithChildren
     ''' the result sets after the first are child rows, filed under their parent through the
     ''' collection's AddChild.
     ''' </summary>
     Public Function RunSproc(ByVal coll As CollectionBase, ByVal suffix As String, ByVal param1 As String, ByVal param2 As String, ByVal bWithChildren As Boolean) As Boolean
         Dim item As Object = Nothing
         coll.NewBaseType(item)
-        If Not execReader("exec usp_" & CType(item, ObjectBase).ClassName & "_" & suffix, param1, param2) Then Return False
+        Dim className As String = CType(item, ObjectBase).ClassName
+        If className = "" Then className = item.GetType().Name
+        If Not execReader("exec usp_" & className & "_" & suffix, param1, param2) Then Return False
         While mdataReader.Read()
             coll.NewBaseType(item)
             LoadObject(item)

@@ -12,8 +12,8 @@ Imports System.Data.SqlClient
     ''' </summary>
     Public Sub GetTreeByKeyForGateway(ByVal id As String)
         Dim objDac As New DAC
-        Dim objSPM As SPM
-        Dim objPanel As Panel
+        Dim objSPM As cSPM
+        Dim objPanel As cPanel
         objDac.LoadByKeyWithChildren(Me, id, "", "GetByKeyForGateway")
         For Each objSPM In SPMCollection
             Try
@@ -40,8 +40,8 @@ Imports System.Data.SqlClient
     ''' </summary>
     Public Sub GetTreeByKey(ByVal id As String, ByVal session As String)
         Me.LoadByKeyWithChildren(id, session)
-        Dim objSPM As SPM
-        Dim objPanel As Panel
+        Dim objSPM As cSPM
+        Dim objPanel As cPanel
         For Each objSPM In SPMCollection
             Try
                 objSPM.LoadByKeyWithChildren(objSPM.SPMID, "")

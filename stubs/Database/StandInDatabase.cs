@@ -1,14 +1,20 @@
 // Stand-in for the SQL Server database behind ALBEDEX's DAC (a server of its own, not to be had
 // here): an ADO.NET provider whose tables live in a data file, a DataSet saved as XML with its
 // schema. It runs the stored procedures the data jobs call:
-//  - by the naming rule usp_<Table>_<Action>: GetByKey (the row), GetByKey_WithChildren and any
-//    list action such as SelectAll or BySession (the rows, then one result set per child
-//    collection that the Child table names, each row led by CollectionName and ParentKey; a
-//    child's foreign key matches the parent's key, or the parent's ParentColumn where named),
-//    Insert, Update, Save and Delete with the values in the table's column order;
-//  - by the Procedure table: a select over one table with a filter (DataTable expression with
-//    {n} for the n-th argument), the columns to return and a sort; joins come from the Relation
-//    and Computed tables (DataColumn expressions such as Parent(rel).FirstName);
+//  - by the naming rule usp_<Table>_<Action>: GetByKey (the row), GetByKey_WithChildren or
+//    GetByKeyFor... (the row and its children), SelectAll (every row) and By<Column> (the rows
+//    whose column holds the first value; BySession/BySessionID: the rows of the open session's
+//    user where the table has a UserAccountID, else every row while the session is open), each
+//    list with one result set per child collection that the Child table names (each row led by
+//    CollectionName and ParentKey; a child's foreign key matches the parent's key, or the
+//    parent's ParentColumn where named); Insert, Update, Save and Delete with the values in the
+//    table's column order; Update<Column>By<Key> sets the column to the second value in the rows
+//    that By<Key> finds. Any other action is no procedure;
+//  - by the Procedure table: one result set per row of the name, each a select over one table
+//    with a filter (DataTable expression with {n} for the n-th argument, matched as text, and
+//    "IN (SELECT column FROM table WHERE filter)"), the columns to return (a name the table
+//    lacks gives an empty column) and a sort; joins come from the Relation and Computed tables
+//    (DataColumn expressions such as Parent(rel).FirstName, of the Type given or text);
 //  - plain queries: SELECT [TOP n] columns or count(*) FROM a table [ORDER BY sort];
 //  - usp_Authenticate, which opens a session for a user name and password that match.
 // The connection string is "Data Source=<path of the data file>", a relative path being taken
@@ -201,7 +207,8 @@ namespace StandInDatabase
                         data.Tables[(string)r["ChildTable"]].Columns[(string)r["ChildColumn"]], false);
             if (data.Tables.Contains("Computed"))
                 foreach (DataRow r in data.Tables["Computed"].Rows)
-                    data.Tables[(string)r["Table"]].Columns.Add((string)r["Column"], typeof(string), (string)r["Expression"]);
+                    data.Tables[(string)r["Table"]].Columns.Add((string)r["Column"],
+                        Type.GetType("System." + (r["Type"] as string ?? "String")), (string)r["Expression"]);
         }
 
         /// <summary>Runs the action with the computed columns and relations taken off, then puts them back.</summary>
@@ -230,8 +237,8 @@ namespace StandInDatabase
                 changed = true;
                 return Authenticate(args);
             }
-            DataRow procedure = Find("Procedure", "Name", name);
-            if (procedure != null) return new List<DataTable> { Select(procedure, args) };
+            DataRow[] procedure = m_Data.Tables["Procedure"].Rows.Cast<DataRow>().Where(r => (string)r["Name"] == name).ToArray();
+            if (procedure.Length > 0) return procedure.Select(r => Select(r, args)).ToList();
 
             string[] parts = name.Split(new[] { '_' }, 3);
             if (parts.Length < 3 || parts[0] != "usp" || !m_Data.Tables.Contains(parts[1]))
@@ -251,12 +258,13 @@ namespace StandInDatabase
             changed = false;
             DataColumn key = table.Columns[0];
             DataRow existing = args.Count > 0 ? Find(table.TableName, key.ColumnName, args[0]) : null;
+            Match update = Regex.Match(action, "^Update(\\w+)By(\\w+)$");
             switch (action)
             {
                 case "GetByKey":
                     return new List<DataTable> { Rows(table, existing == null ? new DataRow[0] : new[] { existing }) };
-                case "GetByKey_WithChildren":
-                    return WithChildren(table, existing == null ? new DataRow[0] : new[] { existing });
+                case "SelectAll":
+                    return WithChildren(table, table.Rows.Cast<DataRow>().ToArray());
                 case "Insert":
                 case "Update":
                 case "Save":
@@ -270,8 +278,32 @@ namespace StandInDatabase
                     changed = existing != null;
                     return new List<DataTable>();
                 default:
-                    return WithChildren(table, table.Rows.Cast<DataRow>().ToArray());
+                    if (action.StartsWith("GetByKey")) return WithChildren(table, existing == null ? new DataRow[0] : new[] { existing });
+                    if (update.Success)
+                    {
+                        foreach (DataRow row in By(table, update.Groups[2].Value, args, action)) row[update.Groups[1].Value] = args.ElementAtOrDefault(1);
+                        changed = true;
+                        return new List<DataTable>();
+                    }
+                    if (action.StartsWith("By")) return WithChildren(table, By(table, action.Substring(2), args, action));
+                    throw new InvalidOperationException("No procedure usp_" + table.TableName + "_" + action + " in the stand-in database.");
             }
+        }
+
+        /// <summary>The rows whose column holds the first value; for a session, its user's rows (or all while it is open).</summary>
+        private DataRow[] By(DataTable table, string column, List<object> args, string action)
+        {
+            string value = Convert.ToString(args.ElementAtOrDefault(0));
+            if (column == "Session" || column == "SessionID")
+            {
+                DataRow session = Find("UserSession", "UserSessionID", value);
+                if (session == null) return new DataRow[0];
+                if (!table.Columns.Contains("UserAccountID")) return table.Rows.Cast<DataRow>().ToArray();
+                column = "UserAccountID";
+                value = Convert.ToString(session["UserAccountID"]);
+            }
+            if (!table.Columns.Contains(column)) throw new InvalidOperationException("No procedure usp_" + table.TableName + "_" + action + " in the stand-in database.");
+            return table.Rows.Cast<DataRow>().Where(r => string.Equals(Convert.ToString(r[column]), value, StringComparison.OrdinalIgnoreCase)).ToArray();
         }
 
         private static void Store(DataTable table, DataRow row, List<object> values)
@@ -280,7 +312,8 @@ namespace StandInDatabase
             if (values.Count != stored.Count)
                 throw new InvalidOperationException(table.TableName + " takes " + stored.Count + " values, not " + values.Count);
             DataRow target = row ?? table.NewRow();
-            for (int i = 0; i < stored.Count; i++) target[stored[i]] = values[i] ?? (object)DBNull.Value;
+            for (int i = 0; i < stored.Count; i++)
+                target[stored[i]] = stored[i].DataType == typeof(bool) && values[i] is string ? (string)values[i] != "0" : values[i] ?? DBNull.Value;
             if (row == null) table.Rows.Add(target);
         }
 
@@ -326,16 +359,35 @@ namespace StandInDatabase
         private DataTable Select(DataRow procedure, List<object> args)
         {
             DataTable table = m_Data.Tables[(string)procedure["Table"]];
-            string filter = Convert.ToString(procedure["Filter"]);
-            for (int i = 0; i < args.Count; i++)
-                filter = filter.Replace("{" + i + "}", Convert.ToString(args[i] is DateTime ? ((DateTime)args[i]).ToString("s") : args[i], CultureInfo.InvariantCulture).Replace("'", "''"));
-            DataRow[] rows = table.Select(filter, Convert.ToString(procedure["Sort"]));
+            DataRow[] rows = table.Select(Filter(Convert.ToString(procedure["Filter"]), args), Convert.ToString(procedure["Sort"]));
             string[] columns = Convert.ToString(procedure["Columns"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
             if (columns.Length == 0) return Rows(table, rows);
             var result = new DataTable(table.TableName);
-            foreach (string c in columns) result.Columns.Add(c, typeof(string));
-            foreach (DataRow r in rows) result.Rows.Add(columns.Select(c => r[c]).ToArray());
+            foreach (string c in columns) result.Columns.Add(c, table.Columns.Contains(c) ? table.Columns[c].DataType : typeof(string));
+            foreach (DataRow r in rows) result.Rows.Add(columns.Select(c => table.Columns.Contains(c) ? r[c] : DBNull.Value).ToArray());
             return result;
+        }
+
+        /// <summary>
+        /// The filter with its arguments in place, each matched as text (quotes doubled; in a LIKE
+        /// pattern, the wildcard and bracket characters in brackets), and each
+        /// IN (SELECT column FROM table WHERE filter) replaced by the list of values it finds.
+        /// </summary>
+        private string Filter(string filter, List<object> args)
+        {
+            filter = Regex.Replace(filter, @"\{(\d+)\}(%?)'", m =>
+            {
+                object arg = args.ElementAtOrDefault(int.Parse(m.Groups[1].Value));
+                string text = Convert.ToString(arg is DateTime ? ((DateTime)arg).ToString("s") : arg, CultureInfo.InvariantCulture).Replace("'", "''");
+                if (m.Groups[2].Length > 0) text = Regex.Replace(text, @"[\[\]*%]", c => "[" + c.Value + "]");
+                return text + m.Groups[2].Value + "'";
+            });
+            return Regex.Replace(filter, @"IN \(SELECT (\w+) FROM (\w+) WHERE (.+?)\)", m =>
+            {
+                var values = m_Data.Tables[m.Groups[2].Value].Select(m.Groups[3].Value)
+                    .Select(r => "'" + Convert.ToString(r[m.Groups[1].Value]).Replace("'", "''") + "'").ToList();
+                return "IN (" + (values.Count == 0 ? "''" : string.Join(", ", values)) + ")";
+            });
         }
 
         /// <summary>
@@ -379,8 +431,8 @@ namespace StandInDatabase
             if (user == null) return results;
 
             string sessionId = Guid.NewGuid().ToString();
-            m_Data.Tables["UserSession"].Rows.Add(sessionId, user["UserAccountID"], Convert.ToString(args.ElementAtOrDefault(2)),
-                DateTime.Now.ToString("s", CultureInfo.InvariantCulture));
+            m_Data.Tables["UserSession"].Rows.Add(sessionId, user["UserAccountID"], DateTime.Now.ToString("s", CultureInfo.InvariantCulture), null,
+                Convert.ToString(args.ElementAtOrDefault(2)));
             var session = new DataTable("Session");
             session.Columns.Add("SessionID", typeof(string));
             session.Rows.Add(sessionId);

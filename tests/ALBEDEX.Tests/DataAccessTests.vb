@@ -54,15 +54,98 @@ Public Class DataAccessTests
         Assert.False(New cCompany().GetByKey(company.CompanyID))
     End Sub
 
+    Private Shared Function SessionOf(ByVal userName As String, ByVal password As String) As String
+        Dim user As New UserAccount
+        Assert.True(user.Authenticate(userName, password, "127.0.0.1", "", ""))
+        Return user.SessionID
+    End Function
+
     <Fact>
     Public Sub SelectBySessionFillsTheGroupsAndTheirLevels()
+        Dim unknown As New AccessGroups
+        unknown.SelectBySession("no-such-session")
+        Assert.Equal(0, unknown.Count)
         Dim groups As New AccessGroups
-        groups.SelectBySession("any-session")
+        groups.SelectBySession(SessionOf("admin", "secret"))
         Assert.Equal(2, groups.Count)
         Assert.True(groups.FindByKey("ag1", False))
         Assert.Equal(2, groups.Current().AccessGroupAccessLevelCollection.Count)
         Assert.True(groups.FindByKey("ag2", False))
         Assert.Equal(1, groups.Current().AccessGroupAccessLevelCollection.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CardHolderSavesUpdatesAndLoadsBackWithItsChildren()
+        Dim holder As New cCardHolder With {.First_Name = "Grace", .Last_Name = "Hopper", .AccessGroupID = "ag1", .PIN = "7777"}
+        Assert.True(holder.Save())
+        Assert.True(New cCredential With {.CredentialID = "cr-gh", .CardHolderID = holder.CardHolderID, .Cardnumber = 55555, .AccessGroupID = "ag1"}.Save())
+        Assert.True(New cCardHolderAccessGroup With {.CardHolderAccessGroupID = "cag-gh", .CardHolderID = holder.CardHolderID, .AccessGroupID = "ag1"}.Save())
+
+        holder.Last_Name = "Hopper-Murray"
+        Assert.True(holder.Save())
+        Dim loaded As New cCardHolder
+        Assert.True(loaded.GetByKeyWithChildren(holder.CardHolderID))
+        Assert.Equal("Hopper-Murray", loaded.Last_Name)
+        Assert.Equal("7777", loaded.PIN)
+        Assert.Equal(55555L, loaded.CredentialCollection(0).Cardnumber)
+        Assert.Equal("ag1", loaded.CardHolderAccessGroupCollection(0).AccessGroupID)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadListsHoldTheRightHoldersWithCredentialsAndLevels()
+        Dim all As New CardHolderDownloads
+        all.SelectAll()
+        Assert.True(all.FindByKey("ch1", False))
+        Assert.Equal(12345L, CType(all.Current().CredentialCollection(0), CredentialDownload).Cardnumber)
+        Assert.Equal(2, all.Current().AccessLevelCollection.Count)
+        Dim byRights As New CardHolderDownloads
+        byRights.SelectAll(True)
+        Assert.True(byRights.FindByKey("ch2", False))
+        Assert.Equal("al1", CType(byRights.Current().AccessLevelCollection(0), AccessLevelDownload).AccessLevelID)
+
+        Dim lobby As New CardHolderDownloads
+        lobby.SelectByAccessGroupID("ag2")
+        Assert.Equal(New String() {"ch2"}, lobby.Cast(Of CardHolderDownload).Select(Function(d) d.CardHolderID).ToArray())
+        Assert.Equal(22222L, CType(lobby(0).CredentialCollection(0), CredentialDownload).Cardnumber)
+        Dim custom As New CardHolderDownloads
+        custom.SelectByCustom()
+        Assert.True(custom.FindByKey("ch1", False))
+
+        Dim one As New CardHolderDownload
+        one.GetByCardholderID("ch1")
+        Assert.Equal("ch1", one.CardHolderID)
+        Assert.Equal(1, one.CredentialCollection.Count)
+        Assert.Equal(New Integer() {1, 2}, one.AccessLevelCollection.Cast(Of AccessLevelDownload).Select(Function(l) l.LevelNumber).OrderBy(Function(n) n).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub GatewayLogsInByKeyAndLoadsItsTree()
+        Assert.True(New Gateway().Authenticate("gw1", ""))
+        Assert.False(New Gateway().Authenticate("gw-unknown", ""))
+
+        Dim gateway As New Gateway
+        gateway.GetTreeByKey("gw1", SessionOf("admin", "secret"))
+        Assert.Equal(2, gateway.SPMCollection.Count)
+        Dim forGateway As New Gateway
+        forGateway.GetTreeByKeyForGateway("gw1")
+        Dim lobby As cSPM = forGateway.SPMCollection.Cast(Of cSPM).Single(Function(s) s.SPMID = "spm1")
+        Assert.Equal(New String() {"p1", "p2"}, lobby.PanelCollection.Cast(Of cPanel).Select(Function(p) p.PanelID).OrderBy(Function(p) p).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub PasswordChangeBySessionTakesEffect()
+        Dim session As String = SessionOf("clerk", "counter")
+        Assert.True(New UserAccount().UpdatePassword(session, "till", ""))
+        Assert.False(New UserAccount().Authenticate("clerk", "counter", "127.0.0.1", "", ""))
+        Assert.Equal(session.Length, SessionOf("clerk", "till").Length)
+    End Sub
+
+    <Fact>
+    Public Sub SearchMatchesANameWithAQuoteAsText()
+        Assert.True(New cCardHolder With {.First_Name = "Pat", .Last_Name = "O'Brien"}.Save())
+        Dim infos As New CardHolderInfos
+        infos.Search("s", "", "", "O'Bri")
+        Assert.Equal(New String() {"O'Brien"}, infos.Cast(Of CardholderInfo).Select(Function(i) i.LastName).ToArray())
     End Sub
 
     <Fact>
