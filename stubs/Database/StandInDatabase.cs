@@ -13,8 +13,14 @@
 //  - by the Procedure table: one result set per row of the name, each a select over one table
 //    with a filter (DataTable expression with {n} for the n-th argument, matched as text, and
 //    "IN (SELECT column FROM table WHERE filter)"), the columns to return (a name the table
-//    lacks gives an empty column) and a sort; joins come from the Relation and Computed tables
-//    (DataColumn expressions such as Parent(rel).FirstName, of the Type given or text);
+//    lacks gives an empty column; aggregates such as Count(x) or Max(x) + 1 give one row) and a
+//    sort; joins come from the Relation and Computed tables (DataColumn expressions such as
+//    Parent(rel).FirstName, of the Type given or text). A row with an Action runs that action
+//    of the naming rule on its table; one with Touch sets that column to the current time in
+//    the rows its filter finds; one with a Form is a report (see Report), the gmt and spm
+//    forms of a report name sharing its row;
+//  - usp_GetPin (the lowest unused PIN of the length given) and usp_Counters_Messages (messages
+//    counted by the column the Counter table gives for the type);
 //  - plain queries: SELECT [TOP n] columns or count(*) FROM a table [ORDER BY sort];
 //  - usp_Authenticate, which opens a session for a user name and password that match.
 // The connection string is "Data Source=<path of the data file>", a relative path being taken
@@ -237,7 +243,21 @@ namespace StandInDatabase
                 changed = true;
                 return Authenticate(args);
             }
-            DataRow[] procedure = m_Data.Tables["Procedure"].Rows.Cast<DataRow>().Where(r => (string)r["Name"] == name).ToArray();
+            if (name.Equals("usp_GetPin", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { UnusedPin(args) };
+            if (name.Equals("usp_Counters_Messages", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { Counters(args) };
+            string form = Regex.Match(name, "^usp_GetReportMessage_.*?(gmt|spm)?$").Groups[1].Value;
+            DataRow[] procedure = m_Data.Tables["Procedure"].Rows.Cast<DataRow>()
+                .Where(r => (string)r["Name"] == name || (string)r["Name"] == name.Substring(0, name.Length - form.Length)).ToArray();
+            if (procedure.Length > 0 && procedure[0]["Action"] is string)
+                return Rule(m_Data.Tables[(string)procedure[0]["Table"]], (string)procedure[0]["Action"], args, out changed);
+            if (procedure.Length > 0 && procedure[0]["Touch"] is string)
+            {
+                foreach (DataRow row in m_Data.Tables[(string)procedure[0]["Table"]].Select(Filter((string)procedure[0]["Filter"], args)))
+                    row[(string)procedure[0]["Touch"]] = DateTime.Now;
+                changed = true;
+                return new List<DataTable>();
+            }
+            if (procedure.Length > 0 && procedure[0]["Form"] is string) return new List<DataTable> { Report(procedure[0], args, form) };
             if (procedure.Length > 0) return procedure.Select(r => Select(r, args)).ToList();
 
             string[] parts = name.Split(new[] { '_' }, 3);
@@ -361,10 +381,100 @@ namespace StandInDatabase
             DataTable table = m_Data.Tables[(string)procedure["Table"]];
             DataRow[] rows = table.Select(Filter(Convert.ToString(procedure["Filter"]), args), Convert.ToString(procedure["Sort"]));
             string[] columns = Convert.ToString(procedure["Columns"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
+            if (columns.Any(c => c.Contains("(")))
+            {
+                var totals = new DataTable(table.TableName);
+                foreach (string c in columns) totals.Columns.Add(c, typeof(object));
+                totals.Rows.Add(columns.Select(c => table.Compute(c, Filter(Convert.ToString(procedure["Filter"]), args))).ToArray());
+                return totals;
+            }
+            return Columns(table, rows, columns);
+        }
+
+        /// <summary>The rows with the columns named (a name the table lacks gives an empty column), or all columns when none are named.</summary>
+        private static DataTable Columns(DataTable table, IEnumerable<DataRow> rows, string[] columns)
+        {
             if (columns.Length == 0) return Rows(table, rows);
             var result = new DataTable(table.TableName);
             foreach (string c in columns) result.Columns.Add(c, table.Columns.Contains(c) ? table.Columns[c].DataType : typeof(string));
             foreach (DataRow r in rows) result.Rows.Add(columns.Select(c => table.Columns.Contains(c) ? r[c] : DBNull.Value).ToArray());
+            return result;
+        }
+
+        /// <summary>
+        /// A report (ReportMessages and the other report searches): the arguments are the
+        /// session, the sort field and order, then by the Form the period's start and end
+        /// (Period; the gmt and spm forms read TimeStamp_GMT or TimeStamp_SPM, the others
+        /// TimeStamp_Server) or the number of rows (Top), then one value per column in Params
+        /// (empty: any; else the row's value is one of its comma-separated values), and last,
+        /// where given, the database, whose [Name].dbo.Table is read when the data file has it.
+        /// </summary>
+        private DataTable Report(DataRow report, List<object> args, string form)
+        {
+            string[] filters = Convert.ToString(report["Params"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
+            string kind = (string)report["Form"];
+            int first = kind == "Period" ? 5 : kind == "Top" ? 4 : 3;
+            string archive = Convert.ToString(args.ElementAtOrDefault(first + filters.Length)) + ".dbo." + report["Table"];
+            DataTable table = m_Data.Tables[m_Data.Tables.Contains(archive) ? archive : (string)report["Table"]];
+            IEnumerable<DataRow> rows = table.Rows.Cast<DataRow>();
+            if (kind == "Period")
+            {
+                string time = form == "gmt" ? "TimeStamp_GMT" : form == "spm" ? "TimeStamp_SPM" : "TimeStamp_Server";
+                DateTime start = ReportTime(args[3]), end = ReportTime(args[4]);
+                rows = rows.Where(r => table.Columns.Contains(time) && r[time] is DateTime && (DateTime)r[time] >= start && (DateTime)r[time] <= end);
+            }
+            for (int i = 0; i < filters.Length; i++)
+            {
+                string column = filters[i];
+                string[] values = Convert.ToString(args.ElementAtOrDefault(first + i)).Split(',').Select(v => v.Trim()).Where(v => v != "").ToArray();
+                if (values.Length > 0) rows = rows.Where(r => values.Contains(Convert.ToString(r[column], CultureInfo.InvariantCulture), StringComparer.OrdinalIgnoreCase));
+            }
+            string sort = Convert.ToString(args.ElementAtOrDefault(1));
+            if (table.Columns.Contains(sort))
+                rows = string.Equals(Convert.ToString(args.ElementAtOrDefault(2)), "DESC", StringComparison.OrdinalIgnoreCase)
+                    ? rows.OrderByDescending(r => r[sort]) : rows.OrderBy(r => r[sort]);
+            int top;
+            if (kind == "Top" && int.TryParse(Convert.ToString(args.ElementAtOrDefault(3)), out top) && top > 0) rows = rows.Take(top);
+            return Columns(table, rows.ToList(), Convert.ToString(report["Columns"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray());
+        }
+
+        private static DateTime ReportTime(object value)
+        {
+            return DateTime.ParseExact(Convert.ToString(value), "yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
+        }
+
+        /// <summary>usp_GetPin length: the lowest PIN of that many digits that no card holder or credential holds.</summary>
+        private DataTable UnusedPin(List<object> args)
+        {
+            int length = int.Parse(Convert.ToString(args.ElementAtOrDefault(0), CultureInfo.InvariantCulture));
+            var used = new HashSet<string>(new[] { "CardHolder", "Credential" }.SelectMany(t => m_Data.Tables[t].Rows.Cast<DataRow>().Select(r => Convert.ToString(r["PIN"]))));
+            var result = new DataTable("Pin");
+            result.Columns.Add("PIN", typeof(string));
+            for (long n = 0; n < (long)Math.Pow(10, length); n++)
+            {
+                string pin = n.ToString(CultureInfo.InvariantCulture).PadLeft(length, '0');
+                if (!used.Contains(pin)) { result.Rows.Add(pin); break; }
+            }
+            return result;
+        }
+
+        /// <summary>
+        /// usp_Counters_Messages database, type, sort on the count: the messages counted by the
+        /// column the Counter table gives for the type (the count, then the value), largest
+        /// count first when sorted.
+        /// </summary>
+        private DataTable Counters(List<object> args)
+        {
+            DataRow counter = Find("Counter", "Type", args.ElementAtOrDefault(1));
+            if (counter == null) throw new InvalidOperationException("No counter of type " + args.ElementAtOrDefault(1) + " in the stand-in database.");
+            DataTable messages = m_Data.Tables["Message"];
+            DataColumn column = messages.Columns[(string)counter["Column"]];
+            var result = new DataTable("Counters");
+            result.Columns.Add("Quantity", typeof(int));
+            result.Columns.Add(column.ColumnName, column.DataType);
+            var groups = messages.Rows.Cast<DataRow>().Where(r => !(r[column] is DBNull)).GroupBy(r => r[column]);
+            if (Convert.ToString(args.ElementAtOrDefault(2)) == "1") groups = groups.OrderByDescending(g => g.Count());
+            foreach (var g in groups) result.Rows.Add(g.Count(), g.Key);
             return result;
         }
 

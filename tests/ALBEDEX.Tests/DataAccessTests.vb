@@ -149,6 +149,67 @@ Public Class DataAccessTests
     End Sub
 
     <Fact>
+    Public Sub CountsAndNextFreeCodesComeFromTheHolders()
+        Dim everyone As New CardHolderInfos
+        everyone.Search("s")
+        Dim info As New CardholderInfo
+        info.GetCardholderCount("s")
+        Assert.Equal(CLng(everyone.Count), info.CardholderCount)
+
+        Dim holder As New CardHolder With {.PinLenth = 4}
+        holder.GetUniquePin()
+        Assert.Equal("0000", holder.PIN)
+        holder.GetMaxEntraGuardCodes()
+        Assert.Equal("EG2", holder.EntraGuardID)
+        Dim credential As New Credential
+        credential.GetNextSequentialCardnumber()
+        Assert.True(credential.Cardnumber > 22222L)
+    End Sub
+
+    <Fact>
+    Public Sub GrantsAndChangesAreFoundByLastReaderAndLastModified()
+        Dim before As Date = Now.AddSeconds(-1)
+        Call New CardholderInfo().SetLastReaderUsedIn("ch2", "rdr-lab")
+        Dim atLab As New CardHolderInfos
+        atLab.GetByLastReaderUsed("rdr-lab")
+        Assert.Equal("Turing", atLab(0).LastName)
+        Assert.Equal("ag2", atLab(0).AccessGroupID)
+        Assert.True(atLab(0).TimeStamp_Server >= before)
+
+        Call New CardHolderDownloads().UpdateCardholderChangesByAccessGroupID("ag2")
+        Dim changed As New CardHolderInfos
+        changed.GetByLastModified(before)
+        Assert.Equal(New String() {"ch2"}, changed.Cast(Of CardholderInfo).Select(Function(c) c.CardholderID).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ReportSearchReturnsTheMessagesOfThePeriod()
+        Dim april As New ReportDefinition
+        april.GetByKey("rd1")
+        Assert.Equal("April access", april.Description)
+        Dim found As New ReportMessages
+        found.Search("s", april)
+        Assert.Equal(New String() {"m1", "m2"}, found.Cast(Of ReportMessage).Select(Function(m) m.MessageID).ToArray())
+
+        april.ReportType = 2
+        april.Param2 = "ch1"
+        april.ReportSortField = "TimeStamp_GMT"
+        Dim adas As New ReportMessages
+        adas.Search("s", april)
+        Assert.Equal(New String() {"m1"}, adas.Cast(Of ReportMessage).Select(Function(m) m.MessageID).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub PhotoLayoutRowSavesAndLoads()
+        Call New PhotoIDLayout With {.PhotoIDLayoutID = "pl2", .Description = "Visitor badge"}.Save()
+        Dim layout As New PhotoIDLayout
+        layout.GetByKey("pl2")
+        Assert.Equal("Visitor badge", layout.Description)
+        Assert.True(layout.Delete())
+        Assert.False(New PhotoIDLayout().GetByKeyWithChildren("pl2"))
+    End Sub
+
+    <Fact>
     Public Sub CardholderLookupsFindHoldersByNumberAndByName()
         Dim info As New CardholderInfo With {.Cardnumber = 22222}
         info.GetByCardNumber("s")

@@ -27,7 +27,7 @@ Public Class WebConfigAndMessageTests
     End Sub
 
     <Fact>
-    Public Sub MessageLoadsWithItsStatusDetailsFiltersAndClips()
+    Public Sub MessagesLoadWithTheirStatusDetailsFiltersAndClips()
         Dim copy As String = Path.Combine(Path.GetTempPath(), "quabetro-" & Guid.NewGuid().ToString("N") & ".xml")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AccessControl.xml"), copy)
         Dim settings As New Utility.AppSettings(Utility.AppSettings.Config.Database, DAC.SettingsSection)
@@ -40,6 +40,13 @@ Public Class WebConfigAndMessageTests
         Assert.Equal(2, message.MessageStatusDetailCollection.Count)
         Assert.Equal(1, message.FilterMessageTypeCollection.Count)
         Assert.Equal(1, message.VideoClipCollection.Count)
+
+        Dim messages As New Messages
+        messages.SelectBySession("s")
+        Assert.True(messages.FindByKey("m1", False))
+        Assert.Equal("v1", CType(messages.Current().VideoClipCollection(0), ALBEDEX.VideoClip).VideoClipID)
+        Assert.True(messages.FindByKey("m2", False))
+        Assert.Equal(0, messages.Current().VideoClipCollection.Count)
     End Sub
 
 End Class
