@@ -301,7 +301,7 @@ namespace StandInDatabase
                     if (action.StartsWith("GetByKey")) return WithChildren(table, existing == null ? new DataRow[0] : new[] { existing });
                     if (update.Success)
                     {
-                        foreach (DataRow row in By(table, update.Groups[2].Value, args, action)) row[update.Groups[1].Value] = args.ElementAtOrDefault(1);
+                        foreach (DataRow row in By(table, update.Groups[2].Value, args, action)) row[update.Groups[1].Value] = args.ElementAtOrDefault(1) ?? DBNull.Value;
                         changed = true;
                         return new List<DataTable>();
                     }
