@@ -379,16 +379,22 @@ namespace StandInDatabase
         private DataTable Select(DataRow procedure, List<object> args)
         {
             DataTable table = m_Data.Tables[(string)procedure["Table"]];
-            DataRow[] rows = table.Select(Filter(Convert.ToString(procedure["Filter"]), args), Convert.ToString(procedure["Sort"]));
-            string[] columns = Convert.ToString(procedure["Columns"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
+            string filter = Filter(Convert.ToString(procedure["Filter"]), args);
+            string[] columns = Names(procedure["Columns"]);
             if (columns.Any(c => c.Contains("(")))
             {
                 var totals = new DataTable(table.TableName);
                 foreach (string c in columns) totals.Columns.Add(c, typeof(object));
-                totals.Rows.Add(columns.Select(c => table.Compute(c, Filter(Convert.ToString(procedure["Filter"]), args))).ToArray());
+                totals.Rows.Add(columns.Select(c => table.Compute(c, filter)).ToArray());
                 return totals;
             }
-            return Columns(table, rows, columns);
+            return Columns(table, table.Select(filter, Convert.ToString(procedure["Sort"])), columns);
+        }
+
+        /// <summary>The comma-separated names of a Procedure table cell.</summary>
+        private static string[] Names(object list)
+        {
+            return Convert.ToString(list).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
         }
 
         /// <summary>The rows with the columns named (a name the table lacks gives an empty column), or all columns when none are named.</summary>
@@ -411,7 +417,7 @@ namespace StandInDatabase
         /// </summary>
         private DataTable Report(DataRow report, List<object> args, string form)
         {
-            string[] filters = Convert.ToString(report["Params"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
+            string[] filters = Names(report["Params"]);
             string kind = (string)report["Form"];
             int first = kind == "Period" ? 5 : kind == "Top" ? 4 : 3;
             string archive = Convert.ToString(args.ElementAtOrDefault(first + filters.Length)) + ".dbo." + report["Table"];
@@ -435,7 +441,7 @@ namespace StandInDatabase
                     ? rows.OrderByDescending(r => r[sort]) : rows.OrderBy(r => r[sort]);
             int top;
             if (kind == "Top" && int.TryParse(Convert.ToString(args.ElementAtOrDefault(3)), out top) && top > 0) rows = rows.Take(top);
-            return Columns(table, rows.ToList(), Convert.ToString(report["Columns"]).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray());
+            return Columns(table, rows.ToList(), Names(report["Columns"]));
         }
 
         private static DateTime ReportTime(object value)
@@ -541,8 +547,7 @@ namespace StandInDatabase
             if (user == null) return results;
 
             string sessionId = Guid.NewGuid().ToString();
-            m_Data.Tables["UserSession"].Rows.Add(sessionId, user["UserAccountID"], DateTime.Now.ToString("s", CultureInfo.InvariantCulture), null,
-                Convert.ToString(args.ElementAtOrDefault(2)));
+            m_Data.Tables["UserSession"].Rows.Add(sessionId, user["UserAccountID"], DateTime.Now, null, Convert.ToString(args.ElementAtOrDefault(2)));
             var session = new DataTable("Session");
             session.Columns.Add("SessionID", typeof(string));
             session.Rows.Add(sessionId);
