@@ -212,16 +212,22 @@ Public Class DAC
 
     ''' <summary>
     ''' Loads the object from usp_[Class]_[suffix] with the key and session: its row, then one
-    ''' result set per child collection. False when the key is not there.
+    ''' result set per child collection, whose rows replace the children loaded before. False when
+    ''' the key is not there.
     ''' </summary>
     Public Function LoadByKeyWithChildren(ByVal obj As ObjectBase, ByVal id As String, ByVal session As String, ByVal suffix As String) As Boolean
         If Not execReader("exec usp_" & obj.ClassName & "_" & suffix, id, session) Then Return False
         If Not mdataReader.Read() Then Return False
         LoadObject(obj)
+        Dim loaded As New List(Of CollectionBase)
         While mdataReader.NextResult()
             LoadSchema()
             While mdataReader.Read()
                 Dim children As CollectionBase = CType(CallByName(obj, Convert.ToString(mdataReader("CollectionName")), CallType.Get), CollectionBase)
+                If Not loaded.Contains(children) Then
+                    children.Clear()
+                    loaded.Add(children)
+                End If
                 Dim child As Object = Nothing
                 children.NewBaseType(child)
                 LoadObject(child)

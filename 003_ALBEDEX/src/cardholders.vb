@@ -59,7 +59,7 @@
                 Current.CardHolderTWICCollection.Add(objChild)
                 objChild = New CardHolderTWIC
 
-            Case "CardholderAccessGroupCollection"
+            Case "CardHolderAccessGroupCollection"
                 Current.CardHolderAccessGroupCollection.Add(objChild)
                 objChild = New CardHolderAccessGroup
 

@@ -5,24 +5,26 @@
 //    GetByKeyFor... (the row and its children), SelectAll (every row) and By<Column> (the rows
 //    whose column holds the first value; BySession/BySessionID: the rows of the open session's
 //    user where the table has a UserAccountID, else every row while the session is open), each
-//    list with one result set per child collection that the Child table names (each row led by
-//    CollectionName and ParentKey; a child's foreign key matches the parent's key, or the
-//    parent's ParentColumn where named); Insert, Update, Save and Delete with the values in the
-//    table's column order; Update<Column>By<Key> sets the column to the second value in the rows
+//    list with one result set per child collection that the StandIn.Child table names, in its
+//    Position order (each row led by CollectionName and ParentKey; a child's foreign key matches
+//    the parent's key, or the parent's ParentColumn where named; without a foreign key the set is
+//    empty); Insert, Update, Save and Delete with the values in the table's column order, the
+//    key being the table's primary key where the data file names one, else its first column; Update<Column>By<Key> sets the column to the second value in the rows
 //    that By<Key> finds. Any other action is no procedure;
-//  - by the Procedure table: one result set per row of the name, each a select over one table
-//    with a filter (DataTable expression with {n} for the n-th argument, matched as text, and
-//    "IN (SELECT column FROM table WHERE filter)"), the columns to return (a name the table
+//  - by the StandIn.Procedure table: one result set per row of the name, each a select over one
+//    table with a filter (DataTable expression with {n} for the n-th argument, matched as text,
+//    and "IN (SELECT column FROM table WHERE filter)"), the columns to return (a name the table
 //    lacks gives an empty column; aggregates such as Count(x) or Max(x) + 1 give one row) and a
-//    sort; joins come from the Relation and Computed tables (DataColumn expressions such as
-//    Parent(rel).FirstName, of the Type given or text). A row with an Action runs that action
-//    of the naming rule on its table; one with Touch sets that column to the current time in
-//    the rows its filter finds; one with a Form is a report (see Report), the gmt and spm
-//    forms of a report name sharing its row;
+//    sort; joins come from the StandIn.Relation and StandIn.Computed tables (DataColumn
+//    expressions such as Parent(rel).FirstName, of the Type given or text). A row with an Action
+//    runs that action of the naming rule on its table; one with Touch sets that column to the
+//    current time in the rows its filter finds; one with a Form is a report (see Report), the
+//    gmt and spm forms of a report name sharing its row;
 //  - usp_GetPin (the lowest unused PIN of the length given) and usp_Counters_Messages (messages
-//    counted by the column the Counter table gives for the type);
+//    counted by the column the StandIn.Counter table gives for the type);
 //  - plain queries: SELECT [TOP n] columns or count(*) FROM a table [ORDER BY sort];
 //  - usp_Authenticate, which opens a session for a user name and password that match.
+// The stand-in's own tables are named StandIn.<Name>, so that no class of the program meets them.
 // The connection string is "Data Source=<path of the data file>", a relative path being taken
 // from the program's folder.
 using System;
@@ -43,8 +45,6 @@ namespace StandInDatabase
         public static readonly StandInFactory Instance = new StandInFactory();
 
         public override DbConnection CreateConnection() { return new StandInConnection(); }
-        public override DbCommand CreateCommand() { return new StandInCommand(); }
-        public override DbParameter CreateParameter() { return new StandInParameter(); }
     }
 
     public sealed class StandInConnection : DbConnection
@@ -204,15 +204,15 @@ namespace StandInDatabase
             m_Parameters = parameters;
         }
 
-        /// <summary>Adds the relations and computed columns that the Relation and Computed tables describe.</summary>
+        /// <summary>Adds the relations and computed columns that the StandIn.Relation and StandIn.Computed tables describe.</summary>
         public static void AddJoins(DataSet data)
         {
-            if (data.Tables.Contains("Relation"))
-                foreach (DataRow r in data.Tables["Relation"].Rows)
+            if (data.Tables.Contains("StandIn.Relation"))
+                foreach (DataRow r in data.Tables["StandIn.Relation"].Rows)
                     data.Relations.Add((string)r["Name"], data.Tables[(string)r["ParentTable"]].Columns[(string)r["ParentColumn"]],
                         data.Tables[(string)r["ChildTable"]].Columns[(string)r["ChildColumn"]], false);
-            if (data.Tables.Contains("Computed"))
-                foreach (DataRow r in data.Tables["Computed"].Rows)
+            if (data.Tables.Contains("StandIn.Computed"))
+                foreach (DataRow r in data.Tables["StandIn.Computed"].Rows)
                     data.Tables[(string)r["Table"]].Columns.Add((string)r["Column"],
                         Type.GetType("System." + (r["Type"] as string ?? "String")), (string)r["Expression"]);
         }
@@ -221,8 +221,8 @@ namespace StandInDatabase
         public static void WithoutJoins(DataSet data, Action<DataSet> action)
         {
             var copy = data.Copy();
-            if (data.Tables.Contains("Computed"))
-                foreach (DataRow r in copy.Tables["Computed"].Rows.Cast<DataRow>().Reverse())
+            if (data.Tables.Contains("StandIn.Computed"))
+                foreach (DataRow r in copy.Tables["StandIn.Computed"].Rows.Cast<DataRow>().Reverse())
                     copy.Tables[(string)r["Table"]].Columns.Remove((string)r["Column"]);
             copy.Relations.Clear();
             action(copy);
@@ -246,7 +246,7 @@ namespace StandInDatabase
             if (name.Equals("usp_GetPin", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { UnusedPin(args) };
             if (name.Equals("usp_Counters_Messages", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { Counters(args) };
             string form = Regex.Match(name, "^usp_GetReportMessage_.*?(gmt|spm)?$").Groups[1].Value;
-            DataRow[] procedure = m_Data.Tables["Procedure"].Rows.Cast<DataRow>()
+            DataRow[] procedure = m_Data.Tables["StandIn.Procedure"].Rows.Cast<DataRow>()
                 .Where(r => (string)r["Name"] == name || (string)r["Name"] == name.Substring(0, name.Length - form.Length)).ToArray();
             if (procedure.Length > 0 && procedure[0]["Action"] is string)
                 return Rule(m_Data.Tables[(string)procedure[0]["Table"]], (string)procedure[0]["Action"], args, out changed);
@@ -276,7 +276,7 @@ namespace StandInDatabase
         private List<DataTable> Rule(DataTable table, string action, List<object> args, out bool changed)
         {
             changed = false;
-            DataColumn key = table.Columns[0];
+            DataColumn key = Key(table);
             DataRow existing = args.Count > 0 ? Find(table.TableName, key.ColumnName, args[0]) : null;
             Match update = Regex.Match(action, "^Update(\\w+)By(\\w+)$");
             switch (action)
@@ -337,6 +337,12 @@ namespace StandInDatabase
             if (row == null) table.Rows.Add(target);
         }
 
+        /// <summary>The key column: the table's primary key where the data file names one, else its first column.</summary>
+        private static DataColumn Key(DataTable table)
+        {
+            return table.PrimaryKey.Length > 0 ? table.PrimaryKey[0] : table.Columns[0];
+        }
+
         private static DataTable Rows(DataTable table, IEnumerable<DataRow> rows)
         {
             var result = new DataTable(table.TableName);
@@ -349,18 +355,18 @@ namespace StandInDatabase
         private List<DataTable> WithChildren(DataTable table, DataRow[] parents)
         {
             var results = new List<DataTable> { Rows(table, parents) };
-            if (!m_Data.Tables.Contains("Child")) return results;
-            foreach (DataRow child in m_Data.Tables["Child"].Select("ParentTable = '" + table.TableName + "'", "Position"))
+            if (!m_Data.Tables.Contains("StandIn.Child")) return results;
+            foreach (DataRow child in m_Data.Tables["StandIn.Child"].Select("ParentTable = '" + table.TableName + "'", "Position"))
             {
                 DataTable childTable = m_Data.Tables[(string)child["ChildTable"]];
-                string foreignKey = (string)child["ForeignKey"];
+                string foreignKey = Convert.ToString(child["ForeignKey"]);
                 string parentColumn = Convert.ToString(child["ParentColumn"]);
                 DataTable set = Rows(childTable, new DataRow[0]);
                 set.Columns.Add("CollectionName", typeof(string)).SetOrdinal(0);
                 set.Columns.Add("ParentKey", typeof(string)).SetOrdinal(1);
-                foreach (DataRow parent in parents)
+                foreach (DataRow parent in foreignKey == "" ? new DataRow[0] : parents)
                 {
-                    string parentKey = Convert.ToString(parent[0]);
+                    string parentKey = Convert.ToString(parent[Key(table)]);
                     string match = parentColumn == "" ? parentKey : Convert.ToString(parent[parentColumn]);
                     foreach (DataRow row in childTable.Rows)
                     {
@@ -375,7 +381,7 @@ namespace StandInDatabase
             return results;
         }
 
-        /// <summary>A select that the Procedure table describes.</summary>
+        /// <summary>A select that the StandIn.Procedure table describes.</summary>
         private DataTable Select(DataRow procedure, List<object> args)
         {
             DataTable table = m_Data.Tables[(string)procedure["Table"]];
@@ -391,7 +397,7 @@ namespace StandInDatabase
             return Columns(table, table.Select(filter, Convert.ToString(procedure["Sort"])), columns);
         }
 
-        /// <summary>The comma-separated names of a Procedure table cell.</summary>
+        /// <summary>The comma-separated names of a StandIn.Procedure table cell.</summary>
         private static string[] Names(object list)
         {
             return Convert.ToString(list).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(c => c.Trim()).ToArray();
@@ -466,12 +472,12 @@ namespace StandInDatabase
 
         /// <summary>
         /// usp_Counters_Messages database, type, sort on the count: the messages counted by the
-        /// column the Counter table gives for the type (the count, then the value), largest
+        /// column the StandIn.Counter table gives for the type (the count, then the value), largest
         /// count first when sorted.
         /// </summary>
         private DataTable Counters(List<object> args)
         {
-            DataRow counter = Find("Counter", "Type", args.ElementAtOrDefault(1));
+            DataRow counter = Find("StandIn.Counter", "Type", args.ElementAtOrDefault(1));
             if (counter == null) throw new InvalidOperationException("No counter of type " + args.ElementAtOrDefault(1) + " in the stand-in database.");
             DataTable messages = m_Data.Tables["Message"];
             DataColumn column = messages.Columns[(string)counter["Column"]];
@@ -494,7 +500,7 @@ namespace StandInDatabase
             filter = Regex.Replace(filter, @"\{(\d+)\}(%?)'", m =>
             {
                 object arg = args.ElementAtOrDefault(int.Parse(m.Groups[1].Value));
-                string text = Convert.ToString(arg is DateTime ? ((DateTime)arg).ToString("s") : arg, CultureInfo.InvariantCulture).Replace("'", "''");
+                string text = Convert.ToString(arg is DateTime ? ((DateTime)arg).ToString("yyyy-MM-ddTHH:mm:ss.fffffff") : arg, CultureInfo.InvariantCulture).Replace("'", "''");
                 if (m.Groups[2].Length > 0) text = Regex.Replace(text, @"[\[\]*%]", c => "[" + c.Value + "]");
                 return text + m.Groups[2].Value + "'";
             });
@@ -565,7 +571,7 @@ namespace StandInDatabase
             return results;
         }
 
-        /// <summary>Reads a comma-separated argument list: 'text', numbers, NULL, 0x hex, @parameter.</summary>
+        /// <summary>Reads a comma-separated argument list: 'text', numbers, NULL, @parameter.</summary>
         private List<object> ParseArguments(string text)
         {
             var args = new List<object>();
@@ -574,9 +580,8 @@ namespace StandInDatabase
             {
                 while (i < text.Length && (char.IsWhiteSpace(text[i]) || text[i] == ',')) i++;
                 if (i >= text.Length) break;
-                if (text[i] == '\'' || ((text[i] == 'N' || text[i] == 'n') && i + 1 < text.Length && text[i + 1] == '\''))
+                if (text[i] == '\'')
                 {
-                    if (text[i] != '\'') i++;
                     var value = new StringBuilder();
                     for (i++; i < text.Length; i++)
                     {

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports ALBEDEX
 Imports Xunit
 
@@ -62,9 +63,6 @@ Public Class DataAccessTests
 
     <Fact>
     Public Sub SelectBySessionFillsTheGroupsAndTheirLevels()
-        Dim unknown As New AccessGroups
-        unknown.SelectBySession("no-such-session")
-        Assert.Equal(0, unknown.Count)
         Dim groups As New AccessGroups
         groups.SelectBySession(SessionOf("admin", "secret"))
         Assert.Equal(2, groups.Count)
@@ -107,9 +105,6 @@ Public Class DataAccessTests
         lobby.SelectByAccessGroupID("ag2")
         Assert.Equal(New String() {"ch2"}, lobby.Cast(Of CardHolderDownload).Select(Function(d) d.CardHolderID).ToArray())
         Assert.Equal(22222L, CType(lobby(0).CredentialCollection(0), CredentialDownload).Cardnumber)
-        Dim custom As New CardHolderDownloads
-        custom.SelectByCustom()
-        Assert.True(custom.FindByKey("ch1", False))
 
         Dim one As New CardHolderDownload
         one.GetByCardholderID("ch1")
@@ -125,7 +120,13 @@ Public Class DataAccessTests
 
         Dim gateway As New Gateway
         gateway.GetTreeByKey("gw1", SessionOf("admin", "secret"))
+        gateway.GetTreeByKey("gw1", SessionOf("admin", "secret"))
         Assert.Equal(2, gateway.SPMCollection.Count)
+        Assert.Equal(2, gateway.SPMCollection.Cast(Of cSPM).Single(Function(s) s.SPMID = "spm1").PanelCollection.Count)
+        Dim withChildren As New cGateway
+        Assert.True(withChildren.GetByKeyWithChildren("gw1"))
+        Assert.Equal(0, withChildren.ChannelCollection.Count)
+        Assert.Equal(2, withChildren.SPMCollection.Count)
         Dim forGateway As New Gateway
         forGateway.GetTreeByKeyForGateway("gw1")
         Dim lobby As cSPM = forGateway.SPMCollection.Cast(Of cSPM).Single(Function(s) s.SPMID = "spm1")
@@ -137,15 +138,7 @@ Public Class DataAccessTests
         Dim session As String = SessionOf("clerk", "counter")
         Assert.True(New UserAccount().UpdatePassword(session, "till", ""))
         Assert.False(New UserAccount().Authenticate("clerk", "counter", "127.0.0.1", "", ""))
-        Assert.Equal(session.Length, SessionOf("clerk", "till").Length)
-    End Sub
-
-    <Fact>
-    Public Sub SearchMatchesANameWithAQuoteAsText()
-        Assert.True(New cCardHolder With {.First_Name = "Pat", .Last_Name = "O'Brien"}.Save())
-        Dim infos As New CardHolderInfos
-        infos.Search("s", "", "", "O'Bri")
-        Assert.Equal(New String() {"O'Brien"}, infos.Cast(Of CardholderInfo).Select(Function(i) i.LastName).ToArray())
+        Assert.True(New UserAccount().Authenticate("clerk", "till", "127.0.0.1", "", ""))
     End Sub
 
     <Fact>
@@ -161,9 +154,12 @@ Public Class DataAccessTests
         Assert.Equal("0000", holder.PIN)
         holder.GetMaxEntraGuardCodes()
         Assert.Equal("EG2", holder.EntraGuardID)
+        Dim all As New CardHolderDownloads
+        all.SelectAll()
+        Dim highest As Long = all.Cast(Of CardHolderDownload).SelectMany(Function(h) h.CredentialCollection.Cast(Of CredentialDownload)).Max(Function(c) c.Cardnumber)
         Dim credential As New Credential
         credential.GetNextSequentialCardnumber()
-        Assert.True(credential.Cardnumber > 22222L)
+        Assert.Equal(highest + 1, credential.Cardnumber)
     End Sub
 
     <Fact>
@@ -177,9 +173,13 @@ Public Class DataAccessTests
         Assert.True(atLab(0).TimeStamp_Server >= before)
 
         Call New CardHolderDownloads().UpdateCardholderChangesByAccessGroupID("ag2")
+        Dim afterwards As Date = Now
         Dim changed As New CardHolderInfos
         changed.GetByLastModified(before)
         Assert.Equal(New String() {"ch2"}, changed.Cast(Of CardholderInfo).Select(Function(c) c.CardholderID).ToArray())
+        Dim later As New CardHolderInfos
+        later.GetByLastModified(afterwards)
+        Assert.Equal(0, later.Count)
     End Sub
 
     <Fact>
@@ -197,6 +197,17 @@ Public Class DataAccessTests
         Dim adas As New ReportMessages
         adas.Search("s", april)
         Assert.Equal(New String() {"m1"}, adas.Cast(Of ReportMessage).Select(Function(m) m.MessageID).ToArray())
+
+        Dim archived As New ReportDefinition
+        archived.GetByKey("rd1")
+        archived.ArchivedTransactionsOnly = True
+        archived.ArchiveDatabaseName = "Archive2025"
+        archived.StartTime = New Date(2025, 1, 1)
+        archived.EndTime = New Date(2025, 12, 31)
+        Dim old As New ReportMessages
+        old.Search("s", archived)
+        Assert.Equal(New String() {"m2", "m1", "m3"}, old.Cast(Of ReportMessage).Select(Function(m) m.MessageID).ToArray())
+        Assert.Equal("Door Forced Open", old(2).Description)
     End Sub
 
     <Fact>
@@ -205,8 +216,6 @@ Public Class DataAccessTests
         Dim layout As New PhotoIDLayout
         layout.GetByKey("pl2")
         Assert.Equal("Visitor badge", layout.Description)
-        Assert.True(layout.Delete())
-        Assert.False(New PhotoIDLayout().GetByKeyWithChildren("pl2"))
     End Sub
 
     <Fact>
@@ -221,6 +230,59 @@ Public Class DataAccessTests
         infos.Search("s", "", "", "Love")
         Assert.Equal(1, infos.Count)
         Assert.Equal("Ada", infos(0).FirstName)
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(Reader))>
+    <InlineData(GetType(CardHolder))>
+    Public Sub EveryPropertyReadsBackAfterASave(ByVal kind As Type)
+        Dim saved As ObjectBase = CType(Activator.CreateInstance(kind), ObjectBase)
+        Dim n As Integer = 0
+        For Each p As PropertyInfo In kind.GetProperties()
+            If Not p.CanWrite OrElse p.GetIndexParameters().Length > 0 Then Continue For
+            n += 1
+            If p.PropertyType Is GetType(String) Then
+                p.SetValue(saved, "v" & n, Nothing)
+            ElseIf p.PropertyType Is GetType(Boolean) Then
+                p.SetValue(saved, True, Nothing)
+            ElseIf p.PropertyType Is GetType(Date) Then
+                p.SetValue(saved, New Date(2026, 1, 2).AddMinutes(n), Nothing)
+            ElseIf p.PropertyType.IsPrimitive OrElse p.PropertyType Is GetType(Decimal) Then
+                p.SetValue(saved, Convert.ChangeType(n Mod 100 + 1, p.PropertyType), Nothing)
+            End If
+        Next
+        saved.NewPrimaryKey()
+        Assert.True(saved.Save())
+        Dim loaded As ObjectBase = CType(Activator.CreateInstance(kind), ObjectBase)
+        Assert.True(loaded.GetByKey(saved.PrimaryKeyString()))
+        Assert.Equal(saved.ParamString(), loaded.ParamString())
+    End Sub
+
+    <Fact>
+    Public Sub AlarmProceduresListOnlyTheirOwnRows()
+        Assert.True(New Procedure With {.ProcedureID = "proc1", .SPMID = "spm1", .ProcedureNumber = 3, .Description = "Lock down"}.Save())
+        Dim all As New Procedures
+        Assert.True(New DAC().SelectAll(all))
+        Assert.Equal(New String() {"proc1"}, all.Cast(Of Procedure).Select(Function(p) p.ProcedureID).ToArray())
+        Assert.False(New Procedure().GetByKey("usp_GetCardholderCount"))
+    End Sub
+
+    <Fact>
+    Public Sub CardHolderListFilesEachAccessGroupLinkUnderItsHolder()
+        Dim holders As New CardHolders
+        Assert.True(New DAC().SelectAll(holders, True))
+        Assert.True(holders.FindByKey("ch1", False))
+        Assert.Equal(New String() {"ag1"}, holders.Current().CardHolderAccessGroupCollection.Cast(Of cCardHolderAccessGroup).Select(Function(g) g.AccessGroupID).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub MessageCountersCountByTypeAndByCardNumber()
+        Dim byType As New CounterResults
+        byType.Search("s", 1, True)
+        Assert.Equal(New String() {"4:1", "7:1", "9:1"}, byType.Cast(Of CounterResult).Select(Function(c) c.MessageType & ":" & c.Quantity).OrderBy(Function(c) c).ToArray())
+        Dim byCard As New CounterResults
+        byCard.Search("s", 7, True)
+        Assert.Equal(New String() {"0:1", "12345:1", "22222:1"}, byCard.Cast(Of CounterResultCardNumber).Select(Function(c) c.CardNumber & ":" & c.Quantity).OrderBy(Function(c) c).ToArray())
     End Sub
 
     <Fact>

@@ -462,27 +462,13 @@ namespace RenbeTra.SmartPropertyGrid
 
     public class CommitChangesEventArgs : EventArgs
     {
-        public CommitChangesEventArgs(PropertyEnumerator propEnum, object value, bool multiple)
-        {
-            Value = value;
-        }
-
-        public object Value { get; private set; }
+        public CommitChangesEventArgs(PropertyEnumerator propEnum, object value, bool multiple) { }
     }
 
     public class ValueValidationEventArgs : EventArgs
     {
         public ValueValidationEventArgs(PropertyEnumerator propEnum, PropertyEnumerator errorContext, object value,
-            PropertyValue.ValueValidationResult result, Exception exception = null)
-        {
-            Value = value;
-            ValueValidationResult = result;
-            Exception = exception;
-        }
-
-        public object Value { get; private set; }
-        public PropertyValue.ValueValidationResult ValueValidationResult { get; private set; }
-        public Exception Exception { get; private set; }
+            PropertyValue.ValueValidationResult result, Exception exception = null) { }
     }
 
     public class PropertyChangedEventArgs : EventArgs
@@ -554,7 +540,6 @@ namespace RenbeTra.SmartPropertyGrid
         public IList<Property> Properties { get { return m_Properties; } }
 
         public event EventHandler<PropertyChangedEventArgs> PropertyChanged;
-        public event EventHandler<ValueValidationEventArgs> ValueValidation;
 
         /// <summary>Adds a row that shows and edits one property of the target.</summary>
         public PropertyEnumerator AppendProperty(string label, object target, string propertyName, PropertyLook look = null, PropertyFeel feel = null)
@@ -607,10 +592,7 @@ namespace RenbeTra.SmartPropertyGrid
 
         public void NotifyEndCommitChanges(CommitChangesEventArgs e) { if (m_CommitDepth > 0) m_CommitDepth--; }
 
-        public void NotifyValueValidation(ValueValidationEventArgs e)
-        {
-            if (ValueValidation != null) ValueValidation(this, e);
-        }
+        public void NotifyValueValidation(ValueValidationEventArgs e) { }
 
         public void NotifyPropertyChanged(PropertyChangedEventArgs e)
         {
