@@ -20,8 +20,9 @@
 //    runs that action of the naming rule on its table; one with Touch sets that column to the
 //    current time in the rows its filter finds; one with a Form is a report (see Report), the
 //    gmt and spm forms of a report name sharing its row;
-//  - usp_GetPin (the lowest unused PIN of the length given) and usp_Counters_Messages (messages
-//    counted by the column the StandIn.Counter table gives for the type);
+//  - usp_GetPin (the lowest unused PIN of the length given), usp_Counters_Messages (messages
+//    counted by the column the StandIn.Counter table gives for the type) and the reader access
+//    reports usp_ReaderAccessReport[Master]_GetAll/_GetByKey (see ReaderAccess);
 //  - plain queries: SELECT [TOP n] columns or count(*) FROM a table [ORDER BY sort];
 //  - usp_Authenticate, which opens a session for a user name and password that match.
 // The stand-in's own tables are named StandIn.<Name>, so that no class of the program meets them.
@@ -245,6 +246,8 @@ namespace StandInDatabase
             }
             if (name.Equals("usp_GetPin", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { UnusedPin(args) };
             if (name.Equals("usp_Counters_Messages", StringComparison.OrdinalIgnoreCase)) return new List<DataTable> { Counters(args) };
+            Match access = Regex.Match(name, "^usp_ReaderAccessReport(Master)?_(GetAll|GetByKey)$", RegexOptions.IgnoreCase);
+            if (access.Success) return new List<DataTable> { ReaderAccess(args, access.Groups[1].Success, access.Groups[2].Value == "GetByKey") };
             string form = Regex.Match(name, "^usp_GetReportMessage_.*?(gmt|spm)?$").Groups[1].Value;
             DataRow[] procedure = m_Data.Tables["StandIn.Procedure"].Rows.Cast<DataRow>()
                 .Where(r => (string)r["Name"] == name || (string)r["Name"] == name.Substring(0, name.Length - form.Length)).ToArray();
@@ -268,9 +271,15 @@ namespace StandInDatabase
 
         private DataRow Find(string table, string column, object value)
         {
-            if (!m_Data.Tables.Contains(table)) return null;
+            return Matching(table, column, value).FirstOrDefault();
+        }
+
+        /// <summary>The rows of the table whose column holds the value, compared as text.</summary>
+        private IEnumerable<DataRow> Matching(string table, string column, object value)
+        {
+            if (!m_Data.Tables.Contains(table)) return new DataRow[0];
             return m_Data.Tables[table].Rows.Cast<DataRow>()
-                .FirstOrDefault(r => string.Equals(Convert.ToString(r[column]), Convert.ToString(value), StringComparison.OrdinalIgnoreCase));
+                .Where(r => string.Equals(Convert.ToString(r[column]), Convert.ToString(value), StringComparison.OrdinalIgnoreCase));
         }
 
         private List<DataTable> Rule(DataTable table, string action, List<object> args, out bool changed)
@@ -416,20 +425,21 @@ namespace StandInDatabase
         /// <summary>
         /// A report (ReportMessages and the other report searches): the arguments are the
         /// session, the sort field and order, then by the Form the period's start and end
-        /// (Period; the gmt and spm forms read TimeStamp_GMT or TimeStamp_SPM, the others
-        /// TimeStamp_Server) or the number of rows (Top), then one value per column in Params
-        /// (empty: any; else the row's value is one of its comma-separated values), and last,
-        /// where given, the database, whose [Name].dbo.Table is read when the data file has it.
+        /// (Period and WorkHours; the gmt and spm forms read TimeStamp_GMT or TimeStamp_SPM, the
+        /// others TimeStamp_Server), the number of rows (Top) or neither (List), then one value per
+        /// column in Params (empty: any; else the row's value is one of its comma-separated
+        /// values), and last, where given, the database, whose [Name].dbo.Table is read when the
+        /// data file has it. WorkHours sorts and returns the work hours of the rows found.
         /// </summary>
         private DataTable Report(DataRow report, List<object> args, string form)
         {
             string[] filters = Names(report["Params"]);
             string kind = (string)report["Form"];
-            int first = kind == "Period" ? 5 : kind == "Top" ? 4 : 3;
+            int first = kind == "Top" ? 4 : kind == "List" ? 3 : 5;
             string archive = Convert.ToString(args.ElementAtOrDefault(first + filters.Length)) + ".dbo." + report["Table"];
             DataTable table = m_Data.Tables[m_Data.Tables.Contains(archive) ? archive : (string)report["Table"]];
             IEnumerable<DataRow> rows = table.Rows.Cast<DataRow>();
-            if (kind == "Period")
+            if (first == 5)
             {
                 string time = form == "gmt" ? "TimeStamp_GMT" : form == "spm" ? "TimeStamp_SPM" : "TimeStamp_Server";
                 DateTime start = ReportTime(args[3]), end = ReportTime(args[4]);
@@ -441,6 +451,11 @@ namespace StandInDatabase
                 string[] values = Convert.ToString(args.ElementAtOrDefault(first + i)).Split(',').Select(v => v.Trim()).Where(v => v != "").ToArray();
                 if (values.Length > 0) rows = rows.Where(r => values.Contains(Convert.ToString(r[column], CultureInfo.InvariantCulture), StringComparer.OrdinalIgnoreCase));
             }
+            if (kind == "WorkHours")
+            {
+                table = WorkHours(rows);
+                rows = table.Rows.Cast<DataRow>();
+            }
             string sort = Convert.ToString(args.ElementAtOrDefault(1));
             if (table.Columns.Contains(sort))
                 rows = string.Equals(Convert.ToString(args.ElementAtOrDefault(2)), "DESC", StringComparison.OrdinalIgnoreCase)
@@ -448,6 +463,88 @@ namespace StandInDatabase
             int top;
             if (kind == "Top" && int.TryParse(Convert.ToString(args.ElementAtOrDefault(3)), out top) && top > 0) rows = rows.Take(top);
             return Columns(table, rows.ToList(), Names(report["Columns"]));
+        }
+
+        /// <summary>
+        /// Work hours (report 256): per card holder and day, the holder's first and last message
+        /// (swipe in, swipe out), the hours and the minutes between them, the card number and names.
+        /// </summary>
+        private static DataTable WorkHours(IEnumerable<DataRow> messages)
+        {
+            var result = new DataTable("WorkHour");
+            foreach (string c in new[] { "WorkHourDay", "FirstSwipeIn", "LastSwipeOut" }) result.Columns.Add(c, typeof(DateTime));
+            result.Columns.Add("WorkHours", typeof(decimal));
+            result.Columns.Add("WorkMinute", typeof(int));
+            result.Columns.Add("Cardnumber", typeof(long));
+            foreach (string c in new[] { "LastName", "FirstName", "MiddleName", "CardHolderID" }) result.Columns.Add(c, typeof(string));
+            var days = messages.Where(r => Convert.ToString(r["CardHolderID"]) != "" && r["TimeStamp_Server"] is DateTime)
+                .OrderBy(r => (DateTime)r["TimeStamp_Server"])
+                .GroupBy(r => new { Holder = (string)r["CardHolderID"], Day = ((DateTime)r["TimeStamp_Server"]).Date });
+            foreach (var day in days)
+            {
+                DataRow first = day.First(), last = day.Last();
+                TimeSpan span = (DateTime)last["TimeStamp_Server"] - (DateTime)first["TimeStamp_Server"];
+                result.Rows.Add(day.Key.Day, first["TimeStamp_Server"], last["TimeStamp_Server"], Math.Round((decimal)span.TotalHours, 2),
+                    (int)span.TotalMinutes, first["CardNumber"], first["LastName"], first["FirstName"], first["MiddleName"], day.Key.Holder);
+            }
+            return result;
+        }
+
+        /// <summary>
+        /// usp_ReaderAccessReport_GetAll session, or _GetByKey session, reader: one row per card
+        /// holder credential and reader that the levels of the holder's access group grant
+        /// through their reader schedules, one per interval of the schedule, in the columns
+        /// Report.vb reads. The Master forms take the reader schedules' master schedules.
+        /// </summary>
+        private DataTable ReaderAccess(List<object> args, bool master, bool byKey)
+        {
+            string schedules = master ? "MasterSchedule" : "Schedule", key = schedules + "ID";
+            var result = new DataTable("ReaderAccess");
+            foreach (string c in new[] { "GatewayDescription", "SPMDescription", "PanelDescription", "AccessGroupDescription", "AccessLevelDescription",
+                "ReaderDescription", "First_Name", "Middle_Name", "Last_Name" }) result.Columns.Add(c, typeof(string));
+            result.Columns.Add("CardNumber", typeof(long));
+            foreach (string c in new[] { "ScheduleDescription", "ReaderID", "CardStatusDescription" }) result.Columns.Add(c, typeof(string));
+            foreach (string c in new[] { "Time_Start", "Time_End" }) result.Columns.Add(c, typeof(int));
+            string[] days = { "Mask_Sunday", "Mask_Monday", "Mask_Tuesday", "Mask_Wednesday", "Mask_Thursday", "Mask_Friday", "Mask_Saturday" };
+            foreach (string c in days) result.Columns.Add(c, typeof(bool));
+            result.Columns.Add("ScheduleMode", typeof(int));
+            result.Columns.Add("Imprint", typeof(string));
+            foreach (DataRow credential in m_Data.Tables["Credential"].Rows)
+            {
+                DataRow holder = Find("CardHolder", "CardHolderID", credential["CardHolderID"]);
+                if (holder == null) continue;
+                DataRow group = Find("AccessGroup", "AccessGroupID", holder["AccessGroupID"]);
+                DataRow status = Find("CardStatus", "CardStatusID", credential["CardStatusID"]);
+                foreach (DataRow link in Matching("AccessGroupAccessLevel", "AccessGroupID", holder["AccessGroupID"]))
+                {
+                    DataRow level = Find("AccessLevel", "AccessLevelID", link["AccessLevelID"]);
+                    foreach (DataRow grant in Matching("AccessLevelReaderSchedule", "AccessLevelID", link["AccessLevelID"]))
+                    {
+                        DataRow schedule = Find(schedules, key, grant[key]), reader = Find("Reader", "ReaderID", grant["ReaderID"]);
+                        if (schedule == null || reader == null || byKey && Find("Reader", "ReaderID", args.ElementAtOrDefault(1)) != reader) continue;
+                        DataRow panel = Find("Panel", "PanelID", reader["PanelID"]);
+                        DataRow spm = panel == null ? null : Find("SPM", "SPMID", panel["SPMID"]);
+                        DataRow gateway = spm == null ? null : Find("Gateway", "GatewayID", spm["GatewayID"]);
+                        foreach (DataRow interval in Matching(schedules + "Interval", key, grant[key]).DefaultIfEmpty())
+                        {
+                            var values = new List<object> { Value(gateway, "Description"), Value(spm, "Description"), Value(panel, "Description"),
+                                Value(group, "Description"), Value(level, "Description"), reader["Description"], holder["First_Name"],
+                                holder["Middle_Name"], holder["Last_Name"], credential["Cardnumber"], schedule["Description"], reader["ReaderID"],
+                                Value(status, "Description"), Value(interval, "Time_Start"), Value(interval, "Time_End") };
+                            values.AddRange(days.Select(d => Value(interval, d)));
+                            values.Add(schedule["ScheduleMode"]);
+                            values.Add(credential["Imprint"]);
+                            result.Rows.Add(values.ToArray());
+                        }
+                    }
+                }
+            }
+            return result;
+        }
+
+        private static object Value(DataRow row, string column)
+        {
+            return row == null ? DBNull.Value : row[column];
         }
 
         private static DateTime ReportTime(object value)

@@ -279,10 +279,10 @@ Public Class DataAccessTests
     Public Sub MessageCountersCountByTypeAndByCardNumber()
         Dim byType As New CounterResults
         byType.Search("s", 1, True)
-        Assert.Equal(New String() {"4:1", "7:1", "9:1"}, byType.Cast(Of CounterResult).Select(Function(c) c.MessageType & ":" & c.Quantity).OrderBy(Function(c) c).ToArray())
+        Assert.Equal(New String() {"4:1", "7:6", "9:2"}, byType.Cast(Of CounterResult).Select(Function(c) c.MessageType & ":" & c.Quantity).OrderBy(Function(c) c).ToArray())
         Dim byCard As New CounterResults
         byCard.Search("s", 7, True)
-        Assert.Equal(New String() {"0:1", "12345:1", "22222:1"}, byCard.Cast(Of CounterResultCardNumber).Select(Function(c) c.CardNumber & ":" & c.Quantity).OrderBy(Function(c) c).ToArray())
+        Assert.Equal(New String() {"0:1", "12345:4", "22222:4"}, byCard.Cast(Of CounterResultCardNumber).Select(Function(c) c.CardNumber & ":" & c.Quantity).OrderBy(Function(c) c).ToArray())
     End Sub
 
     <Fact>

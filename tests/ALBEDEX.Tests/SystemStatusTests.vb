@@ -23,6 +23,19 @@ Public Class SystemStatusTests
         Assert.EndsWith(" MB", status.WorkingMemory)
         Assert.Equal("2", status.TotalPhotos)
         Assert.Equal("4.2", status.DatabaseVersion)
+        Dim holders As New CardholderInfo
+        holders.GetCardholderCount("s")
+        Assert.Equal(CStr(holders.CardholderCount), status.CardholderCount)
+        Assert.Equal("9", status.MessageTableCount)
+        Assert.Equal("1", status.TotalVideos)
+
+        Dim holder As New cCardHolder With {.Last_Name = "Counted"}
+        Assert.True(holder.Save())
+        Assert.True(New cCredential With {.CredentialID = "cr-counted", .CardHolderID = holder.CardHolderID, .Cardnumber = 77777}.Save())
+        Dim before As Integer = CInt(status.CredentialCount)
+        status.InitializeSystemStatus()
+        Assert.Equal(CStr(holders.CardholderCount + 1), status.CardholderCount)
+        Assert.Equal(CStr(before + 1), status.CredentialCount)
     End Sub
 
     <Fact>
