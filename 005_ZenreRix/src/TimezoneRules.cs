@@ -15,10 +15,10 @@ namespace ZenreRix
             // The id must match a time zone installed on the machine; an unknown id throws instead
             // of returning null.
             TimeZoneInfo timeZone = TimeZoneInfo.FindSystemTimeZoneById(timeZoneName);
-            // The rule is chosen by today's date, and its transitions are then applied to the
-            // requested year.
+            // The rule is the one that covers the requested year and moves the clock, and its
+            // transitions are then applied to that year.
             TimeZoneInfo.AdjustmentRule adjustmentRule = timeZone.GetAdjustmentRules()
-                .FirstOrDefault(rule => rule.DateStart <= DateTime.Today && rule.DateEnd >= DateTime.Today);
+                .FirstOrDefault(rule => rule.DateStart.Year <= year && rule.DateEnd.Year >= year && rule.DaylightDelta != TimeSpan.Zero);
 
             if (adjustmentRule != null)
             {
@@ -28,7 +28,7 @@ namespace ZenreRix
                 return new DaylightTime(start, end, adjustmentRule.DaylightDelta);
             }
 
-            // Null means no rule covers today, which callers treat as no daylight saving.
+            // Null means no rule moves the clock in that year, which callers treat as no daylight saving.
             return null; // No daylight saving time
         }
 

@@ -190,7 +190,7 @@ namespace PXLCommV3Tester
 
         private void CtlrStatus()
         {
-            var cmd = new CtlrStatusCmd { Controller = (byte)numUnit.Value };
+            var cmd = new CtlrStatusCmd { Controller = byte.Parse(numUnit.Text) };
             byte[] packet = SendAndWait(cmd);
             if (packet == null) return;
             var reply = new CtlrStatusResponse(packet);

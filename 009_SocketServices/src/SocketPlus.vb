@@ -249,7 +249,10 @@ Public Class SocketPlus
     Private Function BeginReceive(ByRef state As SocketStateObject, Optional ByVal offset As Integer = 0) As Boolean
 
         Try
-            If state IsNot _ReceiveState Then _ReceiveState = state : state.ChangeCrypto(_CryptoConfig)
+            If state IsNot _ReceiveState Then
+                _ReceiveState = state
+                state.ChangeCrypto(_CryptoConfig)
+            End If
             state.Socket.BeginReceive(state.buffer, offset, BUFFER_SIZE - offset, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
             Connected = True
             Return True
@@ -746,11 +749,18 @@ Public Class SocketStateObject
 
                     End If
 
-                Loop While Offset > IndexStop + HeaderPackageLength
+                Loop While Not LengthIsSet() And HeaderIsComplete()
 
                 If IndexStop = Offset Then
                     ResetBuffer()
-
+                Else
+                    ' The unread tail (a cut header, or a frame still coming in) moves to the
+                    ' buffer's start, so the next receive has room.
+                    Dim tailStart As Integer = If(LengthIsSet(), IndexStart, IndexStop)
+                    Array.Copy(buffer, tailStart, buffer, 0, Offset - tailStart)
+                    Offset -= tailStart
+                    IndexStart -= tailStart
+                    IndexStop -= tailStart
                 End If
 
             Else

@@ -88,6 +88,45 @@ Public Class SocketTests
     End Sub
 
     <Fact>
+    Public Sub ThousandsOfSmallRequestsSentBackToBackAllArrive()
+        Dim config As New SymmetricCrypterConfig With {.CRYPTOGRAPHY_TYPE = CInt(SymmetricCrypter.eCryptAlgorithm.TripleDES), .CRYPTOGRAPHY_KEY_SIZE = 192}
+        Dim server As New ServerEnd
+        Dim raw As New TcpClient("127.0.0.1", server.Port)
+        server.Accept()
+        server.Plus.ChangeCrypto(config)
+
+        ' The frames as SocketPlus sends them, written in one go. A first request sized so that the
+        ' next frame's header is cut by the end of the receive buffer (61440 bytes), then 3000 small ones.
+        Dim crypter As New SymmetricCrypter(config)
+        Dim frames As New MemoryStream
+        Dim filler As Integer = 60800
+        Do While Frame(crypter, New RemoteRequest With {.PrimaryKey = "first", .TransferObject = New Byte(filler) {}}).Length < 61432
+            filler += 1
+        Loop
+        Dim first As Byte() = Frame(crypter, New RemoteRequest With {.PrimaryKey = "first", .TransferObject = New Byte(filler) {}})
+        Assert.Equal(61432, first.Length)
+        frames.Write(first, 0, first.Length)
+        For i As Integer = 0 To 2999
+            Dim small As Byte() = Frame(crypter, New RemoteRequest With {.PrimaryKey = CStr(i)})
+            frames.Write(small, 0, small.Length)
+        Next
+        raw.GetStream().Write(frames.ToArray(), 0, CInt(frames.Length))
+
+        Assert.True(server.WaitFor(3001))
+        Assert.Equal(Enumerable.Range(0, 3000).ToArray(), server.Received.Where(Function(r) r.PrimaryKey <> "first").Select(Function(r) CInt(r.PrimaryKey)).OrderBy(Function(i) i).ToArray())
+        raw.Close()
+        server.Listener.Stop()
+    End Sub
+
+    ''' <summary>A request framed as SocketPlus sends it: the encrypted length block, then the encrypted body.</summary>
+    Private Shared Function Frame(ByVal crypter As SymmetricCrypter, ByVal request As RemoteRequest) As Byte()
+        Dim serialized As New MemoryStream
+        Call New BinaryFormatter().Serialize(serialized, request)
+        Dim body As Byte() = crypter.Encryptor.TransformFinalBlock(serialized.ToArray(), 0, CInt(serialized.Length))
+        Return crypter.Encryptor.TransformFinalBlock(BitConverter.GetBytes(CLng(body.Length)), 0, 8).Concat(body).ToArray()
+    End Function
+
+    <Fact>
     Public Sub AHeaderSplitFromItsBodyIsStillRead()
         Dim server As New ServerEnd
         Dim raw As New TcpClient("127.0.0.1", server.Port)

@@ -129,15 +129,13 @@ namespace ZenreRix.Tests
         }
 
         [Fact]
-        public void DaylightChangesOfAZoneForThisYear()
+        public void DaylightChangesAreThoseOfTheAskedYear()
         {
-            int year = DateTime.Today.Year;
-            // Mono keeps each standard and summer period of a year as a rule of its own, so the
-            // rule in force today may run from October to March, with its own year's days.
-            var changes = TimezoneRules.GetDaylightChanges("Europe/London", year);
-            Assert.Equal(new[] { 3, 10 }, new[] { changes.Start.Month, changes.End.Month }.OrderBy(m => m));
-            Assert.Equal(year, changes.Start.Year);
-            Assert.InRange(changes.Start.Day, 25, 31);
+            var newYork = TimezoneRules.GetDaylightChanges("America/New_York", 2026);
+            Assert.Equal(new DateTime(2026, 3, 8), newYork.Start.Date);
+            Assert.Equal(new DateTime(2026, 11, 1), newYork.End.Date);
+            Assert.Equal(TimeSpan.FromHours(1), newYork.Delta);
+            Assert.Null(TimezoneRules.GetDaylightChanges("Asia/Tokyo", 2026));
         }
 
         [Fact]
