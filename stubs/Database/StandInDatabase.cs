@@ -9,8 +9,9 @@
 //    Position order (each row led by CollectionName and ParentKey; a child's foreign key matches
 //    the parent's key, or the parent's ParentColumn where named; without a foreign key the set is
 //    empty); Insert, Update, Save and Delete with the values in the table's column order, the
-//    key being the table's primary key where the data file names one, else its first column; Update<Column>By<Key> sets the column to the second value in the rows
-//    that By<Key> finds. Any other action is no procedure;
+//    key being the table's primary key where the data file names one, else its first column;
+//    Update<Column>By<Key> sets the column to the second value in the rows that By<Key> finds.
+//    Any other action is no procedure;
 //  - by the StandIn.Procedure table: one result set per row of the name, each a select over one
 //    table with a filter (DataTable expression with {n} for the n-th argument, matched as text,
 //    and "IN (SELECT column FROM table WHERE filter)"), the columns to return (a name the table
@@ -332,7 +333,7 @@ namespace StandInDatabase
                 value = Convert.ToString(session["UserAccountID"]);
             }
             if (!table.Columns.Contains(column)) throw new InvalidOperationException("No procedure usp_" + table.TableName + "_" + action + " in the stand-in database.");
-            return table.Rows.Cast<DataRow>().Where(r => string.Equals(Convert.ToString(r[column]), value, StringComparison.OrdinalIgnoreCase)).ToArray();
+            return Matching(table.TableName, column, value).ToArray();
         }
 
         private static void Store(DataTable table, DataRow row, List<object> values)
@@ -377,9 +378,8 @@ namespace StandInDatabase
                 {
                     string parentKey = Convert.ToString(parent[Key(table)]);
                     string match = parentColumn == "" ? parentKey : Convert.ToString(parent[parentColumn]);
-                    foreach (DataRow row in childTable.Rows)
+                    foreach (DataRow row in Matching(childTable.TableName, foreignKey, match))
                     {
-                        if (!string.Equals(Convert.ToString(row[foreignKey]), match, StringComparison.OrdinalIgnoreCase)) continue;
                         var values = new List<object> { child["CollectionName"], parentKey };
                         values.AddRange(row.ItemArray);
                         set.Rows.Add(values.ToArray());
@@ -521,7 +521,7 @@ namespace StandInDatabase
                     foreach (DataRow grant in Matching("AccessLevelReaderSchedule", "AccessLevelID", link["AccessLevelID"]))
                     {
                         DataRow schedule = Find(schedules, key, grant[key]), reader = Find("Reader", "ReaderID", grant["ReaderID"]);
-                        if (schedule == null || reader == null || byKey && Find("Reader", "ReaderID", args.ElementAtOrDefault(1)) != reader) continue;
+                        if (schedule == null || reader == null || byKey && !Matching("Reader", "ReaderID", args.ElementAtOrDefault(1)).Contains(reader)) continue;
                         DataRow panel = Find("Panel", "PanelID", reader["PanelID"]);
                         DataRow spm = panel == null ? null : Find("SPM", "SPMID", panel["SPMID"]);
                         DataRow gateway = spm == null ? null : Find("Gateway", "GatewayID", spm["GatewayID"]);

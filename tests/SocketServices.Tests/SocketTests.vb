@@ -132,21 +132,17 @@ Public Class SocketTests
         Dim raw As New TcpClient("127.0.0.1", server.Port)
         server.Accept()
 
-        ' The frame as SocketPlus sends it, with the default crypto: encrypted length block, then the encrypted body.
-        Dim crypter As New SymmetricCrypter(New SymmetricCrypterConfig)
-        Dim serialized As New MemoryStream
-        Call New BinaryFormatter().Serialize(serialized, New RemoteRequest With {.PrimaryKey = "split"})
-        Dim body As Byte() = crypter.Encryptor.TransformFinalBlock(serialized.ToArray(), 0, CInt(serialized.Length))
-        Dim header As Byte() = crypter.Encryptor.TransformFinalBlock(BitConverter.GetBytes(CLng(body.Length)), 0, 8)
+        ' The frame as SocketPlus sends it, with the default crypto: encrypted length block (16 bytes), then the encrypted body.
+        Dim framed As Byte() = Frame(New SymmetricCrypter(New SymmetricCrypterConfig), New RemoteRequest With {.PrimaryKey = "split"})
 
         Dim stream As NetworkStream = raw.GetStream()
-        stream.Write(header, 0, 10)
+        stream.Write(framed, 0, 10)
         Thread.Sleep(200)
-        stream.Write(header, 10, header.Length - 10)
+        stream.Write(framed, 10, 6)
         Thread.Sleep(200)
-        stream.Write(body, 0, 20)
+        stream.Write(framed, 16, 20)
         Thread.Sleep(200)
-        stream.Write(body, 20, body.Length - 20)
+        stream.Write(framed, 36, framed.Length - 36)
 
         Assert.True(server.WaitFor(1))
         Assert.Equal("split", server.Received(0).PrimaryKey)
