@@ -15,15 +15,18 @@ namespace ZenreRix
             // The id must match a time zone installed on the machine; an unknown id throws instead
             // of returning null.
             TimeZoneInfo timeZone = TimeZoneInfo.FindSystemTimeZoneById(timeZoneName);
-            // The rule is the one that covers the requested year and moves the clock, and its
-            // transitions are then applied to that year.
-            TimeZoneInfo.AdjustmentRule adjustmentRule = timeZone.GetAdjustmentRules()
-                .FirstOrDefault(rule => rule.DateStart.Year <= year && rule.DateEnd.Year >= year && rule.DaylightDelta != TimeSpan.Zero);
+            // The rules are those that cover the requested year and move the clock. A year can
+            // hold the end of one daylight season and the start of the next (south of the
+            // equator, or where each season is a rule of its own): the start comes from the rule
+            // that starts last and the end from the one that ends first, applied to that year.
+            TimeZoneInfo.AdjustmentRule[] adjustmentRules = timeZone.GetAdjustmentRules()
+                .Where(rule => rule.DateStart.Year <= year && rule.DateEnd.Year >= year && rule.DaylightDelta != TimeSpan.Zero).ToArray();
+            TimeZoneInfo.AdjustmentRule adjustmentRule = adjustmentRules.OrderBy(rule => rule.DateStart).LastOrDefault();
 
             if (adjustmentRule != null)
             {
                 DateTime start = GetTransitionDate(adjustmentRule.DaylightTransitionStart, year);
-                DateTime end = GetTransitionDate(adjustmentRule.DaylightTransitionEnd, year);
+                DateTime end = GetTransitionDate(adjustmentRules.OrderBy(rule => rule.DateEnd).First().DaylightTransitionEnd, year);
 
                 return new DaylightTime(start, end, adjustmentRule.DaylightDelta);
             }

@@ -190,7 +190,8 @@ namespace PXLCommV3Tester
 
         private void CtlrStatus()
         {
-            var cmd = new CtlrStatusCmd { Controller = byte.Parse(numUnit.Text) };
+            byte unit;
+            var cmd = new CtlrStatusCmd { Controller = byte.TryParse(numUnit.Text, out unit) && unit >= numUnit.Minimum && unit <= numUnit.Maximum ? unit : (byte)numUnit.Value };
             byte[] packet = SendAndWait(cmd);
             if (packet == null) return;
             var reply = new CtlrStatusResponse(packet);

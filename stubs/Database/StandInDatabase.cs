@@ -298,8 +298,9 @@ namespace StandInDatabase
                 case "Insert":
                 case "Update":
                 case "Save":
-                    if (action == "Insert" && existing != null) throw new InvalidOperationException("Duplicate key " + args[0]);
-                    if (action == "Update" && existing == null) throw new InvalidOperationException("No row " + args[0]);
+                    existing = Find(table.TableName, key.ColumnName, args.ElementAtOrDefault(key.Ordinal));
+                    if (action == "Insert" && existing != null) throw new InvalidOperationException("Duplicate key " + args[key.Ordinal]);
+                    if (action == "Update" && existing == null) throw new InvalidOperationException("No row " + args[key.Ordinal]);
                     Store(table, existing, args);
                     changed = true;
                     return new List<DataTable>();
@@ -439,7 +440,7 @@ namespace StandInDatabase
             string archive = Convert.ToString(args.ElementAtOrDefault(first + filters.Length)) + ".dbo." + report["Table"];
             DataTable table = m_Data.Tables[m_Data.Tables.Contains(archive) ? archive : (string)report["Table"]];
             IEnumerable<DataRow> rows = table.Rows.Cast<DataRow>();
-            if (first == 5)
+            if (kind == "Period" || kind == "WorkHours")
             {
                 string time = form == "gmt" ? "TimeStamp_GMT" : form == "spm" ? "TimeStamp_SPM" : "TimeStamp_Server";
                 DateTime start = ReportTime(args[3]), end = ReportTime(args[4]);

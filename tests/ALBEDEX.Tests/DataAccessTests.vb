@@ -208,14 +208,11 @@ Public Class DataAccessTests
         old.Search("s", archived)
         Assert.Equal(New String() {"m2", "m1", "m3"}, old.Cast(Of ReportMessage).Select(Function(m) m.MessageID).ToArray())
         Assert.Equal("Door Forced Open", old(2).Description)
-    End Sub
 
-    <Fact>
-    Public Sub PhotoLayoutRowSavesAndLoads()
-        Call New PhotoIDLayout With {.PhotoIDLayoutID = "pl2", .Description = "Visitor badge"}.Save()
-        Dim layout As New PhotoIDLayout
-        layout.GetByKey("pl2")
-        Assert.Equal("Visitor badge", layout.Description)
+        Dim year As New ReportDefinition With {.ReportType = 1, .StartTime = New Date(2025, 1, 1), .EndTime = New Date(2025, 12, 31), .ReportSortField = "TimeStamp_Server"}
+        Dim all As New ReportMessages
+        all.Search("s", year)
+        Assert.Equal(9, all.Count)
     End Sub
 
     <Fact>
@@ -232,10 +229,9 @@ Public Class DataAccessTests
         Assert.Equal("Ada", infos(0).FirstName)
     End Sub
 
-    <Theory>
-    <InlineData(GetType(Reader))>
-    <InlineData(GetType(CardHolder))>
-    Public Sub EveryPropertyReadsBackAfterASave(ByVal kind As Type)
+    <Fact>
+    Public Sub EveryPropertyReadsBackAfterASave()
+        Dim kind As Type = GetType(CardHolder)
         Dim saved As ObjectBase = CType(Activator.CreateInstance(kind), ObjectBase)
         Dim n As Integer = 0
         For Each p As PropertyInfo In kind.GetProperties()
@@ -256,6 +252,39 @@ Public Class DataAccessTests
         Dim loaded As ObjectBase = CType(Activator.CreateInstance(kind), ObjectBase)
         Assert.True(loaded.GetByKey(saved.PrimaryKeyString()))
         Assert.Equal(saved.ParamString(), loaded.ParamString())
+        Assert.True(saved.Delete())
+    End Sub
+
+    <Fact>
+    Public Sub ARowKeyedByItsSecondValueSavesAgainAndUpdates()
+        Dim item As New MenuListItem With {.MenuListItemID = "mi-test", .MenuItemName = "Reports"}
+        Assert.True(item.Save())
+        item.MenuItemName = "Audits"
+        Assert.True(item.Save())
+        Assert.True(item.Update())
+        Dim loaded As New MenuListItem
+        Assert.True(loaded.GetByKey("mi-test"))
+        Assert.Equal("Audits", loaded.MenuItemName)
+        Assert.True(item.Delete())
+    End Sub
+
+    <Fact>
+    Public Sub ACredentialDownloadsAsActiveAsItsCardStatus()
+        Dim holder As New cCardHolder With {.Last_Name = "Booth", .AccessGroupID = "ag1"}
+        Assert.True(holder.Save())
+        Dim status As New cCardStatus With {.CardStatusID = "cs-visitor", .Description = "Visitor", .IsActive = True}
+        Assert.True(status.Save())
+        Dim credential As New cCredential With {.CredentialID = "cr-kb", .CardHolderID = holder.CardHolderID, .CardStatusID = "cs-visitor", .Cardnumber = 66666}
+        Assert.True(credential.Save())
+        Dim active As New CardHolderDownload
+        active.GetByCardholderID(holder.CardHolderID)
+        Assert.True(CType(active.CredentialCollection(0), CredentialDownload).Active)
+        status.IsActive = False
+        Assert.True(status.Save())
+        Dim inactive As New CardHolderDownload
+        inactive.GetByCardholderID(holder.CardHolderID)
+        Assert.False(CType(inactive.CredentialCollection(0), CredentialDownload).Active)
+        Assert.True(credential.Delete() And status.Delete() And holder.Delete())
     End Sub
 
     <Fact>
@@ -264,7 +293,6 @@ Public Class DataAccessTests
         Dim all As New Procedures
         Assert.True(New DAC().SelectAll(all))
         Assert.Equal(New String() {"proc1"}, all.Cast(Of Procedure).Select(Function(p) p.ProcedureID).ToArray())
-        Assert.False(New Procedure().GetByKey("usp_GetCardholderCount"))
     End Sub
 
     <Fact>

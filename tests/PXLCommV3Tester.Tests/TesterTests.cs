@@ -96,13 +96,14 @@ namespace PXLCommV3Tester.Tests
                         ListViewItem row = form.lvControllers.Items[0];
                         Assert.Equal(new[] { "2", "EGPV", "9.2.01", "EG" },
                             new[] { row.SubItems[0].Text, row.SubItems[1].Text, row.SubItems[2].Text, row.SubItems[3].Text });
-                        foreach (string unit in new[] { "1", "5" })
+                        foreach (string unit in new[] { "1", "5", "" })
                         {
                             foreach (Control typed in form.numUnit.Controls)
                                 if (typed is TextBox) typed.Text = unit;
                             form.btnCtlrStatus.PerformClick();
                         }
-                        Assert.Equal(new[] { "2", "1", "5" }, form.lvControllers.Items.Cast<ListViewItem>().Select(i => i.Text).ToArray());
+                        // the empty field sends the field's Value, 2, whose row moves to the end
+                        Assert.Equal(new[] { "1", "5", "2" }, form.lvControllers.Items.Cast<ListViewItem>().Select(i => i.Text).ToArray());
                         Application.DoEvents();
                         Assert.Contains("Connected:", form.txtLog.Text);
                         form.btnDisconnect.PerformClick();

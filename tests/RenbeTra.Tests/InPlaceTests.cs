@@ -63,6 +63,7 @@ namespace RenbeTra.Tests
         public void LatitudeAndLongitudeEditCommitsIntoTheObjectAndEscapeReverts()
         {
             var site = new Site { Latitude = 48.5m, Longitude = -2.25m };
+            using (var form = new Form())
             using (var grid = new PropertyGrid())
             using (var ctrl = new LatLongCtrl())
             {
@@ -73,7 +74,10 @@ namespace RenbeTra.Tests
                 Assert.Equal("48°30'00\" N 002°15'00\" W", look.DisplayString);
 
                 ctrl.OwnerPropertyEnumerator = row;
-                ctrl.SelectFirstEditableField();
+                form.Controls.Add(ctrl);
+                form.Show();
+                ctrl.Focus();
+                ctrl.Key(Keys.Escape);
                 Type(ctrl, "45");
                 ctrl.Key(Keys.Return);
                 Assert.Equal(45.5m, site.Latitude);

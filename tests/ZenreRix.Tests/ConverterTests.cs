@@ -135,6 +135,10 @@ namespace ZenreRix.Tests
             Assert.Equal(new DateTime(2026, 3, 8), newYork.Start.Date);
             Assert.Equal(new DateTime(2026, 11, 1), newYork.End.Date);
             Assert.Equal(TimeSpan.FromHours(1), newYork.Delta);
+            var sydney = TimezoneRules.GetDaylightChanges("Australia/Sydney", 2026);
+            Assert.Equal(new DateTime(2026, 10, 4), sydney.Start.Date);
+            Assert.Equal(new DateTime(2026, 4, 5), sydney.End.Date);
+            Assert.Equal(TimeSpan.FromHours(1), sydney.Delta);
             Assert.Null(TimezoneRules.GetDaylightChanges("Asia/Tokyo", 2026));
         }
 

@@ -461,8 +461,8 @@ namespace RenbeTra.SmartFieldPackEditor.LatitudeLongitude
             decimal d = Convert.ToInt32(Fields[0].Value ?? 0) + Convert.ToInt32(Fields[2].Value ?? 0) / 60m
                 + Convert.ToInt32(Fields[4].Value ?? 0) / scale / 3600m;
             if (Equals(Fields[6].Value, m_Letters[1])) d = -d;
-            // The digits the fields hold: one unit of the seconds is under 10^-(precision + 4)
-            // degrees; the division drops the trailing zeros.
+            // The digits the fields hold: one unit of the seconds is about 2.8 * 10^-(precision + 4)
+            // degrees, so precision + 4 decimals keep it; the division drops the trailing zeros.
             Value = Math.Round(d, m_Precision + 4) / 1.000000000000000000000000000000000m;
         }
 

@@ -571,6 +571,12 @@ namespace RenbeTra.SmartFieldPackEditor
             base.OnKeyDown(e);
         }
 
+        protected override void OnGotFocus(EventArgs e)
+        {
+            if (m_SelectedField == null) SelectFirstEditableField();
+            base.OnGotFocus(e);
+        }
+
         protected override void OnKeyPress(KeyPressEventArgs e)
         {
             if (m_SelectedField == null) SelectFirstEditableField();
