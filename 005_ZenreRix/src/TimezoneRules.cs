@@ -17,16 +17,18 @@ namespace ZenreRix
             TimeZoneInfo timeZone = TimeZoneInfo.FindSystemTimeZoneById(timeZoneName);
             // The rules are those that cover the requested year and move the clock. A year can
             // hold the end of one daylight season and the start of the next (south of the
-            // equator, or where each season is a rule of its own): the start comes from the rule
-            // that starts last and the end from the one that ends first, applied to that year.
+            // equator, or where each season is a rule of its own): the start comes from the first
+            // rule whose start, applied to that year, falls within the rule's own dates, and the
+            // end from the first whose end does. A Windows zone's one multi-year rule is both.
             TimeZoneInfo.AdjustmentRule[] adjustmentRules = timeZone.GetAdjustmentRules()
                 .Where(rule => rule.DateStart.Year <= year && rule.DateEnd.Year >= year && rule.DaylightDelta != TimeSpan.Zero).ToArray();
-            TimeZoneInfo.AdjustmentRule adjustmentRule = adjustmentRules.OrderBy(rule => rule.DateStart).LastOrDefault();
+            TimeZoneInfo.AdjustmentRule adjustmentRule = adjustmentRules.FirstOrDefault(rule => IsWithin(rule, rule.DaylightTransitionStart, year)) ?? adjustmentRules.FirstOrDefault();
 
             if (adjustmentRule != null)
             {
+                TimeZoneInfo.AdjustmentRule endRule = adjustmentRules.FirstOrDefault(rule => IsWithin(rule, rule.DaylightTransitionEnd, year)) ?? adjustmentRule;
                 DateTime start = GetTransitionDate(adjustmentRule.DaylightTransitionStart, year);
-                DateTime end = GetTransitionDate(adjustmentRules.OrderBy(rule => rule.DateEnd).First().DaylightTransitionEnd, year);
+                DateTime end = GetTransitionDate(endRule.DaylightTransitionEnd, year);
 
                 return new DaylightTime(start, end, adjustmentRule.DaylightDelta);
             }
@@ -76,6 +78,13 @@ namespace ZenreRix
             }
 
             return new DateTime(year, month, targetDay, transition.TimeOfDay.Hour, transition.TimeOfDay.Minute, transition.TimeOfDay.Second);
+        }
+
+        // Whether a transition, applied to the year, falls within the rule's own dates (by date)
+        private static bool IsWithin(TimeZoneInfo.AdjustmentRule rule, TimeZoneInfo.TransitionTime transition, int year)
+        {
+            DateTime date = GetTransitionDate(transition, year).Date;
+            return date >= rule.DateStart.Date && date <= rule.DateEnd.Date;
         }
 
         // Helper function to calculate the transition date

@@ -135,6 +135,9 @@ namespace ZenreRix.Tests
             Assert.Equal(new DateTime(2026, 3, 8), newYork.Start.Date);
             Assert.Equal(new DateTime(2026, 11, 1), newYork.End.Date);
             Assert.Equal(TimeSpan.FromHours(1), newYork.Delta);
+            var newYork2037 = TimezoneRules.GetDaylightChanges("America/New_York", 2037);
+            Assert.Equal(new DateTime(2037, 3, 8), newYork2037.Start.Date);
+            Assert.Equal(new DateTime(2037, 11, 1), newYork2037.End.Date);
             var sydney = TimezoneRules.GetDaylightChanges("Australia/Sydney", 2026);
             Assert.Equal(new DateTime(2026, 10, 4), sydney.Start.Date);
             Assert.Equal(new DateTime(2026, 4, 5), sydney.End.Date);
