@@ -167,10 +167,8 @@ namespace ZenreRix
             {
                 foreach (EnumHelpers.EnumerationDetails oEnumD in oEnumDetails)
                 {
-                    // The unboxing cast only works for int-based enums; other underlying types
-                    // throw.
-                    if ((int)oEnumD.EnumKey > nNumberElems)
-                        nNumberElems = (int)oEnumD.EnumKey;
+                    if (oEnumD.IntVal >= nNumberElems)
+                        nNumberElems = oEnumD.IntVal + 1;
                 }
             }
             if(nNumberElems > 0)
@@ -180,7 +178,7 @@ namespace ZenreRix
                 Array.Resize(ref sArray, nNumberElems);
                 foreach (EnumHelpers.EnumerationDetails oEnumD in oEnumDetails)
                 {
-                    int eIndx = (int)oEnumD.EnumKey;
+                    int eIndx = oEnumD.IntVal;
                     // Only keys from 1 to length minus 1 are written; slot 0 keeps whatever it
                     // held before.
                     if (eIndx > 0 && eIndx < nNumberElems)
@@ -202,8 +200,8 @@ namespace ZenreRix
             {
                 foreach (EnumHelpers.EnumerationDetails oEnumD in oEnumDetails)
                 {
-                    if ((int)oEnumD.EnumKey > nNumberElems)
-                        nNumberElems = (int)oEnumD.EnumKey;
+                    if (oEnumD.IntVal >= nNumberElems)
+                        nNumberElems = oEnumD.IntVal + 1;
                 }
             }
             if (nNumberElems > 0)
@@ -211,7 +209,7 @@ namespace ZenreRix
                 Array.Resize(ref sArray, nNumberElems);
                 foreach (EnumHelpers.EnumerationDetails oEnumD in oEnumDetails)
                 {
-                    int eIndx = (int)oEnumD.EnumKey;
+                    int eIndx = oEnumD.IntVal;
                     if (eIndx > 0 && eIndx < nNumberElems)
                     {
                         // The description is used as the resource key; a missing key stores null
