@@ -21,8 +21,8 @@ namespace ZenreRix
                     let att = (DescriptionAttribute)(albedexEnum.GetField(e).GetCustomAttributes(typeof(DescriptionAttribute), false).FirstOrDefault())
                     select new
                     {
-                        // EnumKey unboxes the raw constant as int, so an enum with any other
-                        // underlying type throws InvalidCastException.
+                        // EnumKey converts the raw constant to int, whatever the enum's
+                        // underlying type; a value outside the int range throws OverflowException.
                         e,
                         att
                     }).Select(c => new
@@ -34,7 +34,7 @@ namespace ZenreRix
                             {
                                 EnumName = c.n.e,
                                 EnumDescription = c.n.att != null ? c.n.att.Description : c.n.e,
-                                EnumKey = (int)c.val
+                                EnumKey = Convert.ToInt32(c.val)
                             }).ToList();
         }
         #endregion
