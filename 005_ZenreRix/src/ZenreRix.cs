@@ -197,10 +197,10 @@ namespace ZenreRix
                    (DescriptionAttribute)Attribute.GetCustomAttribute(field,
                    typeof(DescriptionAttribute));
 
-                // Compares against the untranslated Description text. The first member with equal
-                // text wins.
+                // Compares against the untranslated and the translated Description text. The first
+                // member with equal text wins.
                 if (attribute != null)
-                    if ((string)value == attribute.Description)
+                    if ((string)value == attribute.Description || (string)value == TranslateDisplayName(attribute.Description))
                         return Enum.Parse(_enumType, field.Name);
             }
 
@@ -291,7 +291,7 @@ namespace ZenreRix
                    typeof(DescriptionAttribute));
 
                 if (attribute != null)
-                    if ((string)value == attribute.Description)
+                    if ((string)value == attribute.Description || (string)value == TranslateDisplayName(attribute.Description))
                         return Enum.Parse(_enumType, field.Name);
             }
 
@@ -378,10 +378,12 @@ namespace ZenreRix
         public override void PaintValue(PaintValueEventArgs e)
         {
             // Draw the value's bitmap in the box.
-            Bitmap img = (Bitmap)Bitmap.FromFile(e.Value.ToString() + ".bmp");
-            Rectangle rect = e.Bounds;
-            img.MakeTransparent();
-            e.Graphics.DrawImage(img, rect);
+            using (Bitmap img = (Bitmap)Bitmap.FromFile(e.Value.ToString() + ".bmp"))
+            {
+                Rectangle rect = e.Bounds;
+                img.MakeTransparent();
+                e.Graphics.DrawImage(img, rect);
+            }
         }
     }
     /// <summary>
