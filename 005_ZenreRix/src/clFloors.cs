@@ -113,6 +113,7 @@ namespace ZenreRix
                         if (newFlr != null)
                         {
                             newFlr.FloorName = flrName;
+                            OnListChanged(new ListChangedEventArgs(ListChangedType.ItemChanged, i - 1));
                         }
                         else
                         {
@@ -166,6 +167,7 @@ namespace ZenreRix
                         if (newFlr != null)
                         {
                             newFlr.FloorName = flrName;
+                            OnListChanged(new ListChangedEventArgs(ListChangedType.ItemChanged, i - 1));
                         }
                         else
                         {
@@ -213,6 +215,30 @@ namespace ZenreRix
             protected override void OnRemove (int index, object value)
 {
             base.OnRemove(index, value);
+        }
+
+        protected override void OnInsertComplete(int index, object value)
+        {
+            base.OnInsertComplete(index, value);
+            OnListChanged(new ListChangedEventArgs(ListChangedType.ItemAdded, index));
+        }
+
+        protected override void OnRemoveComplete(int index, object value)
+        {
+            base.OnRemoveComplete(index, value);
+            OnListChanged(new ListChangedEventArgs(ListChangedType.ItemDeleted, index));
+        }
+
+        protected override void OnSetComplete(int index, object oldValue, object newValue)
+        {
+            base.OnSetComplete(index, oldValue, newValue);
+            OnListChanged(new ListChangedEventArgs(ListChangedType.ItemChanged, index));
+        }
+
+        protected override void OnClearComplete()
+        {
+            base.OnClearComplete();
+            OnListChanged(resetEvent);
         }
 
         #endregion Indexing
