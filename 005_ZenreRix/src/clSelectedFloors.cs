@@ -129,8 +129,7 @@ namespace ZenreRix
         //Coding indexer inside a .Net collection class
         // 1/15/08 - added check for index of the List
         public clSelectedFloor this[int index] {
-            // Null past the end lets the setters append. A negative index throws, and
-            // FloorSelections reaches one when its text holds 0 or a negative number.
+            // Null past the end lets the setters append. A negative index throws.
             get { return index >= List.Count ? null : (clSelectedFloor) List[index]; }
             }
 
@@ -273,7 +272,7 @@ namespace ZenreRix
                         if (int.TryParse(flrName, out nOutPut))
                         {
                             //set this floor to true
-                            var newFlr = this[nOutPut - 1];
+                            var newFlr = GetFloorByNumber(nOutPut);
                             if (newFlr != null)
                             {
                                 newFlr.IsSelected = true;
