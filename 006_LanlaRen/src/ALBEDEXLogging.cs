@@ -932,7 +932,7 @@ namespace LanlaRen
 
             try
             {
-                m_FS = new System.IO.FileStream ( m_szFile, FileMode.OpenOrCreate, FileAccess.Write );
+                m_FS = new System.IO.FileStream ( m_szFile, FileMode.Create, FileAccess.Write );
                 m_Stream = new StreamWriter( m_FS );
                 // After this, the console and file types both write through Console.WriteLine.
                 Console.SetOut( m_Stream );
@@ -1334,9 +1334,9 @@ namespace LanlaRen
                     if( bFlush == true )
                     {
                         string szMessageText = m_szRunningLog;
-                        // A non-empty source replaces the buffered text as the entry written on
-                        // flush.
-                        if( szSource != "" && szSource != null ) szMessageText = szSource;
+                        // A non-empty source is put in front of the buffered text in the entry
+                        // written on flush.
+                        if( szSource != "" && szSource != null ) szMessageText = szSource + ": " + szMessageText;
                         FlushLogFile( szMessageText );
                     }
                     else
@@ -1402,13 +1402,13 @@ namespace LanlaRen
                 case _ALBEDEXLoggingTypes.enGlsLogTypeDebugWindow:
                     SendLoggingToDebugWindow( szMessage );
                     break;
-                // In this overload every message is flushed at once, with the enum name as the
-                // entry text.
+                // In this overload every message is flushed at once, with the enum name in front
+                // of the entry text.
                 case _ALBEDEXLoggingTypes.enGlsLogTypeEventLog:
                     m_szRunningLog += szMessage;
                     string szMessageText = m_szRunningLog;
-                    // The enum name replaces the buffered text as the entry that is written.
-                    szMessageText = enSource.ToString();
+                    // The enum name is put in front of the buffered text in the entry that is written.
+                    szMessageText = enSource.ToString() + ": " + szMessageText;
 
                     FlushLogFile( szMessageText );
                     break;
@@ -1472,8 +1472,8 @@ namespace LanlaRen
                         m_szRunningLog += szMessage;
                         string szMessageText = m_szRunningLog;
 
-                        // The source string is what is written, and the buffer is cleared.
-                        FlushLogFile( sSource );
+                        // The source string and the buffered text are written, and the buffer is cleared.
+                        FlushLogFile( string.IsNullOrEmpty( sSource ) ? szMessageText : sSource + ": " + szMessageText );
                         break;
                     case _ALBEDEXLoggingTypes.enGlsLogTypeSpecial:
                         {
@@ -1839,7 +1839,7 @@ namespace LanlaRen
                         if( bFlush == true )
                         {
                             string szMessageText = m_szRunningLog;
-                            if( szSource != "" && szSource != null ) szMessageText = szSource;
+                            if( szSource != "" && szSource != null ) szMessageText = szSource + ": " + szMessageText;
                             FlushLogFile( szMessageText );
                         }
                         else
@@ -1909,7 +1909,7 @@ namespace LanlaRen
                     case _ALBEDEXLoggingTypes.enGlsLogTypeEventLog:
                         m_szRunningLog += szMessage;
                         string szMessageText = m_szRunningLog;
-                        szMessageText = enSource.ToString();
+                        szMessageText = enSource.ToString() + ": " + szMessageText;
 
                         FlushLogFile( szMessageText );
                         break;
@@ -1971,7 +1971,7 @@ namespace LanlaRen
                     case _ALBEDEXLoggingTypes.enGlsLogTypeEventLog:
                         m_szRunningLog += szMessage;
                         string szMessageText = m_szRunningLog;
-                        FlushLogFile( sSource );
+                        FlushLogFile( string.IsNullOrEmpty( sSource ) ? szMessageText : sSource + ": " + szMessageText );
                         break;
                     case _ALBEDEXLoggingTypes.enGlsLogTypeSpecial:
                         {
