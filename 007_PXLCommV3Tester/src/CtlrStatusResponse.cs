@@ -100,8 +100,8 @@ namespace PXLCommV3Tester
         private static string EGP_FIRMWARE_MAJOR_STRING = "9";
         private static string EGP_FIRMWARE_MINOR_STRING = "2";
         /// <summary>
-        /// Version parts are compared as strings with string.Compare, not as numbers, so a
-        /// two-digit part such as "10" sorts before "9".
+        /// Version parts are compared as numbers when both parse, so a two-digit part such as
+        /// "10" sorts after "9".
         /// </summary>
         private static string EGP_FIRMWARE_REV_STRING = "01";
 
@@ -259,18 +259,18 @@ namespace PXLCommV3Tester
                             // the same major with a higher minor, or the same major and minor with
                             // revision "01" or later. Otherwise it stays legacy. For example,
                             // 9.1.99 stays legacy and 9.2.01 is EG.
-                            if (string.Compare(FirmwareVersionMajorString, EGP_FIRMWARE_MAJOR_STRING) > 0)
+                            if (CompareVersionPart(FirmwareVersionMajorString, EGP_FIRMWARE_MAJOR_STRING) > 0)
                             {
                                 bFWTestLegacy = false;
                             }
-                            else if ((string.Compare(FirmwareVersionMajorString, EGP_FIRMWARE_MAJOR_STRING) == 0)
-                                && (string.Compare(FirmwareVersionMinorString, EGP_FIRMWARE_MINOR_STRING) > 0))
+                            else if ((CompareVersionPart(FirmwareVersionMajorString, EGP_FIRMWARE_MAJOR_STRING) == 0)
+                                && (CompareVersionPart(FirmwareVersionMinorString, EGP_FIRMWARE_MINOR_STRING) > 0))
                             {
                                 bFWTestLegacy = false;
                             }
-                            else if ((string.Compare(FirmwareVersionMajorString, EGP_FIRMWARE_MAJOR_STRING) == 0)
-                                && (string.Compare(FirmwareVersionMinorString, EGP_FIRMWARE_MINOR_STRING) >= 0)
-                                && (string.Compare(FirmwareVersionRevString, EGP_FIRMWARE_REV_STRING) >= 0))
+                            else if ((CompareVersionPart(FirmwareVersionMajorString, EGP_FIRMWARE_MAJOR_STRING) == 0)
+                                && (CompareVersionPart(FirmwareVersionMinorString, EGP_FIRMWARE_MINOR_STRING) >= 0)
+                                && (CompareVersionPart(FirmwareVersionRevString, EGP_FIRMWARE_REV_STRING) >= 0))
                             {
                                 bFWTestLegacy = false;
                             }
@@ -295,18 +295,18 @@ namespace PXLCommV3Tester
                         {
                             bool bFWTestLegacy = false;
                             // Same test against 7.8.01: 7.8.00 stays legacy and 7.9.00 is EG.
-                            if (string.Compare(FirmwareVersionMajorString, EGS_FIRMWARE_MAJOR_STRING) > 0)
+                            if (CompareVersionPart(FirmwareVersionMajorString, EGS_FIRMWARE_MAJOR_STRING) > 0)
                             {
                                 bFWTestLegacy = false;
                             }
-                            else if ((string.Compare(FirmwareVersionMajorString, EGS_FIRMWARE_MAJOR_STRING) == 0)
-                                && (string.Compare(FirmwareVersionMinorString, EGS_FIRMWARE_MINOR_STRING) > 0))
+                            else if ((CompareVersionPart(FirmwareVersionMajorString, EGS_FIRMWARE_MAJOR_STRING) == 0)
+                                && (CompareVersionPart(FirmwareVersionMinorString, EGS_FIRMWARE_MINOR_STRING) > 0))
                             {
                                 bFWTestLegacy = false;
                             }
-                            else if ((string.Compare(FirmwareVersionMajorString, EGS_FIRMWARE_MAJOR_STRING) == 0)
-                                && (string.Compare(FirmwareVersionMinorString, EGS_FIRMWARE_MINOR_STRING) >= 0)
-                                && (string.Compare(FirmwareVersionRevString, EGS_FIRMWARE_REV_STRING) >= 0))
+                            else if ((CompareVersionPart(FirmwareVersionMajorString, EGS_FIRMWARE_MAJOR_STRING) == 0)
+                                && (CompareVersionPart(FirmwareVersionMinorString, EGS_FIRMWARE_MINOR_STRING) >= 0)
+                                && (CompareVersionPart(FirmwareVersionRevString, EGS_FIRMWARE_REV_STRING) >= 0))
                             {
                                 bFWTestLegacy = false;
                             }
@@ -331,18 +331,18 @@ namespace PXLCommV3Tester
                         {
                             bool bFWTestLegacy = false;
                             // Same test against 7.8.01, which the EGS panels also use.
-                            if (string.Compare(FirmwareVersionMajorString, EGT_FIRMWARE_MAJOR_STRING) > 0)
+                            if (CompareVersionPart(FirmwareVersionMajorString, EGT_FIRMWARE_MAJOR_STRING) > 0)
                             {
                                 bFWTestLegacy = false;
                             }
-                            else if ((string.Compare(FirmwareVersionMajorString, EGT_FIRMWARE_MAJOR_STRING) == 0)
-                                && (string.Compare(FirmwareVersionMinorString, EGT_FIRMWARE_MINOR_STRING) > 0))
+                            else if ((CompareVersionPart(FirmwareVersionMajorString, EGT_FIRMWARE_MAJOR_STRING) == 0)
+                                && (CompareVersionPart(FirmwareVersionMinorString, EGT_FIRMWARE_MINOR_STRING) > 0))
                             {
                                 bFWTestLegacy = false;
                             }
-                            else if ((string.Compare(FirmwareVersionMajorString, EGT_FIRMWARE_MAJOR_STRING) == 0)
-                                && (string.Compare(FirmwareVersionMinorString, EGT_FIRMWARE_MINOR_STRING) >= 0)
-                                && (string.Compare(FirmwareVersionRevString, EGT_FIRMWARE_REV_STRING) >= 0))
+                            else if ((CompareVersionPart(FirmwareVersionMajorString, EGT_FIRMWARE_MAJOR_STRING) == 0)
+                                && (CompareVersionPart(FirmwareVersionMinorString, EGT_FIRMWARE_MINOR_STRING) >= 0)
+                                && (CompareVersionPart(FirmwareVersionRevString, EGT_FIRMWARE_REV_STRING) >= 0))
                             {
                                 bFWTestLegacy = false;
                             }
@@ -379,6 +379,14 @@ namespace PXLCommV3Tester
         public byte RecordLength
         {
             get { return m_eVt.RecordLength; }
+        }
+
+        private static int CompareVersionPart(string part, string threshold)
+        {
+            int p, t;
+            if (int.TryParse(part, out p) && int.TryParse(threshold, out t))
+                return p.CompareTo(t);
+            return string.Compare(part, threshold);
         }
 
         private void Swap()
