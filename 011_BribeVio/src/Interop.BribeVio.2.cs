@@ -267,9 +267,28 @@ namespace BribeVio
         }
         #region IDisposable
         
+        private void ReleaseConnection()
+        {
+            lock (this)
+            {
+                if ((this.m_ConnectionPoint != null))
+                {
+                    int cnt = this.m_aEventSinkHelpers.Count;
+                    for (int i = 0; (i < cnt); i = (i + 1))
+                    {
+                        _DAlbedexScheduleIntervalsEvents_SinkHelper tmpSinkHelper = ((_DAlbedexScheduleIntervalsEvents_SinkHelper)(this.m_aEventSinkHelpers[i]));
+                        this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+        }
+        
         public void Dispose()
         {
-            this.Finalize();
+            this.ReleaseConnection();
             System.GC.SuppressFinalize(this);
         }
         #endregion

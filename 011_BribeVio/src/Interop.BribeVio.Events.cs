@@ -52,19 +52,5 @@ namespace BribeVio
             add { add_OnSelectionChanged(value); }
             remove { remove_OnSelectionChanged(value); }
         }
-
-        /// <summary>Unadvises every sink still connected; Dispose calls it.</summary>
-        private new void Finalize()
-        {
-            lock (this)
-            {
-                if (m_ConnectionPoint == null) return;
-                foreach (_DAlbedexScheduleIntervalsEvents_SinkHelper sink in m_aEventSinkHelpers)
-                    m_ConnectionPoint.Unadvise(sink.m_dwCookie);
-                Marshal.ReleaseComObject(m_ConnectionPoint);
-                m_ConnectionPoint = null;
-                m_aEventSinkHelpers = null;
-            }
-        }
     }
 }
