@@ -262,9 +262,6 @@ namespace PXLComm
                                                         ALBEDEXLogging._ALBEDEXLoggingLevel.eTrace,
                                                         ALBEDEXLogging.GalribexLoggers.eLog_KDPGenLib);
 
-                            //Add the object to the queue
-                            m_albedexSyncQueue.Enqueue(obj);
-
                             Logger.LogThisMessageWithThreshold(LoggingThreshold, String.Format(
                                                         "{0} RELEASING SEMAPHORE FOR NEW QUEUE OBJECT", stackframe.GetMethod().ToString()),
                                                         ALBEDEXLogging._ALBEDEXLoggingLevel.eTrace,
@@ -272,6 +269,9 @@ namespace PXLComm
 
                             //Signal the semaphore
                             ((Semaphore)m_WaitEvents[(int)qWaitHandles.qSemaphore]).Release();
+
+                            //Add the object to the queue
+                            m_albedexSyncQueue.Enqueue(obj);
 
                             bReturn = true;
                         }
@@ -343,13 +343,16 @@ namespace PXLComm
                             //Set bStopping
                             bStopping = true;
 
-                            m_WaitEvents[(int)qWaitHandles.qStopEvent].Close();
-                            m_WaitEvents[(int)qWaitHandles.qSemaphore].Close();
-                            m_WaitEvents[(int)qWaitHandles.qClear].Close();
+                            if (m_WaitEvents[(int)qWaitHandles.qStopEvent] != null)
+                            {
+                                m_WaitEvents[(int)qWaitHandles.qStopEvent].Close();
+                                m_WaitEvents[(int)qWaitHandles.qSemaphore].Close();
+                                m_WaitEvents[(int)qWaitHandles.qClear].Close();
 
-                            m_WaitEvents[(int)qWaitHandles.qStopEvent] = null;
-                            m_WaitEvents[(int)qWaitHandles.qSemaphore] = null;
-                            m_WaitEvents[(int)qWaitHandles.qClear] = null;
+                                m_WaitEvents[(int)qWaitHandles.qStopEvent] = null;
+                                m_WaitEvents[(int)qWaitHandles.qSemaphore] = null;
+                                m_WaitEvents[(int)qWaitHandles.qClear] = null;
+                            }
                             break;
 
                         case (int)qWaitHandles.qSemaphore:
@@ -406,8 +409,8 @@ namespace PXLComm
                                 //And reset the ClearQueueEvent (puts SET back to NOT SET)
                                 ((ManualResetEvent)m_WaitEvents[(int)qWaitHandles.qClear]).Reset();
 
-                                if (nCt > 0)
-                                    ((Semaphore)m_WaitEvents[(int)qWaitHandles.qSemaphore]).Release(nCt);
+                                for (int i = 0; i < nCt; i++)
+                                    m_WaitEvents[(int)qWaitHandles.qSemaphore].WaitOne(0, false);
 
                             }
                             catch (Exception e)
