@@ -819,9 +819,12 @@ namespace PXLComm
 								LanlaRen.ALBEDEXLogging._ALBEDEXLoggingLevel.DL_VERBOSE, LanlaRen.ALBEDEXLogging.GalribexLoggers.GALRIBEX_LOG_SERIAL );
 						
 							// The same list is drained by ModemReadModemResponseString on another
-							// thread. This add runs under mutexAsyncDataReceived, but the reader
-							// does not take that lock.
-							KDPModemResponseList.Add( mybuf );
+							// thread. This add runs under mutexAsyncDataReceived, which the reader
+							// also takes.
+							if ( mybuf.Length > 0 )
+							{
+								KDPModemResponseList.Add( mybuf );
+							}
 						}
 						else
 						{
@@ -845,7 +848,7 @@ namespace PXLComm
 						
 						KDPUtilities.ParseBufferForKDPFrames( ref myreadbuf, ref myreadbufoffset, KDPFrameQueue, Logger, this.LoggingThreshold );
 					}
-					else if ( DoScanForCharacter( 170, myreadbuf ) )
+					else if ( Array.IndexOf( myreadbuf, (byte) 170, 0, myreadbufoffset ) >= 0 )
 					{
 						// 170 = KDP answer character
 						Logger.LogThisMessage ( "Async_SerialPort_DataReceived(): GOT KDP_ANSWER_CHARACTER; SETTING MYREADBUFOFFSET = 0", LanlaRen.ALBEDEXLogging._ALBEDEXLoggingLevel.DL_DEBUG,
@@ -1205,6 +1208,8 @@ namespace PXLComm
 						break;
 					}
 
+					lock ( mutexAsyncDataReceived )
+					{
 					for ( int i = 0; i < this.KDPModemResponseList.Count; ++i )
 					{
 						byte[] mybuf = null;
@@ -1230,6 +1235,7 @@ namespace PXLComm
 							readbuf[heapptr] = mybuf[j];
 							heapptr++;
 						}
+					}
 					}
 				
 					Logger.LogThisMessageWithThreshold ( LoggingThreshold, sf.GetMethod() + ": modem response queue empty; pausing " + iPausemillisec + " milliseconds", 
