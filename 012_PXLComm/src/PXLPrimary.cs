@@ -262,6 +262,12 @@ namespace PXLComm
 								this.Connect( ref commresult );
 							}
 						}
+						else
+						{
+							// A session that is not running is dropped, so the next Connect or
+							// StartListen builds one with the new connection type.
+							this.kdpsession = null;
+						}
 					}
 					else
 					{
@@ -592,11 +598,12 @@ namespace PXLComm
 
 		/// <summary>
 		/// A call made while another StartListen is running returns false without setting
-		/// commresult. The finally block clears the in-progress flag on every path, including the
-		/// early returns.
+		/// commresult. The finally block clears the in-progress flag on every path of the call that
+		/// set it, including the early returns.
 		/// </summary>
 		public bool StartListen( ref PXLCommResult commresult )
 		{
+			bool bListenSet = false;
 			try
 			{
 				lock( this.mutexlisteninprogress )
@@ -606,6 +613,7 @@ namespace PXLComm
 						return false;
 					}
 					this.listeninprogress.Set();
+					bListenSet = true;
 				}
 
 				if( this.PrimaryConnectionInfo == null )
@@ -640,7 +648,10 @@ namespace PXLComm
 			}
 			finally
 			{
-				this.listeninprogress.Reset();
+				if( bListenSet )
+				{
+					this.listeninprogress.Reset();
+				}
 			}
 		}
 
@@ -650,6 +661,7 @@ namespace PXLComm
 		/// </summary>
 		public bool StopListen( ref PXLCommResult commresult )
 		{
+			bool bStopListenSet = false;
 			try
 			{
 				lock( this.mutexstoplisteninprogress )
@@ -659,6 +671,7 @@ namespace PXLComm
 						return false;
 					}
 					this.stoplisteninprogress.Set();
+					bStopListenSet = true;
 				}
 
 				if( this.PrimaryConnectionInfo == null )
@@ -685,7 +698,10 @@ namespace PXLComm
 			}
 			finally
 			{
-				this.stoplisteninprogress.Reset();
+				if( bStopListenSet )
+				{
+					this.stoplisteninprogress.Reset();
+				}
 			}
 		}
 
