@@ -326,9 +326,8 @@ namespace PXLComm
                     {
                         Logger.LogThisMessage("Changing PXL connection type", ALBEDEXLogging._ALBEDEXLoggingLevel.ALBEDEXLog_Info, ALBEDEXLogging.GalribexLoggers.Logger_GalribexLogger);
 
-                        // A session that is not running is left in place with its old connection
-                        // type. The new info reaches kdpsession only when its KDPRunning is true;
-                        // a session that was not running keeps its old KDPConnectionInfo.
+                        // A session that is not running is simply replaced by a new one built
+                        // from the new connection info; a running one is shut down first.
                         if (kdpsession.KDPRunning)
                         {
                             bool wasconnected = this.kdpsession.IsConnected();
@@ -349,6 +348,11 @@ namespace PXLComm
                             {
                                 this.Connect(ref tempresult);
                             }
+                        }
+                        else
+                        {
+                            this.kdpsession = null;
+                            this.CreateKDPSession(false);
                         }
                     }
                     else
