@@ -91,9 +91,9 @@ namespace RenbeTra.SmartFieldPackEditor
 
         public override void OnKeyPress(KeyPressEventArgs e, out bool outOfEdition)
         {
-            // Flips Value directly rather than through Checked, so the owner pack's recompute step
-            // is skipped. Editing stays on this field.
-            Value = !Checked;
+            // Flips through Checked, so the owner pack recomputes its value. Editing stays on this
+            // field.
+            Checked = !Checked;
             outOfEdition = false;
         }
 
