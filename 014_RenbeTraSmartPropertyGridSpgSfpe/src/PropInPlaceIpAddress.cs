@@ -237,7 +237,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 		{
 			// Without realtime mode, edits are committed only by Enter, Tab or Escape.
 			if (_RealtimeChange)
-				CommitChanges (true);
+				CommitChanges (false);
 			base.OnValueChanged (fieldPack, eventargs);
 		}
 
