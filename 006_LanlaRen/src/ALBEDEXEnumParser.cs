@@ -15,8 +15,7 @@ namespace LanlaRen
             var enumDetails = new List<EnumDetails>();
 
             // The description falls back to the name when no DescriptionAttribute is present.
-            // Unboxing with (int) only works for int-based enums; other underlying types throw
-            // InvalidCastException.
+            // The key is converted to int whatever the enum's underlying type.
             var items = Enum.GetNames(albedexEnum).Select(item => new
             {
                 name = item,
@@ -34,7 +33,7 @@ namespace LanlaRen
             {
                 EnumName = x.name,
                 EnumDescription = (x.att != null ? x.att.Description : x.name),
-                EnumKey = (int)x.val
+                EnumKey = Convert.ToInt32(x.val)
             });
             // ToList runs the lazy query, so reflection errors surface here.
             enumDetails = items.ToList();
