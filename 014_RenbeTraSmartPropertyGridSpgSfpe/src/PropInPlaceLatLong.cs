@@ -505,9 +505,9 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 
 		protected override void OnLatitudeChanged(RenbeTra.SmartFieldPackEditor.FieldPack fieldPack, System.EventArgs eventargs)
 		{
-			// Realtime mode commits as final on every field change, so the Escape snapshot follows
-			// each edit.
-			if (this._RealtimeChange) CommitChanges(true);
+			// Realtime mode commits every field change as not final, so Escape still restores the
+			// snapshot.
+			if (this._RealtimeChange) CommitChanges(false);
 
 			base.OnLatitudeChanged(fieldPack, eventargs);
 		}
@@ -516,7 +516,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
 		{
 			if (this._RealtimeChange)
 			{
-				PropertyValue.ValueValidationResult res = CommitChanges(true);
+				PropertyValue.ValueValidationResult res = CommitChanges(false);
 			}
 
 			base.OnLongitudeChanged(fieldPack, eventargs);

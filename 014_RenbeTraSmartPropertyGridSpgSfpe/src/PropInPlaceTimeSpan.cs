@@ -371,7 +371,7 @@ namespace RenbeTra.SmartPropertyGrid.SpgSfpeAdapter
         {
             if (_realTimeChange)
             {
-                this.CommitChanges(true);
+                this.CommitChanges(false);
             }
 
             base.OnValueChanged(fieldPack, eventargs);
