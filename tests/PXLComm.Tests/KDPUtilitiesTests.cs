@@ -5,11 +5,21 @@ namespace PXLComm.Tests
 {
     public class KDPUtilitiesTests
     {
-        private static KDPQueue NewQueue()
+        private static KDPQueue NewQueue(int capacity = 10)
         {
             var queue = new KDPQueue();
-            queue.CreateQueue(10, "test", new ALBEDEXLogging(), ALBEDEXLogging._ALBEDEXLoggingThresholds.enLogNone);
+            queue.CreateQueue(capacity, "test", new ALBEDEXLogging(), ALBEDEXLogging._ALBEDEXLoggingThresholds.enLogNone);
             return queue;
+        }
+
+        [Fact]
+        public void FullQueueRefusesAnItemAndKeepsItsCount()
+        {
+            var queue = NewQueue(1);
+            Assert.True(queue.Enqueue("first"));
+            Assert.False(queue.Enqueue("second"));
+            Assert.Equal(1, queue.Count);
+            Assert.Equal("first", queue.Dequeue());
         }
 
         [Fact]

@@ -13,8 +13,9 @@ namespace PXLComm.Tests
         public void PrimaryConnectsAsksNetworkStatusAndDisconnects()
         {
             using (var controller = new PxlControllerProcess())
-            using (var primary = new PXLPrimary(controller.ConnectionInfo(), Guid.NewGuid()))
+            using (var primary = new PXLPrimary(new ConnectionInfo { connectiontype = ConnectionType.SerialDirect }, Guid.NewGuid()))
             {
+                primary.PrimaryConnectionInfo = controller.ConnectionInfo();
                 byte[] reply = null;
                 var got = new ManualResetEvent(false);
                 primary.PXLProtocolPacketReceived += (s, e) => { reply = e.packetbuffer; got.Set(); };
@@ -34,8 +35,9 @@ namespace PXLComm.Tests
         {
             string saved = Path.GetTempFileName();
             using (var controller = new PxlControllerProcess())
-            using (var master = new PXLMaster(controller.ConnectionInfo(), Guid.NewGuid()))
+            using (var master = new PXLMaster(new ConnectionInfo { connectiontype = ConnectionType.SerialDirect }, Guid.NewGuid()))
             {
+                master.MasterConnectionInfo = controller.ConnectionInfo();
                 Guid from = Guid.Empty;
                 var got = new ManualResetEvent(false);
                 master.PXLProtocolPacketReceived += (s, e) => { from = e.pxlmasterguid; got.Set(); };

@@ -54,6 +54,7 @@ namespace PXLCommV3Tester.Tests
             Assert.Equal(CtlrStatusResponse.PXL_CONTROLLERS.OB250, new CtlrStatusResponse(StatusRecord(46, 0x08, 2, 4, 0, 0)).ControllerType);
             Assert.Equal(CtlrStatusResponse.NewPanelType.EG, new CtlrStatusResponse(StatusRecord(70, 0x67, 9, 2, 1, 1)).NewPanelStatus);
             Assert.Equal(CtlrStatusResponse.NewPanelType.LEGACY, new CtlrStatusResponse(StatusRecord(70, 0x67, 9, 1, 99, 1)).NewPanelStatus);
+            Assert.Equal(CtlrStatusResponse.NewPanelType.EG, new CtlrStatusResponse(StatusRecord(70, 0x67, 10, 0, 0, 1)).NewPanelStatus);
         }
 
         [Fact]

@@ -77,6 +77,12 @@ namespace ZenreRix.Tests
                 list.SetItemChecked(2, true);
             }, false);
             Assert.Equal("3", selected.FloorSelections);
+
+            // Floor numbers, not list positions, once a middle floor is gone.
+            selected.Remove(selected[1]);
+            selected.FloorSelections = "3";
+            Assert.Equal(2, selected.Count);
+            Assert.True(selected[1].IsSelected);
         }
 
         [Fact]
