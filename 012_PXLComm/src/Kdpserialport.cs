@@ -848,7 +848,7 @@ namespace PXLComm
 						
 						KDPUtilities.ParseBufferForKDPFrames( ref myreadbuf, ref myreadbufoffset, KDPFrameQueue, Logger, this.LoggingThreshold );
 					}
-					else if ( Array.IndexOf( myreadbuf, (byte) 170, 0, myreadbufoffset ) >= 0 )
+					else if ( Array.IndexOf( myreadbuf, KDPConstants.KDP_ANSWER_CHARACTER, 0, myreadbufoffset ) >= 0 )
 					{
 						// 170 = KDP answer character
 						Logger.LogThisMessage ( "Async_SerialPort_DataReceived(): GOT KDP_ANSWER_CHARACTER; SETTING MYREADBUFOFFSET = 0", LanlaRen.ALBEDEXLogging._ALBEDEXLoggingLevel.DL_DEBUG,
