@@ -1268,13 +1268,13 @@ namespace LanlaRen
         }
     
         /// <summary>
-        /// The text written to the event log is szSource, not the buffered running log. The buffer
-        /// is cleared either way. This needs m_elLog, which only SendLoggingToEventLog creates.
+        /// Writes szMessageText to the event log when messages are buffered. The buffer is cleared
+        /// either way. This needs m_elLog, which only SendLoggingToEventLog creates.
         /// </summary>
-        public void FlushLogFile( string szSource )
+        public void FlushLogFile( string szMessageText )
         {
             if( m_szRunningLog.Length > 0 )
-                m_elLog.WriteEntry( szSource, System.Diagnostics.EventLogEntryType.Information );
+                m_elLog.WriteEntry( szMessageText, System.Diagnostics.EventLogEntryType.Information );
 
             m_szRunningLog = "";
         }
