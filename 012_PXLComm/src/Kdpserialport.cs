@@ -848,7 +848,7 @@ namespace PXLComm
 						
 						KDPUtilities.ParseBufferForKDPFrames( ref myreadbuf, ref myreadbufoffset, KDPFrameQueue, Logger, this.LoggingThreshold );
 					}
-					else if ( Array.IndexOf( myreadbuf, KDPConstants.KDP_ANSWER_CHARACTER, 0, myreadbufoffset ) >= 0 )
+					else if ( DoScanForCharacter( KDPConstants.KDP_ANSWER_CHARACTER, myreadbuf, myreadbufoffset ) )
 					{
 						// 170 = KDP answer character
 						Logger.LogThisMessage ( "Async_SerialPort_DataReceived(): GOT KDP_ANSWER_CHARACTER; SETTING MYREADBUFOFFSET = 0", LanlaRen.ALBEDEXLogging._ALBEDEXLoggingLevel.DL_DEBUG,
@@ -886,17 +886,17 @@ namespace PXLComm
 		// Private Methods
 		//
 
-		private bool DoScanForCharacter ( byte bbyte, byte[] buf )
+		private bool DoScanForCharacter ( byte bbyte, byte[] buf, int length )
 		{
 			try
 			{
-				// An empty buffer is a valid input and returns false.
-				if ( buf.Length == 0 )
+				// Only the first length bytes hold data; a length of 0 is valid input and returns false.
+				if ( length == 0 )
 				{
 					return( false );
 				}
 				
-				for ( int i = 0; i < buf.Length; ++i )
+				for ( int i = 0; i < length; ++i )
 				{
 					if ( bbyte == buf[i] )
 					{
