@@ -60,6 +60,7 @@ Public Class ArchiveDatabaseInfos
 
                 End Try
             End While
+            dac.mdataReader.Close()
 
             For Each tx In Me
 
@@ -75,6 +76,7 @@ Public Class ArchiveDatabaseInfos
                     dac.execReader(strSQL, "", "", "", "", "")
                     dac.mdataReader.Read()
                     tx.MessageCount = CInt(dac.mdataReader(0))
+                    dac.mdataReader.Close()
 
                     dac = New DAC
                     ' Ascending order gives the oldest timestamp as the start; the DESC query
@@ -83,6 +85,7 @@ Public Class ArchiveDatabaseInfos
                     dac.execReader(strSQL, "", "", "", "", "")
                     dac.mdataReader.Read()
                     tx.StartDateTime = CDate(dac.mdataReader(0))
+                    dac.mdataReader.Close()
 
                     dac = New DAC
                     strSQL = "SELECT TOP 1 TimeStamp_SERVER from " & strDatabase & ".dbo.Message ORDER BY TimeStamp_SERVER DESC"
@@ -92,6 +95,8 @@ Public Class ArchiveDatabaseInfos
 
                 Catch ex As Exception
 
+                Finally
+                    If dac IsNot Nothing AndAlso dac.mdataReader IsNot Nothing Then dac.mdataReader.Close()
                 End Try
             Next
 
