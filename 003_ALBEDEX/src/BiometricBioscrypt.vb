@@ -119,6 +119,7 @@ Public Class BiometricBioscrypt
                 jpegfile.Write(_templatefile, 0, tlen)
 			End If
 		Catch e As Exception
+			Throw
 		Finally
             jpegfile?.Close()
 		End Try
