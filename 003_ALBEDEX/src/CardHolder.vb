@@ -10,16 +10,24 @@ Imports System
 	Public Sub GetUniquePin()
 		Dim dac As New ALBEDEX.DAC
 		dac.execReader("usp_GetPin " & Me.PinLenth.ToString)
-		dac.mdataReader.Read()
-		Me.PIN = dac.mdataReader(0).ToString
+		Try
+			dac.mdataReader.Read()
+			Me.PIN = dac.mdataReader(0).ToString
+		Finally
+			dac.mdataReader.Close()
+		End Try
 	End Sub
 
 	Public Sub GetMaxEntraGuardCodes()
 		Dim dac As New ALBEDEX.DAC
 		dac.execReader("usp_GetMaxEntraGuardCodes")
-		dac.mdataReader.Read()
-		Me.EntraGuardID = dac.mdataReader(0).ToString
-		Me.EntraGuardDirectoryCode = dac.mdataReader(1).ToString
+		Try
+			dac.mdataReader.Read()
+			Me.EntraGuardID = dac.mdataReader(0).ToString
+			Me.EntraGuardDirectoryCode = dac.mdataReader(1).ToString
+		Finally
+			dac.mdataReader.Close()
+		End Try
 		Me.CardHolderID = "GetMaxEntraGuardCodes"
 	End Sub
 
