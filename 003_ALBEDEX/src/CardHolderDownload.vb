@@ -486,6 +486,8 @@ Imports System.Web
                     If Middle.Length > 0 Then
                         If First.Length > 0 Then
                             Me.msData.EntraGuardNameDisplayText = Mid(Last, 1, 14) & ", " & First & Middle
+                        Else
+                            Me.msData.EntraGuardNameDisplayText = Mid(Last, 1, 20)
                         End If
                     ElseIf First.Length > 0 Then
                         Me.msData.EntraGuardNameDisplayText = Mid(Last, 1, 16) & ", " & First
@@ -600,6 +602,10 @@ Imports System.Web
                 cred.PrintCard = dac.mdataReader(5)
                 Try
                     cred.USN = dac.mdataReader.GetInt64(6)
+                Catch ex As Exception
+
+                End Try
+                Try
                     cred.CardFormatID = dac.mdataReader(7).ToString
                     cred.PIN = dac.mdataReader(10).ToString
                     cred.CredentialType = dac.mdataReader(11)
@@ -608,6 +614,10 @@ Imports System.Web
                 End Try
                 Try
                     cred.ActivationDate = dac.mdataReader.GetDateTime(8)
+                Catch ex As Exception
+
+                End Try
+                Try
                     cred.ExpirationDate = dac.mdataReader.GetDateTime(9)
                 Catch ex As Exception
 
@@ -630,21 +640,6 @@ Imports System.Web
         ' Access-level columns: 1 access level ID, 2 SPMID, 3 level number read as Int32. This
         ' loop has no Try, so a bad row ends the method with the exception, and the biometric
         ' template is not loaded.
-        dac.mdataReader.NextResult()
-        While dac.mdataReader.Read
-            dac.mdataReader(0).ToString()
-            Dim AccessLevelID As String = dac.mdataReader(1).ToString()
-            Dim SPMID As String = dac.mdataReader(2).ToString()
-            Dim LevelNumber As Integer = dac.mdataReader.GetInt32(3)
-            Dim acl As New AccessLevelDownload
-            acl.AccessLevelID = AccessLevelID
-            acl.SPMID = SPMID
-            acl.LevelNumber = LevelNumber
-            AccessLevelCollection.Add(acl)
-        End While
-        ' This set is optional. If it is missing or a row fails, the Catch stops reading and rows
-        ' already added stay. Its rows go into the same AccessLevelCollection as the previous set,
-        ' so the two cannot be told apart afterwards.
         Try
             dac.mdataReader.NextResult()
             While dac.mdataReader.Read
@@ -658,11 +653,29 @@ Imports System.Web
                 acl.LevelNumber = LevelNumber
                 AccessLevelCollection.Add(acl)
             End While
-        Catch ex As Exception
+            ' This set is optional. If it is missing or a row fails, the Catch stops reading and rows
+            ' already added stay. Its rows go into the same AccessLevelCollection as the previous set,
+            ' so the two cannot be told apart afterwards.
+            Try
+                dac.mdataReader.NextResult()
+                While dac.mdataReader.Read
+                    dac.mdataReader(0).ToString()
+                    Dim AccessLevelID As String = dac.mdataReader(1).ToString()
+                    Dim SPMID As String = dac.mdataReader(2).ToString()
+                    Dim LevelNumber As Integer = dac.mdataReader.GetInt32(3)
+                    Dim acl As New AccessLevelDownload
+                    acl.AccessLevelID = AccessLevelID
+                    acl.SPMID = SPMID
+                    acl.LevelNumber = LevelNumber
+                    AccessLevelCollection.Add(acl)
+                End While
+            Catch ex As Exception
 
+            End Try
+
+        Finally
+            dac.mdataReader.Close()
         End Try
-
-        dac.mdataReader.Close()
 
         ' EnableBiometrics comes from the cardholder row loaded above, so this must run after
         ' LoadObject.
