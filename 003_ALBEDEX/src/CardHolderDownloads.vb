@@ -177,20 +177,22 @@ Public Class CardHolderDownloads
                 If Me.MoveFirst() Then
                     'If EnableBiometrics
                     'Fill CardholderDownload with existing template files if any
-                    If Current.EnableBiometrics Then
-                        Dim BioScriptTemplate As New BiometricBioscrypt
-                        BioScriptTemplate.CardHolderID = Current.CardHolderID
-                        ' LoadTemplateFile is outside the inner Try. A failure there goes to the
-                        ' outer Catch, and then no credentials or access levels are loaded for
-                        ' anyone. Only the TemplateFile read is allowed to fail.
-                        BioScriptTemplate.LoadTemplateFile()
-                        Try
-                            'xml template file
-                            Current.TemplateBioscrypt = BioScriptTemplate.TemplateFile
-                        Catch ex As Exception
-                            'Nothing to do
-                        End Try
-                    End If
+                    Do
+                        If Current.EnableBiometrics Then
+                            Dim BioScriptTemplate As New BiometricBioscrypt
+                            BioScriptTemplate.CardHolderID = Current.CardHolderID
+                            ' LoadTemplateFile is outside the inner Try. A failure there goes to the
+                            ' outer Catch, and then no credentials or access levels are loaded for
+                            ' anyone. Only the TemplateFile read is allowed to fail.
+                            BioScriptTemplate.LoadTemplateFile()
+                            Try
+                                'xml template file
+                                Current.TemplateBioscrypt = BioScriptTemplate.TemplateFile
+                            Catch ex As Exception
+                                'Nothing to do
+                            End Try
+                        End If
+                    Loop While Me.MoveNext()
 
                     ' Each credential row scans every cardholder by index. For example, 10,000
                     ' credential rows against 5,000 cardholders make 50 million comparisons. A row
@@ -399,19 +401,21 @@ Public Class CardHolderDownloads
                 If Me.MoveFirst() Then
                     'If EnableBiometrics
                     'Fill CardholderDownload with existing template files if any                                
-                    If Current.EnableBiometrics Then
-                        Dim BioScriptTemplate As New BiometricBioscrypt
-                        BioScriptTemplate.CardHolderID = Current.CardHolderID
-                        ' LoadTemplateFile is outside the inner Try. A failure here reaches the
-                        ' outer Catch and skips all credential and access-level loading.
-                        BioScriptTemplate.LoadTemplateFile()
-                        Try
-                            'xml template file
-                            Current.TemplateBioscrypt = BioScriptTemplate.TemplateFile
-                        Catch ex As Exception
-                            'Nothing to do
-                        End Try
-                    End If
+                    Do
+                        If Current.EnableBiometrics Then
+                            Dim BioScriptTemplate As New BiometricBioscrypt
+                            BioScriptTemplate.CardHolderID = Current.CardHolderID
+                            ' LoadTemplateFile is outside the inner Try. A failure here reaches the
+                            ' outer Catch and skips all credential and access-level loading.
+                            BioScriptTemplate.LoadTemplateFile()
+                            Try
+                                'xml template file
+                                Current.TemplateBioscrypt = BioScriptTemplate.TemplateFile
+                            Catch ex As Exception
+                                'Nothing to do
+                            End Try
+                        End If
+                    Loop While Me.MoveNext()
 
                     ' Each credential row scans every cardholder by index, so the cost is rows
                     ' times cardholders. Rows with no match are counted but attached nowhere.
@@ -607,12 +611,15 @@ Public Class CardHolderDownloads
 
                         End Try
                     Catch ex As Exception
-
+                        GalribexLog.Error("CardholderDownloads.  Error adding credential: " & ex.ToString())
+                        oCredentialDownload = Nothing
                     Finally
-                        ' The Finally adds the credential even when a read above failed, so a
-                        ' partly filled credential is still kept and counted.
-                        Me.Current.CredentialCollection.Add(oCredentialDownload)
-                        mCredentialCount += 1
+                        ' The Finally adds and counts the credential only when no unguarded read
+                        ' above failed.
+                        If oCredentialDownload IsNot Nothing Then
+                            Me.Current.CredentialCollection.Add(oCredentialDownload)
+                            mCredentialCount += 1
+                        End If
                     End Try 'Try/Catch
                 End If 'Me.FindByKey
             Loop
@@ -699,8 +706,8 @@ Public Class CardHolderDownloads
                                         CredentialDownload.IsSecondCredential = False
                                     End Try
                                     ' PrintCard and USN are not individually guarded. A failure
-                                    ' skips the remaining fields, the empty Catch below hides it,
-                                    ' and the Finally still adds the credential.
+                                    ' skips the remaining fields, the Catch below logs it, and
+                                    ' the Finally does not add the credential.
                                     CredentialDownload.PrintCard = objDal.mdataReader.Item(5)
                                     CredentialDownload.USN = objDal.mdataReader.GetInt64(6)
 
@@ -728,14 +735,17 @@ Public Class CardHolderDownloads
 
                                     End Try
                                 Catch ex As Exception
-
+                                    GalribexLog.Error("CardholderDownloads.  Error adding credential: " & ex.ToString())
+                                    CredentialDownload = Nothing
                                 End Try
                             Finally
                                 'above add credentials which were added to cardholder: moved to here
                                 'if the cardholder already in the list, add credentials to it
-                                Me.Current.CredentialCollection.Add(CredentialDownload)
-                                ' This is counted even for a partly filled credential.
-                                mCredentialCount += 1
+                                If CredentialDownload IsNot Nothing Then
+                                    Me.Current.CredentialCollection.Add(CredentialDownload)
+                                    ' This is counted only for a credential that was added.
+                                    mCredentialCount += 1
+                                End If
                             End Try
                             ' This logs only the cardholder under the cursor, not a total.
                             If Me.Current.CredentialCollection IsNot Nothing Then
@@ -845,8 +855,8 @@ Public Class CardHolderDownloads
                                     Catch exisc As Exception
                                         CredentialDownload.IsSecondCredential = False
                                     End Try
-                                    ' A failure here skips the remaining fields. The empty Catch
-                                    ' hides it and the Finally still adds the credential.
+                                    ' A failure here skips the remaining fields. The Catch logs
+                                    ' it and the Finally does not add the credential.
                                     CredentialDownload.PrintCard = objDal.mdataReader.Item(5)
                                     CredentialDownload.USN = objDal.mdataReader.GetInt64(6)
 
@@ -874,13 +884,16 @@ Public Class CardHolderDownloads
 
                                     End Try
                                 Catch ex As Exception
-
+                                    GalribexLog.Error("CardholderDownloads.  Error adding credential: " & ex.ToString())
+                                    CredentialDownload = Nothing
                                 End Try
                             Finally
                                 'above add credentials which were added to cardholder: moved to here
                                 'if the cardholder already in the list, add credentials to it
-                                Me.Current.CredentialCollection.Add(CredentialDownload)
-                                mCredentialCount += 1
+                                If CredentialDownload IsNot Nothing Then
+                                    Me.Current.CredentialCollection.Add(CredentialDownload)
+                                    mCredentialCount += 1
+                                End If
                             End Try
 
                             If Me.Current.CredentialCollection IsNot Nothing Then
@@ -952,35 +965,39 @@ Public Class CardHolderDownloads
     End Sub
 
     ''' <summary>
-    ''' Finds the access group holding this access level and marks that group's cardholders as
+    ''' Finds the access groups holding this access level and marks each group's cardholders as
     ''' changed. Errors in either step are swallowed.
     ''' </summary>
     Public Sub UpdateCardholderChangesByAccessLevelID(ByVal AccessLevelID As String)
         Dim objDal As New DAC
         Dim AccessGroupID As String = ""
+        Dim AccessGroupIDs As New List(Of String)
         Try
             objDal.execReader("SELECT AccessGroupID FROM AccessGroupAccessLevel WHERE (AccessLevelID = '" & Replace(AccessLevelID, "'", "''") & "')", "", "", "", "", "")
             While (objDal.mdataReader.Read())
                 ' GetGuid requires a uniqueidentifier column. If it or the query fails,
-                ' AccessGroupID stays empty.
+                ' no further group IDs are collected.
                 AccessGroupID = objDal.mdataReader.GetGuid(0).ToString
+                AccessGroupIDs.Add(AccessGroupID)
             End While
 
         Catch ex As Exception
         End Try
 
-        ' An empty value means no row was found or the lookup failed, and then nothing is marked.
-        If Not AccessGroupID = "" Then
-            objDal = New DAC
-            Try
-                Dim cmdstring As String
-                cmdstring = "exec usp_UpdateCardholderChange '" & Replace(AccessGroupID, "'", "''") & "'"
-                objDal.execCommand(cmdstring, "", "", "", "", "")
+        ' Each group found is marked; when no row was found or the lookup failed, nothing is marked.
+        For Each AccessGroupID In AccessGroupIDs
+            If Not AccessGroupID = "" Then
+                objDal = New DAC
+                Try
+                    Dim cmdstring As String
+                    cmdstring = "exec usp_UpdateCardholderChange '" & Replace(AccessGroupID, "'", "''") & "'"
+                    objDal.execCommand(cmdstring, "", "", "", "", "")
 
-            Catch ex As Exception
-            End Try
-            objDal = Nothing
-        End If
+                Catch ex As Exception
+                End Try
+                objDal = Nothing
+            End If
+        Next
     End Sub
 
 
