@@ -264,6 +264,7 @@ Imports System.Data.SqlClient
             Try
                 oDAC.execCommand("exec usp_UpdateCardholderGrant " & ParamString)
             Catch ex As Exception
+                Throw
             End Try
             oDAC = Nothing
         End Sub
@@ -336,6 +337,7 @@ Imports System.Data.SqlClient
             MiddleName = oDAC.mdataReader(2).ToString
             LastName = oDAC.mdataReader(3).ToString
         End If
+        oDAC.mdataReader.Close()
     End Sub
     ''' <summary>
     ''' Set FASCN before calling. If no row comes back, the fields are left unchanged.
@@ -349,6 +351,7 @@ Imports System.Data.SqlClient
             MiddleName = oDAC.mdataReader(2).ToString
             LastName = oDAC.mdataReader(3).ToString
         End If
+        oDAC.mdataReader.Close()
     End Sub
 
     ''' <summary>
@@ -365,6 +368,7 @@ Imports System.Data.SqlClient
             LastName = oDAC.mdataReader(3).ToString
             AccessGroupID = oDAC.mdataReader(4).ToString
         End If
+        oDAC.mdataReader.Close()
 
     End Sub
     ''' <summary>
@@ -373,13 +377,14 @@ Imports System.Data.SqlClient
     ''' </summary>
     Public Sub GetCardholderByEntraGuardID(ByVal sessionid As String)
         Dim oDAC As New DAC
-        oDAC.execReader("usp_GetCardholderByEntraGuardID", EntraGuardID)
+        oDAC.execReader("usp_GetCardholderByEntraGuardID", sessionid, EntraGuardID)
         If oDAC.mdataReader.Read() Then
             CardholderID = oDAC.mdataReader(0).ToString
             FirstName = oDAC.mdataReader(1).ToString
             MiddleName = oDAC.mdataReader(2).ToString
             LastName = oDAC.mdataReader(3).ToString
         End If
+        oDAC.mdataReader.Close()
 
     End Sub
     ''' <summary>
@@ -391,6 +396,7 @@ Imports System.Data.SqlClient
         oDAC.execReader("usp_GetCardholderCount", sessionid)
         oDAC.mdataReader.Read()
         CardholderCount = oDAC.mdataReader(0).ToString
+        oDAC.mdataReader.Close()
     End Sub
     ''' <summary>
     ''' This class is never saved through ObjectBase, so it has no key or parameter list.
