@@ -12,11 +12,15 @@ Public Class Credential
 
 
         DAC.execReader("usp_GetNextSequentialCardnumber", "", "", "", "", "")
-        ' If no row is returned, reading column 0 throws.
-        DAC.mdataReader.Read()
-        ' Because the value goes through ToString, a DBNull becomes an empty string, which CLng
-        ' rejects with InvalidCastException. A value beyond the Long range overflows.
-        Me.Cardnumber = CLng(DAC.mdataReader(0).ToString)
+        Try
+            ' If no row is returned, reading column 0 throws.
+            DAC.mdataReader.Read()
+            ' Because the value goes through ToString, a DBNull becomes an empty string, which CLng
+            ' rejects with InvalidCastException. A value beyond the Long range overflows.
+            Me.Cardnumber = CLng(DAC.mdataReader(0).ToString)
+        Finally
+            DAC.mdataReader.Close()
+        End Try
     End Sub
 End Class
 <Serializable()> _
