@@ -168,7 +168,7 @@ Public Class ElevatorAccessLevels
         Select Case childCollectionName
             Case "ElevatorAccessLevelReaderScheduleCollection"
                 Me.Current.ElevatorAccessLevelReaderScheduleCollection.Add(objChild)
-                objChild = New AccessLevelReaderSchedule
+                objChild = New ElevatorAccessLevelReaderSchedule
             ' Floor schedules go to the current level's floor schedule list, and objChild becomes
             ' a new ElevatorAccessLevelFloorSchedule.
             Case "ElevatorAccessLevelFloorScheduleCollection"
@@ -176,7 +176,7 @@ Public Class ElevatorAccessLevels
                 objChild = New ElevatorAccessLevelFloorSchedule
             Case "ElevatorAccessGroupAccessLevelCollection"
                 Me.Current.ElevatorAccessGroupAccessLevelCollection.Add(objChild)
-                objChild = New AccessGroupAccessLevel
+                objChild = New ElevatorAccessGroupAccessLevel
         End Select
     End Function
     Public Overrides Function AddNew() As Integer
