@@ -156,6 +156,8 @@ End Class
                 ' receives the next child row.
                 Current.SPMCollection.Add(objChild)
                 objChild = New SPM
+            Case Else
+                Return MyBase.AddChild(childCollectionName, objChild)
         End Select
 
         Return Nothing
