@@ -18,15 +18,15 @@ Public Class GlobalInputs
         End Set
     End Property
     ''' <summary>
-    ''' New entries are the base type cGlobalInput. The value returned is one less than what Add
+    ''' New entries are of type GlobalInput. The value returned is one less than what Add
     ''' returns.
     ''' </summary>
     Public Overrides Function AddNew() As Integer
-        Dim oGlobalInput As New cGlobalInput
+        Dim oGlobalInput As New GlobalInput
         Return Me.Add(oGlobalInput) - 1
     End Function
     Public Overrides Sub NewBaseType(ByRef obj As Object)
-        obj = New cGlobalInput
+        obj = New GlobalInput
     End Sub
 
     Public Overrides Function AddChild(ByVal childCollectionName As String, ByRef objChild As Object) As Object
