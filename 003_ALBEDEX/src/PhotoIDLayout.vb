@@ -56,7 +56,7 @@ Public Class PhotoIDLayout
 
     ''' <summary>
     ''' This writes TemplateFile to the same path LoadTemplateFile reads. Errors creating the
-    ''' folder, deleting or writing are all swallowed.
+    ''' folder or deleting are swallowed; an I/O or access error while writing is thrown.
     ''' </summary>
     Public Sub SaveTemplateFile()
         Dim outFile As FileStream = Nothing
@@ -103,6 +103,10 @@ Public Class PhotoIDLayout
                 Dim length As Long = _templatefile.Length
                 outFile.Write(_templatefile, 0, CInt(length))
             End If
+        Catch ex As IOException
+            Throw
+        Catch ex As UnauthorizedAccessException
+            Throw
         Catch ex As Exception
 
         Finally
