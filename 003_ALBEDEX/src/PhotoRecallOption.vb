@@ -207,8 +207,8 @@ Imports ZenreRix
 
 
     ''' <summary>
-    ''' The grid calls this for each property. Steps run in order, and the Enabled rule is assigned
-    ''' after the ThumbNailSize rule, so its value wins for every property except Enabled.
+    ''' The grid calls this for each property. Steps run in order, and the Enabled rule is combined
+    ''' with the ThumbNailSize rule, so either one can make ThumbNailSize read-only.
     ''' </summary>
     Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
 
@@ -225,7 +225,7 @@ Imports ZenreRix
         ' Enabled must stay editable, or the feature could not be switched back on from the grid.
         ' While it is False, everything else is read-only.
         If attbr.Name <> "Enabled" Then
-            attbr.IsReadOnly = Not Enabled
+            attbr.IsReadOnly = Not Enabled OrElse (attbr.Name = "ThumbNailSize" AndAlso Not ShowToolTipImage)
         End If
         ' No resource lookups are made for hidden properties.
         If attbr.IsBrowsable Then
