@@ -43,7 +43,6 @@ Public Class Readers
             Case "AccessLevelReaderScheduleCollection"
                 Current.AccessLevelReaderScheduleCollection.Add(objChild)
                 objChild = New AccessLevelReaderSchedule
-                objChild = New ControlPoint
             ' This adds the LED to the current reader, then hands back a fresh ReaderLED through
             ' objChild.
             Case "ReaderLEDCollection"
