@@ -512,6 +512,7 @@ Case 254
             End Try
 
         End While
+        pDac.Dispose()
 
     End Sub
 
