@@ -143,19 +143,21 @@ Public Class ReportDefinition
         End If
 
         Try
+            ' A definition whose layout was never loaded leaves the stored file as it is.
+            If _reportfile Is Nothing Then Return
+
             ' OpenOrCreate does not truncate, so deleting first stops a shorter layout from
             ' keeping the old file's trailing bytes.
             File.Delete(path & Me.ReportDefinitionID)
 
             fs = File.Open(path & Me.ReportDefinitionID, FileMode.OpenOrCreate, FileAccess.Write)
-            ' With ReportFile Nothing this throws and the method returns after the old file was
-            ' already deleted, so no file remains.
+            ' ReportFile is known to be set here, so the whole layout is written.
             Dim fileLength As Long = _reportfile.Length
 
             'Write the generated Crystal Report into the filestream
             fs.Write(_reportfile, 0, fileLength)
         Catch ex As Exception
-            Return
+            Throw
         Finally
             If Not fs Is Nothing Then fs.Close()
         End Try
