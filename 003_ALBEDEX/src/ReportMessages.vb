@@ -396,123 +396,127 @@ Imports TracerX
         ' Catch logs it, and the whole row is dropped. Columns 10 to 25 are each read in their own
         ' Try, so a procedure that returns fewer columns, or a NULL in one of those typed reads,
         ' only leaves that property at its default and the row is still kept.
-        Do While DB.mdataReader.Read
-            Try
-                objMessage = New ReportMessage
-                objMessage.CardNumber = DB.mdataReader.GetInt64(0)
-                objMessage.Description = DB.mdataReader(1).ToString
-                objMessage.Detail = DB.mdataReader(2).ToString
-                objMessage.GatewayDescription = DB.mdataReader(3).ToString
-                objMessage.MessageDescription = DB.mdataReader(4).ToString
-                objMessage.SerialNumber = DB.mdataReader.GetInt32(5)
-                objMessage.SPMDescription = DB.mdataReader(6).ToString 'SPM_Address
-                objMessage.TimeStamp_GMT = DB.mdataReader.GetDateTime(7)
-                objMessage.TimeStamp_SPM = DB.mdataReader.GetDateTime(8)
-                objMessage.TimeStamp_Server = DB.mdataReader.GetDateTime(9)
+        Try
+            Do While DB.mdataReader.Read
                 Try
-                    objMessage.MessageType = DB.mdataReader.GetInt32(10)
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.VideoCameraID = DB.mdataReader(11).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.VideoCompositeID = DB.mdataReader(12).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.CardHolderID = DB.mdataReader(13).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.FirstName = DB.mdataReader(14).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.MiddleName = DB.mdataReader(15).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.LastName = DB.mdataReader(16).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.AccessGroupID = DB.mdataReader(17).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.Priority = DB.mdataReader.GetInt32(18)
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.DeviceTypeID = DB.mdataReader(19).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.MessageID = DB.mdataReader(20).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.ObjectID = DB.mdataReader(21).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.CardStatusID = DB.mdataReader(22).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.CardStatusDescription = DB.mdataReader(23).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.Imprint = DB.mdataReader(24).ToString
-                Catch ex As Exception
-                End Try
-                Try
-                    objMessage.FacilityCode = DB.mdataReader.GetInt64(25)
-                Catch ex As Exception
-                End Try
-                ' This adds one clip lookup per row, and it runs only when IncludeVideo is set.
-                ' VideoClipCollection is read below only under the same flag.
-                If bIncludeVideo = True Then
-                    objMessage.GetVideoClipCollection() 'Search for video clips related to this access card message
-                End If
-                ' VideoOnly takes effect only when IncludeVideo is also set, since clips are
-                ' loaded only then. When both are set, this branch wins the If/ElseIf and the
-                ' photo filters below are skipped entirely.
-                If bIncludeVideo = True AndAlso bVideoOnly = True Then
-                    If objMessage.VideoClipCollection.Count > 0 Then
-                        Add(objMessage)
+                    objMessage = New ReportMessage
+                    objMessage.CardNumber = DB.mdataReader.GetInt64(0)
+                    objMessage.Description = DB.mdataReader(1).ToString
+                    objMessage.Detail = DB.mdataReader(2).ToString
+                    objMessage.GatewayDescription = DB.mdataReader(3).ToString
+                    objMessage.MessageDescription = DB.mdataReader(4).ToString
+                    objMessage.SerialNumber = DB.mdataReader.GetInt32(5)
+                    objMessage.SPMDescription = DB.mdataReader(6).ToString 'SPM_Address
+                    objMessage.TimeStamp_GMT = DB.mdataReader.GetDateTime(7)
+                    objMessage.TimeStamp_SPM = DB.mdataReader.GetDateTime(8)
+                    objMessage.TimeStamp_Server = DB.mdataReader.GetDateTime(9)
+                    Try
+                        objMessage.MessageType = DB.mdataReader.GetInt32(10)
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.VideoCameraID = DB.mdataReader(11).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.VideoCompositeID = DB.mdataReader(12).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.CardHolderID = DB.mdataReader(13).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.FirstName = DB.mdataReader(14).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.MiddleName = DB.mdataReader(15).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.LastName = DB.mdataReader(16).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.AccessGroupID = DB.mdataReader(17).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.Priority = DB.mdataReader.GetInt32(18)
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.DeviceTypeID = DB.mdataReader(19).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.MessageID = DB.mdataReader(20).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.ObjectID = DB.mdataReader(21).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.CardStatusID = DB.mdataReader(22).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.CardStatusDescription = DB.mdataReader(23).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.Imprint = DB.mdataReader(24).ToString
+                    Catch ex As Exception
+                    End Try
+                    Try
+                        objMessage.FacilityCode = DB.mdataReader.GetInt64(25)
+                    Catch ex As Exception
+                    End Try
+                    ' This adds one clip lookup per row, and it runs only when IncludeVideo is set.
+                    ' VideoClipCollection is read below only under the same flag.
+                    If bIncludeVideo = True Then
+                        objMessage.GetVideoClipCollection() 'Search for video clips related to this access card message
                     End If
-                ElseIf bHasPhoto = True Or bDoesNotHavePhoto = True Then
-                    ' CardHolderID comes from ToString, so a NULL column gives an empty string.
-                    ' Rows with no cardholder ID always pass the photo filter, whichever flag is
-                    ' set.
-                    If objMessage.CardHolderID <> "" Then
-                        ' does file exist
-                        Dim strColFilename As String = strPhotoPath & objMessage.CardHolderID
-                        Dim bFileExists As Boolean = False
-                        GalribexLog.Verbose("ReportMessages.Search: Looking for file -> " & strColFilename)
-                        bFileExists = System.IO.File.Exists(strColFilename)
-                        GalribexLog.Verbose("ReportMessages.Search: File Exists is " & bFileExists.ToString)
-
-                        If bHasPhoto = True And bFileExists = True Then
+                    ' VideoOnly takes effect only when IncludeVideo is also set, since clips are
+                    ' loaded only then. When both are set, this branch wins the If/ElseIf and the
+                    ' photo filters below are skipped entirely.
+                    If bIncludeVideo = True AndAlso bVideoOnly = True Then
+                        If objMessage.VideoClipCollection.Count > 0 Then
                             Add(objMessage)
-                        ElseIf bDoesNotHavePhoto = True And bFileExists = False Then
+                        End If
+                    ElseIf bHasPhoto = True Or bDoesNotHavePhoto = True Then
+                        ' CardHolderID comes from ToString, so a NULL column gives an empty string.
+                        ' Rows with no cardholder ID always pass the photo filter, whichever flag is
+                        ' set.
+                        If objMessage.CardHolderID <> "" Then
+                            ' does file exist
+                            Dim strColFilename As String = strPhotoPath & objMessage.CardHolderID
+                            Dim bFileExists As Boolean = False
+                            GalribexLog.Verbose("ReportMessages.Search: Looking for file -> " & strColFilename)
+                            bFileExists = System.IO.File.Exists(strColFilename)
+                            GalribexLog.Verbose("ReportMessages.Search: File Exists is " & bFileExists.ToString)
+
+                            If bHasPhoto = True And bFileExists = True Then
+                                Add(objMessage)
+                            ElseIf bDoesNotHavePhoto = True And bFileExists = False Then
+                                Add(objMessage)
+                            End If
+                        Else
                             Add(objMessage)
                         End If
                     Else
                         Add(objMessage)
                     End If
-                Else
-                    Add(objMessage)
-                End If
-            Catch ex As Exception
-                GalribexLog.Error("ReportMessages:" & ex.ToString)
-            End Try
+                Catch ex As Exception
+                    GalribexLog.Error("ReportMessages:" & ex.ToString)
+                End Try
 
-        Loop
+            Loop
+        Finally
+            If DB.mdataReader IsNot Nothing Then DB.mdataReader.Close()
+        End Try
         ' This counts what the collection holds after filtering, so it can be lower than the
         ' number of rows returned. Search never clears the collection, so items left from an
         ' earlier call are counted too.
