@@ -460,9 +460,10 @@ End Class
                         detail.NewValue = db.mdataReader.Item(5).ToString
                         Me.Add(detail)
                     Catch ex As Exception
-
+                        GalribexLog.Error("OperatorAuditDetails: " & ex.ToString)
                     End Try
                 End While
+                db.mdataReader.Close()
         End Select
     End Sub
 End Class
@@ -560,9 +561,10 @@ End Class
 
                 Me.Add(detail)
             Catch ex As Exception
-
+                GalribexLog.Error("OperatorAudits: " & ex.ToString)
             End Try
         End While
+        db.mdataReader.Close()
 
     End Sub
 
@@ -766,6 +768,7 @@ End Class
                 GalribexLog.Error("WorkHours:" & ex.ToString)
             End Try
         End While
+        db.mdataReader.Close()
         TotalRecordCount = Me.Count
         GalribexLog.Debug("WorkHours: Record Count for this report was " & TotalRecordCount)
     End Sub
