@@ -4,6 +4,7 @@ Option Strict On
 Imports System
 Imports System.IO
 Imports System.Reflection
+Imports System.Runtime.Serialization
 Imports ZenreRix
 Imports Utility
 
@@ -18,11 +19,19 @@ Imports Utility
    ''' There is one lock per level. Each is held only while that level's icon is cloned and written,
    ''' inside the type-wide lock taken by SaveIconFiles.
    ''' </summary>
-   Private ReadOnly myLock1 As New Object
-   Private ReadOnly myLock2 As New Object
-   Private ReadOnly myLock3 As New Object
-   Private ReadOnly myLock4 As New Object
-   Private ReadOnly myLock5 As New Object
+   <NonSerialized()> Private myLock1 As New Object
+   <NonSerialized()> Private myLock2 As New Object
+   <NonSerialized()> Private myLock3 As New Object
+   <NonSerialized()> Private myLock4 As New Object
+   <NonSerialized()> Private myLock5 As New Object
+
+   <OnDeserialized()> Private Sub RecreateLevelLocks(ByVal context As StreamingContext)
+      myLock1 = New Object
+      myLock2 = New Object
+      myLock3 = New Object
+      myLock4 = New Object
+      myLock5 = New Object
+   End Sub
 
    ''' <summary>
    ''' Locks on the SituationManager type, so icon loads and saves from every instance run one at a
@@ -54,8 +63,8 @@ Imports Utility
                  GalribexLog.Verbose("SituationManager.EnableLevel1")
                  If IO.File.Exists(fullPath & "IconLevel1.png") Then
                      GalribexLog.Verbose("SituationManager.EnableLevel1..loading: " & fullPath & "IconLevel1.png")
-                     ' Image.FromFile keeps the file open for as long as the image is alive.
-                     IconLevel1 = System.Drawing.Image.FromFile(fullPath & "IconLevel1.png")
+                     ' The file's bytes are read into memory, so the file is not held open by the image.
+                     IconLevel1 = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(fullPath & "IconLevel1.png")))
                  Else
                      GalribexLog.Verbose("SituationManager.EnableLevel1..loading: " & fullPath & "default.png")
                      IconLevel1 = System.Drawing.Image.FromFile(path & "default.png")
@@ -65,7 +74,7 @@ Imports Utility
 
              If EnableLevel2 Then
                  If IO.File.Exists(fullPath & "IconLevel2.png") Then
-                     IconLevel2 = System.Drawing.Image.FromFile(fullPath & "IconLevel2.png")
+                     IconLevel2 = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(fullPath & "IconLevel2.png")))
                  Else
                      IconLevel2 = System.Drawing.Image.FromFile(path & "default.png")
                  End If
@@ -73,7 +82,7 @@ Imports Utility
 
              If EnableLevel3 Then
                  If IO.File.Exists(fullPath & "IconLevel3.png") Then
-                     IconLevel3 = System.Drawing.Image.FromFile(fullPath & "IconLevel3.png")
+                     IconLevel3 = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(fullPath & "IconLevel3.png")))
                  Else
                      IconLevel3 = System.Drawing.Image.FromFile(path & "default.png")
                  End If
@@ -81,7 +90,7 @@ Imports Utility
 
              If EnableLevel4 Then
                  If IO.File.Exists(fullPath & "IconLevel4.png") Then
-                     IconLevel4 = System.Drawing.Image.FromFile(fullPath & "IconLevel4.png")
+                     IconLevel4 = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(fullPath & "IconLevel4.png")))
                  Else
                      IconLevel4 = System.Drawing.Image.FromFile(path & "default.png")
                  End If
@@ -89,7 +98,7 @@ Imports Utility
 
              If EnableLevel5 Then
                  If IO.File.Exists(fullPath & "IconLevel5.png") Then
-                     IconLevel5 = System.Drawing.Image.FromFile(fullPath & "IconLevel5.png")
+                     IconLevel5 = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(fullPath & "IconLevel5.png")))
                  Else
                      IconLevel5 = System.Drawing.Image.FromFile(path & "default.png")
                  End If
@@ -142,7 +151,9 @@ Imports Utility
                     Try
                         If Me.IconLevel1 IsNot Nothing Then
                             SyncLock myLock1
-                                CType(Me.IconLevel1.Clone, System.Drawing.Image).Save(fullPath & "IconLevel1.png")
+                                Using img As System.Drawing.Image = CType(Me.IconLevel1.Clone, System.Drawing.Image)
+                                    img.Save(fullPath & "IconLevel1.png")
+                                End Using
                             End SyncLock
                         Else
                             ' A level with no icon is not saved. It is filled from default.png,
@@ -169,7 +180,9 @@ Imports Utility
                     Try
                         If Me.IconLevel2 IsNot Nothing Then
                             SyncLock myLock2
-                                CType(Me.IconLevel2.Clone, System.Drawing.Image).Save(fullPath & "IconLevel2.png")
+                                Using img As System.Drawing.Image = CType(Me.IconLevel2.Clone, System.Drawing.Image)
+                                    img.Save(fullPath & "IconLevel2.png")
+                                End Using
                             End SyncLock
                         Else
                             Me.IconLevel2 = System.Drawing.Image.FromFile(path & "default.png")
@@ -190,7 +203,9 @@ Imports Utility
                     Try
                         If Me.IconLevel3 IsNot Nothing Then
                             SyncLock myLock3
-                                CType(Me.IconLevel3.Clone, System.Drawing.Image).Save(fullPath & "IconLevel3.png")
+                                Using img As System.Drawing.Image = CType(Me.IconLevel3.Clone, System.Drawing.Image)
+                                    img.Save(fullPath & "IconLevel3.png")
+                                End Using
                             End SyncLock
                         Else
                             Me.IconLevel3 = System.Drawing.Image.FromFile(path & "default.png")
@@ -211,7 +226,9 @@ Imports Utility
                     Try
                         If Me.IconLevel4 IsNot Nothing Then
                             SyncLock myLock4
-                                CType(Me.IconLevel4.Clone, System.Drawing.Image).Save(fullPath & "IconLevel4.png")
+                                Using img As System.Drawing.Image = CType(Me.IconLevel4.Clone, System.Drawing.Image)
+                                    img.Save(fullPath & "IconLevel4.png")
+                                End Using
                             End SyncLock
                         Else
                             Me.IconLevel4 = System.Drawing.Image.FromFile(path & "default.png")
@@ -232,7 +249,9 @@ Imports Utility
                     Try
                         If Me.IconLevel5 IsNot Nothing Then
                             SyncLock myLock5
-                                CType(Me.IconLevel5.Clone, System.Drawing.Image).Save(fullPath & "IconLevel5.png")
+                                Using img As System.Drawing.Image = CType(Me.IconLevel5.Clone, System.Drawing.Image)
+                                    img.Save(fullPath & "IconLevel5.png")
+                                End Using
                             End SyncLock
                         Else
                             Me.IconLevel5 = System.Drawing.Image.FromFile(path & "default.png")
