@@ -37,8 +37,9 @@ Public Class SqlBatch
 
     Public Sub Clear()
         _CommandText = Nothing
-        ' After Clear the builder is empty, without the SET and BEGIN lines the constructor wrote.
+        ' After Clear the builder holds only the SET and BEGIN lines, as after the constructor.
         _CommandText = New StringBuilder()
+        BeginTransaction()
     End Sub
 
 End Class
