@@ -133,6 +133,8 @@ Imports Utility
             Dim lnumBytes As Long = Me.mAppointmentFile.Length
             lbinaryWriter.Write(Me.mAppointmentFile, 0, CInt(lnumBytes))
          End If
+      Catch ex As Exception When Me.mAppointmentFile IsNot Nothing
+         Throw
       Catch ex As Exception
       Finally
          If lbinaryWriter IsNot Nothing Then
