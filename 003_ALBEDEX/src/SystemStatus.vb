@@ -926,85 +926,95 @@ System.ComponentModel.Description("The size of the main database that is being u
             ' If the counter category or name does not exist on this machine, creating or reading
             ' the counter throws. The empty catch then leaves the property unchanged, and the same
             ' holds for each counter below.
-            Dim pcUp As New PerformanceCounter("System", "System Up Time")
-            ' The first NextValue only takes the initial sample. Counters calculated from two
-            ' samples return 0 on the first call, so the second call gives the shown value. Every
-            ' counter below follows the same pattern.
-            pcUp.NextValue()
-            Dim strHelpText As String = pcUp.CounterHelp
-            ' The counter is in seconds. For example, 90061 seconds shows as "1.01:01:01", meaning
-            ' days.hours:minutes:seconds.
-            Me.PerformanceSystemUptime = System.TimeSpan.FromSeconds(pcUp.NextValue()).ToString
+            Using pcUp As New PerformanceCounter("System", "System Up Time")
+                ' The first NextValue only takes the initial sample. Counters calculated from two
+                ' samples return 0 on the first call, so the second call gives the shown value. Every
+                ' counter below follows the same pattern.
+                pcUp.NextValue()
+                Dim strHelpText As String = pcUp.CounterHelp
+                ' The counter is in seconds. For example, 90061 seconds shows as "1.01:01:01", meaning
+                ' days.hours:minutes:seconds.
+                Me.PerformanceSystemUptime = System.TimeSpan.FromSeconds(pcUp.NextValue()).ToString
+            End Using
         Catch ex As Exception
         End Try
         ' Update Processes count
         Try
-            Dim pcProcess As New PerformanceCounter("System", "Processes")
-            pcProcess.NextValue()
-            Me.PerformanceProcesses = pcProcess.NextValue().ToString
+            Using pcProcess As New PerformanceCounter("System", "Processes")
+                pcProcess.NextValue()
+                Me.PerformanceProcesses = pcProcess.NextValue().ToString
+            End Using
         Catch ex As Exception
         End Try
         ' Update File Read Operations/sec indicator
         Try
-            Dim pcRead As New PerformanceCounter("System", "File Read Operations/sec")
-            pcRead.NextValue()
-            Me.PerformanceFileReadOperations = pcRead.NextValue().ToString
+            Using pcRead As New PerformanceCounter("System", "File Read Operations/sec")
+                pcRead.NextValue()
+                Me.PerformanceFileReadOperations = pcRead.NextValue().ToString
+            End Using
         Catch ex As Exception
         End Try
         ' Update File Write Operations/sec indicator
         Try
-            Dim pcWrite As New PerformanceCounter("System", "File Write Operations/sec")
-            pcWrite.NextValue()
-            Me.PerformanceFileWriteOperations = pcWrite.NextValue().ToString
+            Using pcWrite As New PerformanceCounter("System", "File Write Operations/sec")
+                pcWrite.NextValue()
+                Me.PerformanceFileWriteOperations = pcWrite.NextValue().ToString
+            End Using
         Catch ex As Exception
         End Try
         ' Update Threads count
         Try
-            Dim pcThreads As New PerformanceCounter("System", "Threads")
-            pcThreads.NextValue()
-            Me.PerformanceThreads = pcThreads.NextValue().ToString
+            Using pcThreads As New PerformanceCounter("System", "Threads")
+                pcThreads.NextValue()
+                Me.PerformanceThreads = pcThreads.NextValue().ToString
+            End Using
         Catch ex As Exception
         End Try
 
         'Performance Viewer - Server
         ' Update Files Open
         Try
-            Dim pcOpen As New PerformanceCounter("Server", "Files Open")
-            pcOpen.NextValue()
-            Me.PerformanceFilesOpen = pcOpen.NextValue().ToString
+            Using pcOpen As New PerformanceCounter("Server", "Files Open")
+                pcOpen.NextValue()
+                Me.PerformanceFilesOpen = pcOpen.NextValue().ToString
+            End Using
         Catch ex As Exception
         End Try
         ' Update Files Opened Total
         Try
-            Dim pcTotal As New PerformanceCounter("Server", "Files Opened Total")
-            pcTotal.NextValue()
-            Me.PerformanceFilesOpenedTotal = pcTotal.NextValue().ToString
+            Using pcTotal As New PerformanceCounter("Server", "Files Opened Total")
+                pcTotal.NextValue()
+                Me.PerformanceFilesOpenedTotal = pcTotal.NextValue().ToString
+            End Using
         Catch ex As Exception
 
         End Try
         ' Update Server Errors
         Try
-            Dim pcError As New PerformanceCounter("Server", "Errors System")
-            pcError.NextValue()
-            Me.PerformanceErrorsSystem = pcError.NextValue().ToString
+            Using pcError As New PerformanceCounter("Server", "Errors System")
+                pcError.NextValue()
+                Me.PerformanceErrorsSystem = pcError.NextValue().ToString
+            End Using
         Catch ex As Exception
         End Try
 
         'Performance Viewer - Memory
         ' Update Page Faults/sec Value
         Try
-            Dim pcFaults As New PerformanceCounter("Memory", "Page Faults/sec")
-            pcFaults.NextValue()
-            Me.PerformancePageFaults = pcFaults.NextValue().ToString
+            Using pcFaults As New PerformanceCounter("Memory", "Page Faults/sec")
+                pcFaults.NextValue()
+                Me.PerformancePageFaults = pcFaults.NextValue().ToString
+            End Using
         Catch ex As Exception
 
         End Try
 
         'Performance Viewer - Memory
         Try
-            Dim pcPages As New PerformanceCounter("Memory", "Pages/sec")
-            pcPages.NextValue()
-            Me.PerformancePages = pcPages.NextValue().ToString
+            Using pcPages As New PerformanceCounter("Memory", "Pages/sec")
+                pcPages.NextValue()
+                Me.PerformancePages = pcPages.NextValue().ToString
+            End Using
         Catch ex As Exception
 
         End Try
@@ -1128,6 +1138,7 @@ System.ComponentModel.Description("The size of the main database that is being u
                 ' The second result set is read as the log backup date. If the first read fails,
                 ' this line is never reached.
                 DAC.mdataReader.NextResult()
+                DAC.mdataReader.Read()
                 Me.LastBackupLog = DAC.mdataReader.GetDateTime(0).ToString
             Catch ex As Exception
 
