@@ -155,6 +155,7 @@ Public Class TSAHotlist
             directoryPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\TSAHotlist\"
             s.SaveSetting("HotlistPath", directoryPath)
         End If
+        If Not directoryPath.EndsWith("\") AndAlso Not directoryPath.EndsWith("/") Then directoryPath &= "\"
 
 
         Try
@@ -178,6 +179,7 @@ Public Class TSAHotlist
             directoryPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\TSAHotlist\"
             s.SaveSetting("HotlistHashPath", directoryPath)
         End If
+        If Not directoryPath.EndsWith("\") AndAlso Not directoryPath.EndsWith("/") Then directoryPath &= "\"
 
         Try
             cachedirectoryPath = Left(directoryPath, Len(directoryPath) - 1)
@@ -218,6 +220,7 @@ Public Class TSAHotlist
                 Dim characters() As Char = My.Computer.FileSystem.ReadAllText(hotlisthashfilename).ToCharArray()
                 Dim buffer(characters.Length - 1) As Integer
                 Dim index As Integer = 0
+                Me.HotListHashFromTSA = ""
                 For Each c As Char In characters
                     buffer(index) = Asc(c)
                     If buffer(index) = 10 Then
@@ -234,6 +237,8 @@ Public Class TSAHotlist
                 Next
                 If Me.HotListHashFromTSA.ToUpper = Me.HotListHashComputed.ToUpper Then
                     Me.HotlistHashIsValid = True
+                Else
+                    Me.HotlistHashIsValid = False
                 End If
             Else
                 If RetryCount < 1 Then
@@ -284,23 +289,31 @@ Public Class TSAHotlist
             Catch
             End Try
 
-            Do
-                bytesRead = responsestream.Read(buffer, 0, buffer.Length)
-                If bytesRead = 0 Then Exit Do
-                popstring = System.Text.Encoding.ASCII.GetString(buffer, 0, bytesRead)
-                WriteBufferToFile(popstring, fileName)
-            Loop
+            Try
+                Do
+                    bytesRead = responsestream.Read(buffer, 0, buffer.Length)
+                    If bytesRead = 0 Then Exit Do
+                    popstring = System.Text.Encoding.ASCII.GetString(buffer, 0, bytesRead)
+                    WriteBufferToFile(popstring, fileName)
+                Loop
+            Finally
+                responsestream.Close()
+            End Try
 
             bytesRead = Nothing
 
             responsestream = DirectCast(DirectCast(WebRequest.Create(MyHotlistHash), HttpWebRequest).GetResponse(), HttpWebResponse).GetResponseStream
 
-            Do
-                bytesRead = responsestream.Read(bufferhash, 0, bufferhash.Length)
-                If bytesRead = 0 Then Exit Do
-                pophash = System.Text.Encoding.ASCII.GetString(bufferhash, 0, bytesRead)
-                WriteBufferToFile(pophash, fileNameHash)
-            Loop
+            Try
+                Do
+                    bytesRead = responsestream.Read(bufferhash, 0, bufferhash.Length)
+                    If bytesRead = 0 Then Exit Do
+                    pophash = System.Text.Encoding.ASCII.GetString(bufferhash, 0, bytesRead)
+                    WriteBufferToFile(pophash, fileNameHash)
+                Loop
+            Finally
+                responsestream.Close()
+            End Try
         Catch
         End Try
     End Sub
@@ -308,14 +321,15 @@ Public Class TSAHotlist
     Private Sub WriteBufferToFile(ByVal msg As String, ByVal filename As String)
         Try
 
-            Dim file As New FileStream(filename, FileMode.Append, FileAccess.Write)
+            Using file As New FileStream(filename, FileMode.Append, FileAccess.Write)
 
-            ' convert string to byte() 
-            Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(msg)
+                ' convert string to byte() 
+                Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(msg)
 
-            file.Write(bytes, 0, bytes.Length)
+                file.Write(bytes, 0, bytes.Length)
 
-            file.Close()
+                file.Close()
+            End Using
         Catch
         End Try
     End Sub
@@ -323,8 +337,11 @@ Public Class TSAHotlist
     Private Function MD5Checksum(ByVal path As String) As String
         Dim fs As New System.IO.FileStream(path, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, 8192)
         Dim csp As System.Security.Cryptography.MD5CryptoServiceProvider = New System.Security.Cryptography.MD5CryptoServiceProvider()
-        csp.ComputeHash(fs)
-        fs.Close()
+        Try
+            csp.ComputeHash(fs)
+        Finally
+            fs.Close()
+        End Try
 
         Dim hexbytesName As Byte() = csp.Hash()
         Dim sbHex As New System.Text.StringBuilder()
