@@ -57,24 +57,30 @@ Public Class UserSessions
             Case 500
                 dao.execReader("usp_GetReportMessage_500 '" & Replace(sessionid, "'", "''") & "', '" & Replace(sort_field, "'", "''") & "', '" & sort_order & "', '" & Replace(pObj.Param1, "'", "''") & "'", "", "", "", "", "")
         End Select
-        Do While dao.mdataReader.Read
-            Try
-                Dim i As New UserSession()
-                i.UserSessionID = dao.mdataReader.Item(0).ToString
-                i.UserAccountID = dao.mdataReader.Item(1).ToString
-                i.StartTime = dao.mdataReader.GetDateTime(2)
+        Try
+            Do While dao.mdataReader.Read
                 Try
-                    i.EndTime = dao.mdataReader.GetDateTime(3)
+                    Dim i As New UserSession()
+                    i.UserSessionID = dao.mdataReader.Item(0).ToString
+                    i.UserAccountID = dao.mdataReader.Item(1).ToString
+                    i.StartTime = dao.mdataReader.GetDateTime(2)
+                    Try
+                        i.EndTime = dao.mdataReader.GetDateTime(3)
+                    Catch ex As Exception
+                        i.EndTime = Nothing
+                    End Try
+                    i.IPAdress = dao.mdataReader.Item(4).ToString
+                    Me.Add(i)
                 Catch ex As Exception
-                    i.EndTime = Nothing
+
                 End Try
-                i.IPAdress = dao.mdataReader.Item(4).ToString
-                Me.Add(i)
-            Catch ex As Exception
 
-            End Try
-
-        Loop
+            Loop
+        Finally
+            If dao.mdataReader IsNot Nothing Then
+                dao.mdataReader.Close()
+            End If
+        End Try
 
     End Sub
 
