@@ -40,7 +40,7 @@ Public Class VideoGateways
         Select Case childCollectionName
             Case "VideoGatewayVideoCameraCollection"
                 Me.Current.VideoGatewayVideoCameraCollection.Add(objChild)
-                objChild = New VideoSource
+                objChild = New VideoGatewayVideoCamera
 
             Case Else
 
