@@ -1522,7 +1522,7 @@ Public Class cCardHolder : Inherits ObjectBase
         End Set
     End Property
     <PropertyAttributesProvider("DynamicDisabler"), _
-    PropertyOrder(sortCustom3), _
+    PropertyOrder(sortCustom13), _
     ComponentModel.Category("Custom"), _
     ComponentModel.DisplayName("Custom 13")> _
     Public Property Custom13() As String
