@@ -434,10 +434,10 @@ Public Class cContactSchedule
       End Select
     End Get
     Set(ByVal Value As enumContactHourly)
-      ' The hourly, weekly and monthly setters all compare against and write the same
-      ' ContactScheduleFrequency field, using the integer value of their own enum. A choice whose
-      ' number equals the stored one skips the whole block, including the SleepMinutes update.
-      If Me.msData.ContactScheduleFrequency <> Value Then
+      ' The hourly, weekly and monthly setters all write the same ContactScheduleFrequency field,
+      ' using the integer value of their own enum. The block is skipped only when both that field
+      ' and the choice currently shown already equal the new one.
+      If Me.msData.ContactScheduleFrequency <> Value OrElse Me.ContactScheduleFrequencyHourly <> Value Then
         Me.msData.ContactScheduleFrequency = Value
         Me.mbDirty = True
         Me.mbDownload = True
@@ -509,7 +509,7 @@ Public Class cContactSchedule
       End Select
     End Get
     Set(ByVal Value As enumContactWeekly)
-      If Me.msData.ContactScheduleFrequency <> Value Then
+      If Me.msData.ContactScheduleFrequency <> Value OrElse Me.ContactScheduleFrequencyWeekly <> Value Then
         Msdata.ContactScheduleFrequency = Value
         Me.mbDirty = True
         Me.mbDownload = True
@@ -524,6 +524,7 @@ Public Class cContactSchedule
           Case enumContactWeekly.EveryDay : DaysOfWeekBitMask = 127
           Case enumContactWeekly.EveryWeekDay : DaysOfWeekBitMask = 54 + 8
           Case enumContactWeekly.Weekends : DaysOfWeekBitMask = 1 + 64
+          Case enumContactWeekly.None : DaysOfWeekBitMask = 0
         End Select
 
       End If
@@ -583,7 +584,7 @@ Public Class cContactSchedule
       End Select
     End Get
     Set(ByVal Value As enumContactMonthly)
-      If Me.msData.ContactScheduleFrequency <> Value Then
+      If Me.msData.ContactScheduleFrequency <> Value OrElse Me.ContactScheduleFrequencyMonthly <> Value Then
         Msdata.ContactScheduleFrequency = Value
         Me.mbDirty = True
         Me.mbDownload = True
