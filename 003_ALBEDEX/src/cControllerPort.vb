@@ -438,7 +438,7 @@ Public Class cControllerPort
             Return msData.ReplyTime * 10
         End Get
         Set(ByVal value As Integer)
-            If msData.ReplyTime = value Then Exit Property
+            If msData.ReplyTime = CInt(value / 10) Then Exit Property
             ' Zero and negative input is ignored. Inputs 1 to 5 still round to a stored 0; the
             ' grid validator keeps typed input at 500 or above.
             If value <= 0 Then Exit Property
@@ -851,7 +851,7 @@ Public Class cControllerPort
                         attbr.IsBrowsable = False
                     Case "PortType"
                         attbr.IsReadOnly = True
-                    Case "ProtocolSerial", "ProtocolNetwork", "ProtocolNetworkGalribex"
+                    Case "ProtocolSerial", "ProtocolNetwork", "ProtocolNetworkGalribex", "ProtocolSerialMSC", "ProtocolNetworkEP"
                         attbr.IsBrowsable = False
                     Case "Description"
                         attbr.IsReadOnly = True
