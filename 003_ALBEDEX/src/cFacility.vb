@@ -62,7 +62,9 @@ Public Class cFacility
         msData = sData
         mClassName = "Facility"
 
-        msData.FloorMap = New clFloors
+        If msData.FloorMap Is Nothing Then
+            msData.FloorMap = New clFloors
+        End If
         msData.FloorMap.SeperatorChar = Chr(164)
     End Sub
 
@@ -300,6 +302,7 @@ Public Class cFacility
                 End While
             End If
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
