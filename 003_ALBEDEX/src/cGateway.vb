@@ -422,7 +422,7 @@ Public Class cGateway
 		Set(ByVal Value As TimeSpan)
 			' This setter never raises the dirty flags itself. They are raised only through
 			' NXTAPBTime, and only when the unit count actually changes.
-			If (msData.NXTAPB_Timespan <> Value) Then
+			If (NXTAPB_Timespan <> Value) Then
 				If NXTAPBAmnesty = enumNXTAPBAmnesty.Amnesty_Interval Then	'need to set 15 minute limit if Interval Amnesty set
 					If (Value.TotalMinutes < 15) Then
 						Dim NewTimeSpan As TimeSpan = New TimeSpan(0, 15, 0)
@@ -540,7 +540,7 @@ Public Class cGateway
 		If GatewayType = enumGatewayType.GALRIBEX_NXT Then
 			Try
 				If ServerID = 0 Then
-					Dim Generator As System.Random = New System.Random(DateTime.Now.Millisecond)
+					Dim Generator As System.Random = New System.Random(Guid.NewGuid().GetHashCode())
 					ServerID = Generator.Next(1, Int32.MaxValue)
 				End If
 			Catch ex As Exception
