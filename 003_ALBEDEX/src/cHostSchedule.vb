@@ -122,9 +122,10 @@
                 ro2 = True
             ' Holidays Only locks the day masks, which the ScheduleMode setter has already
             ' cleared, and ActiveOnHolidays, which that setter forced to True. Interval times and
-            ' NotBetween stay editable in this mode.
+            ' NotBetween stay editable in this mode unless the schedule is disabled.
             Case enumScheduleMode.eHolidaysOnly
                 ro1 = True
+                ro2 = ro0
                 ro3 = True
             ' In interval mode, masks and times lock only when the schedule is disabled.
             Case Else   'eUseIntervals
