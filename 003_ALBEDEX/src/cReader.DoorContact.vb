@@ -442,13 +442,13 @@ Partial Public Class cReader
                             ' Writing through DoorContact_HeldOpenTime, not the field, sets
                             ' the audit, dirty and download flags, but only when the stored
                             ' count actually changes.
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60
                         Case enumModel.GALRIBEX_NXT_2D, enumModel.GALRIBEX_NXT_4D, enumModel.GALRIBEX_NXT_4by4, enumModel.GALRIBEX_NXT_64INOUT, enumModel.GALRIBEX_NXT_1D
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60
                         Case enumModel.ASSAABLOY_AGH420
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60
                         Case enumModel.GALRIBEX_PXL_FAMILY
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60
                         Case Else
                             ' This is the same 2-second unit the getter assumes: 43200 = 86400
                             ' / 2 per day, 1800 per hour and 30 per minute. For example,
@@ -458,13 +458,13 @@ Partial Public Class cReader
                 Else
                     Select Case Me.Model
                         Case enumModel.GALRIBEX_NXT_NEUTRON
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
                         Case enumModel.GALRIBEX_NXT_2D, enumModel.GALRIBEX_NXT_4D, enumModel.GALRIBEX_NXT_4by4, enumModel.GALRIBEX_NXT_64INOUT, enumModel.GALRIBEX_NXT_1D
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
                         Case enumModel.ASSAABLOY_AGH420
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
                         Case enumModel.GALRIBEX_PXL_FAMILY
-                            Me.DoorContact_HeldOpenTime = Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
+                            Me.DoorContact_HeldOpenTime = Value.Days * 86400 + Value.Hours * 3600 + Value.Minutes * 60 + Value.Seconds
                         Case Else
                             ' CInt rounds halves to the nearest even number, so odd seconds
                             ' may round up or down. For example, 7 s gives 3.5, stored as 4,
