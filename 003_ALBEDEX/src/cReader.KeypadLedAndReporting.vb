@@ -476,6 +476,7 @@ Partial Public Class cReader
             If msData.Priority_Primary <> value Then
                 msData.Priority_Primary = value
                 mbDirty = True
+                mbAudit = True
             End If
         End Set
     End Property
