@@ -445,7 +445,7 @@ Partial Public Class cReader
          <Description("Specifies the credential format for this NXT reader.")> _
          Public Property NXTFormat() As enumNXTFormat
             Get
-                Return enumNXTFormat.Format_NXT Or enumNXTFormat.Format_HID
+                Return DirectCast(msData.NXTFormat, enumNXTFormat)
             End Get
             Set(value As enumNXTFormat)
                 ' The value is stored in msData.NXTFormat and raises the audit and dirty flags but
