@@ -12,7 +12,7 @@ Public Class cReportMessageDetail
 #End Region
 
     Public Sub New()
-        mClassName = "ReportMessage"
+        mClassName = "ReportMessageDetail"
     End Sub
     ''' <summary>
     ''' Takes the structure as given. The object starts clean.
