@@ -532,15 +532,14 @@ Partial Public Class cSPM
 			' still dirties the record.
 			msData.FloorMapSelections = value
 			mbDirty = True
-			' If value is Nothing, Split throws before the count is zeroed, and the exception is
-			' swallowed. The selection string is stored as Nothing and the floor count is left as
-			' it was.
+			' If value is Nothing, it is split as an empty string, so the selection string is
+			' stored as Nothing and the floor count becomes 0.
 			Try
 				' Floor names are separated by Chr(164), and the count is the number of pieces, so
 				' three names give 3. An empty string splits into one empty piece and counts as 0.
 				' A value that starts with the separator also counts as 0, because only the first
 				' piece is tested.
-				Dim floors As String() = value.Split(Chr(164))
+				Dim floors As String() = If(value, "").Split(Chr(164))
 				' Going through the NumElevatorFloors setter raises the download, audit and
 				' memory-reset flags. Zeroing first means they are raised even when the final
 				' count equals a nonzero old count.
