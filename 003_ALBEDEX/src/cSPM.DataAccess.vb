@@ -318,9 +318,8 @@ Partial Public Class cSPM
 
             tempNum = NumPinDigits
             ' PIN digits are packed two to a byte, so 5 digits cost (5+1)/2 = 3 bytes. The
-            ' division here is floating point, and an even count leaves a half byte that the
-            ' implicit conversion back to Integer rounds to the nearest even total.
-            buf += Int(tempNum + 1) / 2
+            ' division here is integer division, so an even count such as 4 costs exactly 2 bytes.
+            buf += Int(tempNum + 1) \ 2
 
             buf += NumAlvlPerCard
 
