@@ -216,7 +216,8 @@ Imports System.Xml.Serialization
             End With
 
         Catch ex As Exception
-            ' Any exception returns False, the same result as a failed execReader.
+            ' Any exception is logged and returns False, the same result as a failed execReader.
+            GalribexLog.Error("cUserAccount.GetByKeyWithChildren(" & sID & "): " & ex.ToString)
             Return False
         End Try
         Return True
