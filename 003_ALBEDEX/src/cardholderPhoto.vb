@@ -256,7 +256,7 @@ Imports System.Data.SqlClient
                 FSread.Write(_signaturefile, 0, lngLen)
             End If
         Catch ex As Exception
-
+            GalribexLog.Error("CardholderPhoto.SaveSignatureFile.CreateFile: " & ex.ToString)
         Finally
             If Not FSread Is Nothing Then
                 FSread.Close()
