@@ -68,7 +68,7 @@ Public Class Command_HexOut
 
     ''' <summary>
     ''' Each character becomes Hex(Asc(c)), and backslash-n becomes 0D. Example: "A\n" gives "410D".
-    ''' Hex does not pad, so codes below 16 give one digit.
+    ''' Codes below 16 are padded with a leading zero to two digits.
     ''' </summary>
     Public Overrides Function ToString() As String
         Dim strHex As String = ""
@@ -89,7 +89,7 @@ Public Class Command_HexOut
                     strHex = strHex & Hex(Asc(Mid(DataString, intCounter1, 1)))
                 End If
             Else
-                strHex = strHex & Hex(Asc(Mid(DataString, intCounter1, 1)))
+                strHex = strHex & Hex(Asc(Mid(DataString, intCounter1, 1))).PadLeft(2, "0"c)
             End If
         Next
 
