@@ -72,7 +72,8 @@ Public Class Command_SIO_ACR_Reboot
     ''' <returns>Returns a string that represents the current object.</returns>
     Public Overrides Function ToString() As String
         ' The list stays empty for a target type other than 0, 1 or 2, and when CTL_List is
-        ' Nothing or fails to parse. The line then ends after ResetType and a space.
+        ' Nothing. Entries that are not whole numbers are skipped. The line then ends after
+        ' ResetType and a space.
         Dim strACRList As String = ""
         Select Case Me.TargetType
             Case 1, 2
@@ -93,7 +94,8 @@ Public Class Command_SIO_ACR_Reboot
                         For Each selected In strVariable
 
                             'assign the active selected to the array
-                            Dim selectedNum As Integer = selected
+                            Dim selectedNum As Integer
+                            If Not Integer.TryParse(selected, selectedNum) Then Continue For
                             ' Numbers outside 0-63 match no position and are dropped.
                             For pos As Integer = 0 To 63
                                 If selectedNum = pos Then
