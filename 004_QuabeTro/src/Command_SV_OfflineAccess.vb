@@ -236,7 +236,7 @@ Public Class Command_SV_OfflineAccess
                                 For x = string16.Length To 1 Step -2
                                     Try
                                         If x = 1 Then
-                                            cardnumberstring &= Mid(string16, x, 1)
+                                            cardnumberstring &= "0" & Mid(string16, x, 1)
                                         Else
                                             cardnumberstring &= Mid(string16, x - 1, 2)
                                         End If
@@ -272,7 +272,7 @@ Public Class Command_SV_OfflineAccess
                                         For x = string16.Length To 1 Step -2
                                             Try
                                                 If x = 1 Then
-                                                    cardnumberstring &= Mid(string16, x, 1)
+                                                    cardnumberstring &= "0" & Mid(string16, x, 1)
                                                 Else
                                                     cardnumberstring &= Mid(string16, x - 1, 2)
                                                 End If
@@ -320,7 +320,7 @@ Public Class Command_SV_OfflineAccess
                                     End Try
                                 Next
                             Else
-                                cachesizedm = string16
+                                cachesizedm = "0" & string16
                             End If
                         Catch ex As Exception
                             cachesizedm = string16
@@ -343,7 +343,7 @@ Public Class Command_SV_OfflineAccess
                                     End Try
                                 Next
                             Else
-                                cacheexpiredm = string16
+                                cacheexpiredm = "0" & string16
                             End If
                         Catch ex As Exception
                             cacheexpiredm = string16
@@ -395,7 +395,7 @@ Public Class Command_SV_OfflineAccess
                                             End Try
                                         Next
                                     Else
-                                        credentialexpire = string16
+                                        credentialexpire = "0" & string16
                                     End If
                                 Catch ex As Exception
                                     credentialexpire = string16
@@ -422,7 +422,7 @@ Public Class Command_SV_OfflineAccess
                                             End Try
                                         Next
                                     Else
-                                        credentialexpire = string16
+                                        credentialexpire = "0" & string16
                                     End If
                                 Catch ex As Exception
                                     credentialexpire = string16
@@ -511,14 +511,14 @@ Public Class Command_SV_OfflineAccess
 
                         'This is a BLOCK that will contain the cardnumber to be added in the HEAP portion of the string
                         'Length of PIN or CARD length
-                        Dim length As String = String.Format("{0:X}", AperioCredentialLength)
-                        ' Hex with no padding, e.g. 26 becomes "1A" and 64 becomes "40".
+                        Dim length As String = String.Format("{0:X2}", AperioCredentialLength)
+                        ' Hex padded to two digits, e.g. 26 becomes "1A" and 64 becomes "40".
                         command_ &= length
 
                         Dim cardhex As String = String.Format("{0:X}", Cardnumber)
                         ' Decimal digit count minus hex digit count. For example 123456789 has
                         ' nine digits and its hex 75BCD15 has seven, so prepend is 2 and the
-                        ' card goes out as "0075BCD15", as wide as its decimal text.
+                        ' card is padded to "0075BCD15", as wide as its decimal text.
                         Dim prepend As Integer = Cardnumber.ToString.Length - cardhex.Length
                         If prepend > 0 Then
                             cardhex = cardhex.PadLeft(prepend + cardhex.Length, "0")
@@ -540,6 +540,7 @@ Public Class Command_SV_OfflineAccess
                             ' 26-32 bits give ten hex characters.
                             cardhex = cardhex.PadLeft(prepend, "0")
                         End If
+                        If cardhex.Length Mod 2 = 1 Then cardhex = "0" & cardhex
                         command_ &= cardhex
 
                         'Begin BEGIN
@@ -730,7 +731,7 @@ Public Class Command_SV_OfflineAccess
 
                                 'This is a BLOCK that will contain the cardnumber to be added in the HEAP portion of the string
                                 'Length of PIN or CARD length
-                                Dim length As String = String.Format("{0:X}", AperioCredentialLength)
+                                Dim length As String = String.Format("{0:X2}", AperioCredentialLength)
                                 command_ &= length
 
                                 ' Same decimal-width and bit-length padding of the card hex as
@@ -755,6 +756,7 @@ Public Class Command_SV_OfflineAccess
                                     End Select
                                     string16 = string16.PadLeft(prepend, "0")
                                 End If
+                                If string16.Length Mod 2 = 1 Then string16 = "0" & string16
                                 command_ &= string16
 
                                 'Begin BEGIN
