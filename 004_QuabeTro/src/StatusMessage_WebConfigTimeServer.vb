@@ -132,9 +132,9 @@ Public Class StatusMessage_WebConfigTimeServer
     End Property
 
     Sub DynamicDisabler(attbr As PropertyAttributes)
-        ' Every property except DisableTimeServer itself, ControllerType included, is read-only
+        ' Every property except DisableTimeServer itself and ControllerType is read-only
         ' while DisableTimeServer is False. The cases below can override this per property.
-        If attbr.Name <> "DisableTimeServer" Then
+        If attbr.Name <> "DisableTimeServer" AndAlso attbr.Name <> "ControllerType" Then
             attbr.IsReadOnly = Not DisableTimeServer
         End If
         Select Case attbr.Name
