@@ -54,6 +54,9 @@ Public Class ClientAppServer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Log.Info("ClientAppserver.Dispose: Disposing Socket")
+        mReconnectAlways = False
+        Ping_Stop()
+        Retry_Stop()
         Try
             MySocket.Dispose()
             Log.Info("ClientAppserver.Dispose: Socket Disposed")
@@ -623,6 +626,7 @@ Public Class ClientAppServer
                 If MySocket.ConnectToHost(token.ServerAddress, token.Port) Then
                     Log.Info("Connect was successful.")
                     Connected = True
+                    retval = True
                     Me.Retry_Stop()
                     Me.Ping_Start() ' start the ping timer
                 Else
