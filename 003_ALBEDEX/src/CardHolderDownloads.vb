@@ -246,11 +246,13 @@ Public Class CardHolderDownloads
                                         oCredentialDownload.CredentialType = objDal.mdataReader.Item(11) 'GUID to string
                                     Catch exfid As Exception
                                     End Try
-                                    ' GetDateTime throws on null. A null activation date leaves
-                                    ' both dates unset, and a null expiration date leaves only the
-                                    ' expiration unset.
+                                    ' GetDateTime throws on null. Each date has its own Try, so a
+                                    ' null one leaves only that date unset.
                                     Try
                                         oCredentialDownload.ActivationDate = objDal.mdataReader.GetDateTime(8)
+                                    Catch exvdt As Exception
+                                    End Try
+                                    Try
                                         oCredentialDownload.ExpirationDate = objDal.mdataReader.GetDateTime(9)
                                     Catch exvdt As Exception
                                     End Try
@@ -459,6 +461,9 @@ Public Class CardHolderDownloads
                                     End Try
                                     Try
                                         oCredentialDownload.ActivationDate = objDal.mdataReader.GetDateTime(8)
+                                    Catch exvdt As Exception
+                                    End Try
+                                    Try
                                         oCredentialDownload.ExpirationDate = objDal.mdataReader.GetDateTime(9)
                                     Catch exvdt As Exception
                                     End Try
@@ -598,6 +603,9 @@ Public Class CardHolderDownloads
                         End Try
                         Try
                             oCredentialDownload.ActivationDate = objDal.mdataReader.GetDateTime(8)
+                        Catch exvdt As Exception
+                        End Try
+                        Try
                             oCredentialDownload.ExpirationDate = objDal.mdataReader.GetDateTime(9)
                         Catch exvdt As Exception
                         End Try
@@ -720,6 +728,9 @@ Public Class CardHolderDownloads
 
                                     Try
                                         CredentialDownload.ActivationDate = objDal.mdataReader.GetDateTime(8)
+                                    Catch exvdt As Exception
+                                    End Try
+                                    Try
                                         CredentialDownload.ExpirationDate = objDal.mdataReader.GetDateTime(9)
                                     Catch exvdt As Exception
                                     End Try
@@ -869,6 +880,9 @@ Public Class CardHolderDownloads
 
                                     Try
                                         CredentialDownload.ActivationDate = objDal.mdataReader.GetDateTime(8)
+                                    Catch exvdt As Exception
+                                    End Try
+                                    Try
                                         CredentialDownload.ExpirationDate = objDal.mdataReader.GetDateTime(9)
                                     Catch exvdt As Exception
                                     End Try
