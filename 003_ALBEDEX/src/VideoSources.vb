@@ -51,7 +51,7 @@ Public Class VideoSources
 
             Case "VideoControlPointCollection"
                 Me.Current.VideoControlPointCollection.Add(objChild)
-                objChild = New ControlPoint
+                objChild = New VideoControlPoint
 
         End Select
 
