@@ -46,8 +46,8 @@ Public Class DAC
         If mConnection Is Nothing Then
             mConnection = Factory().CreateConnection()
             mConnection.ConnectionString = New Utility.AppSettings(Utility.AppSettings.Config.Database, SettingsSection).GetSetting("ConnectionString")
-            mConnection.Open()
         End If
+        If mConnection.State <> ConnectionState.Open Then mConnection.Open()
         Return mConnection
     End Function
 
@@ -78,11 +78,14 @@ Public Class DAC
         Return cmd
     End Function
 
-    ''' <summary>Runs a query; its rows are then read through mdataReader. False when it fails.</summary>
+    ''' <summary>
+    ''' Runs a query; its rows are then read through mdataReader, and closing it closes the
+    ''' connection. False when it fails.
+    ''' </summary>
     Public Function execReader(ByVal sql As String, ByVal ParamArray args() As Object) As Boolean
         Try
             If mdataReader IsNot Nothing Then mdataReader.Close()
-            mdataReader = CreateCommand(sql, args).ExecuteReader()
+            mdataReader = CreateCommand(sql, args).ExecuteReader(CommandBehavior.CloseConnection)
             LoadSchema()
             Return True
         Catch ex As Exception
