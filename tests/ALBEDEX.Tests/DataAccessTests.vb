@@ -222,6 +222,9 @@ Public Class DataAccessTests
         Assert.Equal("ch2", info.CardholderID)
         Assert.Equal("Turing", info.LastName)
         Assert.Equal("ag2", info.AccessGroupID)
+        Dim byCode As New CardholderInfo With {.EntraGuardID = "EG2"}
+        byCode.GetCardholderByEntraGuardID("s")
+        Assert.Equal("ch2", byCode.CardholderID)
 
         Dim infos As New CardHolderInfos
         infos.Search("s", "", "", "Love")

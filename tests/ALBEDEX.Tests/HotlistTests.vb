@@ -72,6 +72,25 @@ Public Class HotlistTests
         Assert.False(hotlist.HotlistHashIsValid)
     End Sub
 
+    <Fact>
+    Public Sub AFolderWithoutItsSeparatorIsUsedAndEachCheckComparesAfresh()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "albedex-" & Guid.NewGuid().ToString("N"))
+        Dim settings As New Utility.AppSettings(Utility.AppSettings.Config.Database, "Eclipse Database")
+        settings.SaveSetting("HotlistPath", dir)
+        settings.SaveSetting("HotlistHashPath", dir)
+        Using md5 As MD5 = MD5.Create()
+            mHash = BitConverter.ToString(md5.ComputeHash(Encoding.ASCII.GetBytes(List))).Replace("-", "")
+        End Using
+        Dim hotlist As TSAHotlist = Check("D5E1A8C0F0123456789ABC")
+        Assert.True(File.Exists(Path.Combine(dir, "TSAHotlist.txt")))
+        hotlist.CheckHotList()
+        Assert.True(hotlist.HotlistHashIsValid)
+
+        mHash = "00000000000000000000000000000000"
+        hotlist.CheckHotList()
+        Assert.False(hotlist.HotlistHashIsValid)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         mServer.Close()
     End Sub

@@ -27,6 +27,15 @@ Public Class ObjectBaseTests
         Assert.Equal("1, 0, 12, '2024-01-02 03:04:05.000'", ObjectBase.CleanDataString(True, False, 12, New Date(2024, 1, 2, 3, 4, 5)))
     End Sub
 
+    <Fact>
+    Public Sub AClearedBatchRunsInOneTransactionAgain()
+        Dim batch As New SqlBatch
+        batch.AddCommand("exec usp_A")
+        batch.Clear()
+        batch.AddCommand("exec usp_B")
+        Assert.Equal("SET XACT_ABORT ON " & vbCrLf & "BEGIN TRANSACTION " & vbCrLf & "exec usp_B" & vbCrLf & "COMMIT TRANSACTION" & vbCrLf, batch.ToString())
+    End Sub
+
 End Class
 
 Public Class CollectionBaseTests

@@ -43,6 +43,7 @@ Public Class ClientAppServerTests
             Dim client As New Client(server.Token("s3cret"))
             Assert.True(client.App.Connected)
             Assert.NotNull(client.Reply(Function(r) r.Command = RemoteRequest.enumCommand.Ping AndAlso r.ValidateClientKey(client.App.GetClientKey())))
+            Assert.True(client.App.Login(True))
             client.App.Disconnect()
         End Using
     End Sub

@@ -42,4 +42,12 @@ Public Class CommandTests
         Assert.Equal("913 3", save.ToString())
     End Sub
 
+    <Fact>
+    Public Sub BytesBelowSixteenGoOutAsTwoHexDigits()
+        Assert.EndsWith(" 410942", New Command_HexOut With {.SPMNumber = 3, .DataString = "A" & vbTab & "B"}.ToString())
+        Dim cache As New Command_SV_OfflineAccess With {.SPMNumber = 3, .Protocol = Command_SV_OfflineAccess.enProtocol.eAperio,
+            .CommandType = Command_SV_OfflineAccess.enCommandType.eActivateDeactivateOAL, .AperioCacheSize = 5, .AperioExpireTimeOrCount = 3600}
+        Assert.EndsWith("05000000100E0000", cache.ToString())
+    End Sub
+
 End Class
