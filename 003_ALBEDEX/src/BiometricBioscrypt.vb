@@ -39,7 +39,7 @@ Public Class BiometricBioscrypt
 		Dim tlen As Long
 		Dim buf() As Byte
 		Dim strPath As String
-        Dim jpegfile As FileStream = Nothing
+        Dim templateStream As FileStream = Nothing
 
 		Dim AppSettings As New Utility.AppSettings(Utility.AppSettings.Config.Shared, _
 												   "Eclipse Database")
@@ -54,20 +54,20 @@ Public Class BiometricBioscrypt
 		End If
 		
 		Try
-            jpegfile = File.Open(strPath & CardHolderID, FileMode.Open, System.IO.FileAccess.Read)
+            templateStream = File.Open(strPath & CardHolderID, FileMode.Open, System.IO.FileAccess.Read)
 
-			tlen = jpegfile.Length
+			tlen = templateStream.Length
 			' Upper bound is length minus one, so the buffer holds exactly the file's bytes. CInt
 			' fails above Integer range; the catch then clears the template.
 			ReDim buf(CInt(tlen - 1))
-            jpegfile.Read(buf, 0, CInt(tlen))
+            templateStream.Read(buf, 0, CInt(tlen))
 			_templatefile = buf
 		Catch e As Exception
 			' A missing or unreadable file leaves TemplateFile as Nothing.
 			_templatefile = Nothing
 		Finally
 		    ' The stream is Nothing when the open failed, so there is nothing to close.
-		    jpegfile?.Close()
+		    templateStream?.Close()
 		End Try
 	End Sub
 	
@@ -75,7 +75,7 @@ Public Class BiometricBioscrypt
 		Dim tlen As Integer
 		Dim strPath As String
         Dim filename As String
-        Dim jpegfile As FileStream = Nothing
+        Dim templateStream As FileStream = Nothing
 
 		Dim AppSettings As New Utility.AppSettings(Utility.AppSettings.Config.Shared, _
 												   "Eclipse Database")
@@ -113,15 +113,15 @@ Public Class BiometricBioscrypt
 		
 		Try
 			If _templatefile.Length > 0 Then
-                jpegfile = File.Open(filename, FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                templateStream = File.Open(filename, FileMode.OpenOrCreate, System.IO.FileAccess.Write)
 
 				tlen = _templatefile.Length
-                jpegfile.Write(_templatefile, 0, tlen)
+                templateStream.Write(_templatefile, 0, tlen)
 			End If
 		Catch e As Exception
 			Throw
 		Finally
-            jpegfile?.Close()
+            templateStream?.Close()
 		End Try
 	End Sub
 	
