@@ -107,7 +107,7 @@ Imports System.Data.SqlClient
         End Try
     End Sub
     Public Sub SavePhotoFile()
-        Dim FSread As System.IO.FileStream = Nothing
+        Dim FSwrite As System.IO.FileStream = Nothing
         Dim appSetCardHolder As New Utility.AppSettings(CType(0, Utility.AppSettings.Config), "Eclipse Database")
 
         Dim IMAGES_DIR As String
@@ -154,17 +154,17 @@ Imports System.Data.SqlClient
                 If _photofile.Length > 0 Then
                     ' OpenOrCreate does not truncate. Without the delete above, a shorter new
                     ' image would keep the old file's trailing bytes.
-                    FSread = System.IO.File.Open(filenamephoto, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                    FSwrite = System.IO.File.Open(filenamephoto, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
                     Dim lngLen As Long
                     lngLen = _photofile.Length
-                    FSread.Write(_photofile, 0, lngLen)
+                    FSwrite.Write(_photofile, 0, lngLen)
                 End If
             End If
         Catch ex As Exception
             GalribexLog.Error("CardholderPhoto.SavePhotoFile.CreateFile: " & ex.ToString)
         Finally
-            If Not FSread Is Nothing Then
-                FSread.Close()
+            If Not FSwrite Is Nothing Then
+                FSwrite.Close()
             End If
         End Try
     End Sub
@@ -210,7 +210,7 @@ Imports System.Data.SqlClient
     ''' nothing is deleted or written.
     ''' </summary>
     Public Sub SaveSignatureFile()
-        Dim FSread As System.IO.FileStream = Nothing
+        Dim FSwrite As System.IO.FileStream = Nothing
         Dim appSetCardHolder As New Utility.AppSettings(CType(0, Utility.AppSettings.Config), "Eclipse Database")
 
         Dim IMAGES_DIR As String
@@ -250,16 +250,16 @@ Imports System.Data.SqlClient
         Try
             If _signaturefile.Length > 0 Then
                 ' OpenOrCreate does not truncate, which is why the existing file is deleted first.
-                FSread = System.IO.File.Open(filenamesig, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                FSwrite = System.IO.File.Open(filenamesig, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
                 Dim lngLen As Long
                 lngLen = _signaturefile.Length
-                FSread.Write(_signaturefile, 0, lngLen)
+                FSwrite.Write(_signaturefile, 0, lngLen)
             End If
         Catch ex As Exception
             GalribexLog.Error("CardholderPhoto.SaveSignatureFile.CreateFile: " & ex.ToString)
         Finally
-            If Not FSread Is Nothing Then
-                FSread.Close()
+            If Not FSwrite Is Nothing Then
+                FSwrite.Close()
             End If
         End Try
     End Sub
