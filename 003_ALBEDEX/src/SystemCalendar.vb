@@ -42,8 +42,8 @@ Imports Utility
    ''' load. A file that cannot be opened or read leaves its property set to Nothing.
    ''' </summary>
    Public Sub LoadAppointmentFile()
-      Dim lbinaryReader As FileStream = Nothing
-      Dim lbinaryReader2 As FileStream = Nothing
+      Dim appointmentsFile As FileStream = Nothing
+      Dim layoutsFile As FileStream = Nothing
       Dim programFilesALBEDEX As New AppSettings(AppSettings.Config.Database, "Eclipse Database")
       Dim path As String = programFilesALBEDEX.GetSetting("SystemCalendar")
       If path = "" Then
@@ -51,19 +51,19 @@ Imports Utility
          programFilesALBEDEX.SaveSetting("SystemCalendar", path)
       End If
       Try
-         lbinaryReader = File.Open(path & "Appointments.xml", FileMode.Open, FileAccess.Read)
-         Dim lnumBytes As Long = lbinaryReader.Length
+         appointmentsFile = File.Open(path & "Appointments.xml", FileMode.Open, FileAccess.Read)
+         Dim lnumBytes As Long = appointmentsFile.Length
          ' The upper bound is Length - 1, so a 100-byte file gives 100 elements and an empty file
          ' gives a zero-length array. CInt limits the file to Int32.MaxValue bytes; a larger file
          ' throws and leaves the property Nothing.
          Dim lbyteFile(CInt(lnumBytes - 1)) As Byte
-         lbinaryReader.Read(lbyteFile, 0, CInt(lnumBytes))
+         appointmentsFile.Read(lbyteFile, 0, CInt(lnumBytes))
          Me.mAppointmentFile = CType(lbyteFile, Byte())
       Catch ex As Exception
          Me.mAppointmentFile = Nothing
       Finally
-         If lbinaryReader IsNot Nothing Then
-            lbinaryReader.Close()
+         If appointmentsFile IsNot Nothing Then
+            appointmentsFile.Close()
          End If
       End Try
       Try
@@ -72,16 +72,16 @@ Imports Utility
             path = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "\Calendar\"
             programFilesALBEDEX.SaveSetting("SystemCalendarLayout", path)
          End If
-         lbinaryReader2 = File.Open(path & "Layouts.xml", FileMode.Open, FileAccess.Read)
-         Dim lnumBytes As Long = lbinaryReader2.Length
+         layoutsFile = File.Open(path & "Layouts.xml", FileMode.Open, FileAccess.Read)
+         Dim lnumBytes As Long = layoutsFile.Length
          Dim lbyteFile(CInt(lnumBytes - 1)) As Byte
-         lbinaryReader2.Read(lbyteFile, 0, CInt(lnumBytes))
+         layoutsFile.Read(lbyteFile, 0, CInt(lnumBytes))
          Me.mLayoutFile = CType(lbyteFile, Byte())
       Catch ex As Exception
          Me.mLayoutFile = Nothing
       Finally
-         If lbinaryReader2 IsNot Nothing Then
-            lbinaryReader2.Close()
+         If layoutsFile IsNot Nothing Then
+            layoutsFile.Close()
          End If
       End Try
    End Sub
@@ -90,8 +90,8 @@ Imports Utility
    ''' untouched, because the Length test either throws into the empty Catch or fails.
    ''' </summary>
    Public Sub SaveAppointmentFile()
-      Dim lbinaryWriter As FileStream = Nothing
-      Dim lbinaryWriter2 As FileStream = Nothing
+      Dim appointmentsFile As FileStream = Nothing
+      Dim layoutsFile As FileStream = Nothing
       Dim programFilesALBEDEX As New AppSettings(AppSettings.Config.Database, "Eclipse Database")
       Dim path As String = programFilesALBEDEX.GetSetting("SystemCalendar")
       Dim pathNoBackSlash As String = ""
@@ -129,16 +129,16 @@ Imports Utility
 
       Try
          If Me.mAppointmentFile.Length > 0 Then
-            lbinaryWriter = File.Open(fileName, FileMode.OpenOrCreate, FileAccess.Write)
+            appointmentsFile = File.Open(fileName, FileMode.OpenOrCreate, FileAccess.Write)
             Dim lnumBytes As Long = Me.mAppointmentFile.Length
-            lbinaryWriter.Write(Me.mAppointmentFile, 0, CInt(lnumBytes))
+            appointmentsFile.Write(Me.mAppointmentFile, 0, CInt(lnumBytes))
          End If
       Catch ex As Exception When Me.mAppointmentFile IsNot Nothing
          Throw
       Catch ex As Exception
       Finally
-         If lbinaryWriter IsNot Nothing Then
-            lbinaryWriter.Close()
+         If appointmentsFile IsNot Nothing Then
+            appointmentsFile.Close()
          End If
       End Try
 
@@ -177,14 +177,14 @@ Imports Utility
 
       Try
          If Me.mLayoutFile.Length > 0 Then
-            lbinaryWriter2 = File.Open(fileName, FileMode.OpenOrCreate, FileAccess.Write)
+            layoutsFile = File.Open(fileName, FileMode.OpenOrCreate, FileAccess.Write)
             Dim lnumBytes As Long = Me.mLayoutFile.Length
-            lbinaryWriter2.Write(Me.mLayoutFile, 0, CInt(lnumBytes))
+            layoutsFile.Write(Me.mLayoutFile, 0, CInt(lnumBytes))
          End If
       Catch ex As Exception
       Finally
-         If lbinaryWriter2 IsNot Nothing Then
-            lbinaryWriter2.Close()
+         If layoutsFile IsNot Nothing Then
+            layoutsFile.Close()
          End If
       End Try
 
