@@ -181,6 +181,8 @@ Imports Utility
             Dim lnumBytes As Long = Me.mLayoutFile.Length
             layoutsFile.Write(Me.mLayoutFile, 0, CInt(lnumBytes))
          End If
+      Catch ex As Exception When Me.mLayoutFile IsNot Nothing
+         Throw
       Catch ex As Exception
       Finally
          If layoutsFile IsNot Nothing Then
