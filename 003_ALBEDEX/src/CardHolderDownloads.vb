@@ -984,33 +984,21 @@ Public Class CardHolderDownloads
     ''' </summary>
     Public Sub UpdateCardholderChangesByAccessLevelID(ByVal AccessLevelID As String)
         Dim objDal As New DAC
-        Dim AccessGroupID As String = ""
         Dim AccessGroupIDs As New List(Of String)
         Try
             objDal.execReader("SELECT AccessGroupID FROM AccessGroupAccessLevel WHERE (AccessLevelID = '" & Replace(AccessLevelID, "'", "''") & "')", "", "", "", "", "")
             While (objDal.mdataReader.Read())
                 ' GetGuid requires a uniqueidentifier column. If it or the query fails,
                 ' no further group IDs are collected.
-                AccessGroupID = objDal.mdataReader.GetGuid(0).ToString
-                AccessGroupIDs.Add(AccessGroupID)
+                AccessGroupIDs.Add(objDal.mdataReader.GetGuid(0).ToString)
             End While
 
         Catch ex As Exception
         End Try
 
         ' Each group found is marked; when no row was found or the lookup failed, nothing is marked.
-        For Each AccessGroupID In AccessGroupIDs
-            If Not AccessGroupID = "" Then
-                objDal = New DAC
-                Try
-                    Dim cmdstring As String
-                    cmdstring = "exec usp_UpdateCardholderChange '" & Replace(AccessGroupID, "'", "''") & "'"
-                    objDal.execCommand(cmdstring, "", "", "", "", "")
-
-                Catch ex As Exception
-                End Try
-                objDal = Nothing
-            End If
+        For Each AccessGroupID As String In AccessGroupIDs
+            UpdateCardholderChangesByAccessGroupID(AccessGroupID)
         Next
     End Sub
 

@@ -207,8 +207,8 @@ Imports ZenreRix
 
 
     ''' <summary>
-    ''' The grid calls this for each property. Steps run in order, and the Enabled rule is combined
-    ''' with the ThumbNailSize rule, so either one can make ThumbNailSize read-only.
+    ''' The grid calls this for each property. The Enabled rule and the ThumbNailSize rule are
+    ''' combined, so either one can make ThumbNailSize read-only.
     ''' </summary>
     Public Sub DynamicDisabler(ByVal attbr As PropertyAttributes)
 
@@ -216,14 +216,9 @@ Imports ZenreRix
         ' state.
         If attbr.IsAdvanced Then attbr.IsBrowsable = mbAdvanced
 
-        Select Case attbr.Name
-            ' Thumbnail size is editable only when the tooltip shows a thumbnail.
-            Case "ThumbNailSize"
-                attbr.IsReadOnly = Not ShowToolTipImage
-        End Select
-
         ' Enabled must stay editable, or the feature could not be switched back on from the grid.
-        ' While it is False, everything else is read-only.
+        ' While it is False, everything else is read-only. Thumbnail size is editable only when
+        ' the tooltip shows a thumbnail.
         If attbr.Name <> "Enabled" Then
             attbr.IsReadOnly = Not Enabled OrElse (attbr.Name = "ThumbNailSize" AndAlso Not ShowToolTipImage)
         End If
