@@ -120,7 +120,7 @@ Public Class SocketPlus
     Private Sub ReceiveStream(ByVal ms As MemoryStream)
         Try
 
-            Dim BinFor As New BinaryFormatter
+            Dim BinFor As New BinaryFormatter With {.Binder = New RequestBinder}
             ms.Position = 0
             Dim rRequest As Object
             rRequest = BinFor.Deserialize(ms)
@@ -401,6 +401,7 @@ Public Class SocketPlus
                     End If
 
                 End If
+                Return False
             End Try
             Return True
 

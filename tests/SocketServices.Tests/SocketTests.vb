@@ -88,6 +88,27 @@ Public Class SocketTests
     End Sub
 
     <Fact>
+    Public Sub ARequestHoldingATypeThatRequestsDoNotCarryIsRefused()
+        Dim server As New ServerEnd
+        Dim client As New SocketPlus
+        Assert.True(client.ConnectToHost("127.0.0.1", server.Port))
+        server.Accept()
+
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "table", .TransferObject = New Hashtable})
+        client.Send_Sync(New RemoteRequest With {.PrimaryKey = "after", .StrongType = GetType(RemoteRequest)})
+        Assert.True(server.WaitFor(1))
+        Thread.Sleep(500)
+        Assert.Equal(New String() {"after"}, server.Received.Select(Function(r) r.PrimaryKey).ToArray())
+        client.Disconnect(True)
+        server.Listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub ASendThatFailsReportsFalse()
+        Assert.False(New SocketPlus().Send_Sync(New RemoteRequest With {.TransferObject = New AutoResetEvent(False)}))
+    End Sub
+
+    <Fact>
     Public Sub ThousandsOfSmallRequestsSentBackToBackAllArrive()
         Dim config As New SymmetricCrypterConfig With {.CRYPTOGRAPHY_TYPE = CInt(SymmetricCrypter.eCryptAlgorithm.TripleDES), .CRYPTOGRAPHY_KEY_SIZE = 192}
         Dim server As New ServerEnd
