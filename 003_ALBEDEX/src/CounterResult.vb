@@ -232,6 +232,7 @@ Public Class CounterResults
                     End Try
                 End While
         End Select
+        If db.mdataReader IsNot Nothing Then db.mdataReader.Close()
     End Sub
 End Class
 

@@ -1648,8 +1648,8 @@ Public Class UserPermission
             ' VB treats Nothing as equal to "", so both Nothing and an empty string skip loading
             ' and return a new object with every setting 0.
             If pUserPermissions <> "" Then
-                ' Malformed Base64 throws FormatException here. It is caught below, and the
-                ' all-default object is returned.
+                ' Malformed Base64 throws FormatException here. It is caught below, and Nothing is
+                ' returned.
                 Dim data() As Byte = Convert.FromBase64String(pUserPermissions)
                 Dim ms As New System.IO.MemoryStream()
                 ' The stream must be rewound after writing, or Deserialize would start at the end
@@ -1699,12 +1699,11 @@ Public Class UserPermission
                 Next
             End If
         Catch ex As Exception
-            ' One failure ends the whole load. Entries already applied stay, the remaining ones
-            ' keep 0, and only the message is logged. The caller gets no sign that loading was
-            ' partial.
+            ' One failure ends the whole load, and Nothing is returned: a string that cannot be
+            ' read grants no setting.
             GalribexLog.Error("GetUserPermissionsFromBase64: " & ex.Message)
+            Return Nothing
         End Try
-        ' This always returns an object, never Nothing, even when the input could not be read.
         Return objUserPermissions
     End Function
 

@@ -269,7 +269,9 @@ Public Class cFacility
         Return CleanDataString(msData.FacilityID, _
              msData.Description, _
              msData.FloorCount, _
-             msData.FloorMap.FloorsString)
+             msData.FloorMap.FloorsString, _
+             msData.Longitude, _
+             msData.Latitude)
     End Function
 
     Public Overrides Function PrimaryKeyString() As String

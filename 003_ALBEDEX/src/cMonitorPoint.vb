@@ -122,9 +122,9 @@ Partial Public Class cMonitorPoint
                     ' Monitor points numbered from 4 map to bit positions from 0. For example,
                     ' MonitorPointNumber 6 gives bit 2, so HoldTime is ORed with 4.
                     iInputNumber = (MonitorPointNumber - 4)
-                    ' Numbers outside 4 through 12 leave HoldTime unchanged. The inputs object
+                    ' Numbers outside 4 through 11 leave HoldTime unchanged. The inputs object
                     ' is still built from it.
-                    If (iInputNumber >= 0 And iInputNumber <= 8) Then
+                    If (iInputNumber >= 0 And iInputNumber <= 7) Then
                         msData.HoldTime = msData.HoldTime Or (1 << iInputNumber)
                     End If
                     ' CByte throws OverflowException if HoldTime is above 255 after the OR.
@@ -141,7 +141,7 @@ Partial Public Class cMonitorPoint
                 If (Input_Type = enumInputType.KEY_MONITORPOINT) Then
                     Dim iInputNumber As Integer
                     iInputNumber = (MonitorPointNumber - 4)
-                    If (iInputNumber >= 0 And iInputNumber <= 8) Then
+                    If (iInputNumber >= 0 And iInputNumber <= 7) Then
                         msData.HoldTime = msData.HoldTime Or (1 << iInputNumber)
                     End If
                     m_IOInputs = New IO_InputsClass(CByte(msData.HoldTime), msData.LinkedBelongsToGroup)

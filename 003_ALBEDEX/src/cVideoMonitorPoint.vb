@@ -592,7 +592,7 @@ Imports System.ComponentModel
         Return CleanDataString(msData.VideoMonitorPointID, msData.VideoSourceID, msData.Enabled, msData.Description, msData.Input_Point,
         msData.RequiresAck, msData.EnableSounds, msData.RouteID, msData.ReportingPath,
         msData.Priority_Primary, msData.Priority_Secondary, msData.Priority_Timeout,
-        msData.DeviceTypeID, msData.FilterID, msData.CameraPreset, msData.GlobalLinkID,
+        msData.DeviceTypeID, msData.FilterID, msData.CameraPreset, msData.GlobalLinkID, msData.VideoCameraID,
         msData.UseCompositeView, msData.VideoCompositeID, msData.PermissionViewException, msData.PermissionChangeException,
         msData.PermissionOverrideException, msData.USN, msData.MaskScheduleID,
         msData.MonitorPointSecurityLevel, msData.MonitorPointClass,

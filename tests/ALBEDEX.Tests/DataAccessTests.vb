@@ -259,6 +259,25 @@ Public Class DataAccessTests
     End Sub
 
     <Fact>
+    Public Sub AVideoMonitorPointsCameraAndAFacilitysCoordinatesReadBackAfterASave()
+        Dim point As New cVideoMonitorPoint With {.VideoCameraID = "cam-7"}
+        point.NewPrimaryKey()
+        Assert.True(point.Save())
+        Dim loadedPoint As New cVideoMonitorPoint
+        Assert.True(loadedPoint.GetByKey(point.PrimaryKeyString()))
+        Assert.Equal("cam-7", loadedPoint.VideoCameraID)
+        Assert.True(point.Delete())
+
+        Dim site As New cFacility With {.FacilityID = "f-test", .Latitude = 51.5D, .Longitude = -0.25D}
+        Assert.True(site.Save())
+        Dim loadedSite As New cFacility
+        Assert.True(loadedSite.GetByKey("f-test"))
+        Assert.Equal(51.5D, loadedSite.Latitude)
+        Assert.Equal(-0.25D, loadedSite.Longitude)
+        Assert.True(site.Delete())
+    End Sub
+
+    <Fact>
     Public Sub ARowKeyedByItsSecondValueSavesAgainAndUpdates()
         Dim item As New MenuListItem With {.MenuListItemID = "mi-test", .MenuItemName = "Reports"}
         Assert.True(item.Save())

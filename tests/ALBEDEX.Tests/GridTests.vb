@@ -13,6 +13,17 @@ Public Class GridTests
     End Function
 
     <Fact>
+    Public Sub TheLastMonitorPointInputBuildsItsLinkedInputs()
+        Dim point As New cMonitorPoint With {.Input_Type = cMonitorPoint.enumInputType.KEY_MONITORPOINT, .MonitorPointNumber = 12}
+        Assert.NotNull(point.IOInputs)
+    End Sub
+
+    <Fact>
+    Public Sub ASavedPermissionStringThatCannotBeReadGrantsNothing()
+        Assert.Null(UserPermission.GetUserPermissionsFromBase64("not a saved permission"))
+    End Sub
+
+    <Fact>
     Public Sub ReaderShowsTheSettingsOfItsModelFamily()
         Dim reader As New cReader With {.mbAdvanced = True}
         reader.Model = cReader.enumModel.GALRIBEX_NXT_2D
