@@ -101,9 +101,10 @@ namespace ZenreRix
             {
                 if ((value as string).Length <= 0) return new clFloorsName();
                 TypeConverter  converter = TypeDescriptor.GetConverter(typeof(int));
-                // Every non-empty string becomes floor number 1, and no number is read from the
-                // text. For example, "Roof" becomes (1, "Roof").
-                clFloorsName retval = new clFloorsName(1, value.ToString());
+                // The text is the new name; the floor keeps the number of the floor being edited.
+                // Without one, it becomes floor 1: "Roof" becomes (1, "Roof").
+                clFloorsName current = context != null && context.PropertyDescriptor != null ? context.PropertyDescriptor.GetValue(context.Instance) as clFloorsName : null;
+                clFloorsName retval = new clFloorsName(current != null ? current.FloorNumber : 1, value.ToString());
 
                 return retval;
             }

@@ -79,9 +79,24 @@ namespace ZenreRix.Tests
             var name = (clFloorsName)new FloorNameConverter().ConvertFrom(null, null, "Roof");
             Assert.Equal("Roof", new FloorNameConverter().ConvertTo(null, null, name, typeof(string)));
             Assert.Throws<Exception>(() => new FloorNameConverter().ConvertTo(null, null, 5, typeof(string)));
+            var named = new clFloors("Ground,Lobby,Roof", ',');
+            var renamed = (clFloorsName)new FloorNameConverter().ConvertFrom(new FloorRow(named.GetProperties()[2], named), null, "Top");
+            Assert.Equal(3, renamed.FloorNumber);
             Assert.Equal("Floors...", new FloorsArrayConverter().ConvertTo(null, null, new[] { "1", "2" }, typeof(string)));
             Assert.Equal("Floors...", new FloorsStringConverter().ConvertTo(null, null, "1,2", typeof(string)));
         }
+    }
+
+    /// <summary>The grid's context for one floor row.</summary>
+    public class FloorRow : ITypeDescriptorContext
+    {
+        public FloorRow(PropertyDescriptor row, object instance) { PropertyDescriptor = row; Instance = instance; }
+        public IContainer Container => null;
+        public object Instance { get; }
+        public PropertyDescriptor PropertyDescriptor { get; }
+        public bool OnComponentChanging() => true;
+        public void OnComponentChanged() { }
+        public object GetService(Type serviceType) => null;
     }
 
     public class HardwareTests
